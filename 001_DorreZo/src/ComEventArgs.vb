@@ -1,0 +1,26 @@
+''' <summary>
+''' Event data for communication errors; unless set, ErrCode stays 0 and ErrMsg Nothing.
+''' </summary>
+Public Class ComEventArgs
+    Inherits EventArgs
+    Public Property ErrCode() As Integer
+        Get
+            Return m_ErrCode
+        End Get
+        Set(value As Integer)
+            m_ErrCode = value
+        End Set
+    End Property
+    Public Property ErrMsg() As String
+        Get
+            Return m_Errmsg
+        End Get
+        Set(value As String)
+            m_Errmsg = value
+        End Set
+    End Property
+
+
+    Private m_Errmsg As String
+    Private m_ErrCode As Integer
+End Class
