@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
 Partial Public Class Comcheck
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Progress of a block read: the unit number (0 when SenserChg is set) and the count of blocks

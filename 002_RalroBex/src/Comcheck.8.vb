@@ -332,8 +332,8 @@ Partial Public Class Comcheck
         _OneKmk
         _henkanki
     End Enum
-    Friend Delegate Sub AllRdPrgEventHandler(ByVal i As Short, ByVal cProgress As Short)
-    Friend Delegate Sub cStatusEventHandler(ByVal cProtocol As String,
+    Public Delegate Sub AllRdPrgEventHandler(ByVal i As Short, ByVal cProgress As Short)
+    Public Delegate Sub cStatusEventHandler(ByVal cProtocol As String,
                           ByVal cPort As String,
                           ByVal cSpeed As String,
                           ByVal cDatabit As String,

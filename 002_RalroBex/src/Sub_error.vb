@@ -246,7 +246,7 @@ Public Class Sub_error
         ''***ファイル名***
         HysDir = My.Application.Info.DirectoryPath & "\History\"
         ' Month and day are not zero-padded, so the file names do not sort by date as plain text.
-        path = HysDir & "His" & Year(Date.Now) & "_" & Month(Date.Now) & "_" & Day(Date.Now) & ".csv"
+        path = HysDir & "His" & Year(Date.Now) & "_" & Month(Date.Now) & "_" & DateAndTime.Day(Date.Now) & ".csv"
         ''***ファイルパスの存在をチェック***
         If (System.IO.File.Exists(path)) Then
             ' Fields are joined without quoting. A field must not contain a comma if it is to be

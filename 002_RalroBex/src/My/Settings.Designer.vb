@@ -54,7 +54,7 @@ Namespace My
     Friend Module MySettingsProperty
         
         <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
-        Friend ReadOnly Property MySettings() As Global.RalroBex.My.MySettings
+        Friend ReadOnly Property Settings() As Global.RalroBex.My.MySettings
             Get
                 Return Global.RalroBex.My.MySettings.Default
             End Get
