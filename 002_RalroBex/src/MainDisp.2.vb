@@ -210,6 +210,111 @@ Partial Public Class MainDisp
         End With
 
     End Sub
+    ''' <summary>
+    ''' The channel combo: the chosen channel becomes the shown one (ReadNo1) and the one that the
+    ''' setting dialogs act on (SetNo).
+    ''' </summary>
+    Private Sub Cmb_CH_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        ReadNo1 = Cmb_CH.SelectedIndex
+        SetNo = ReadNo1
+        ChannelShow()
+    End Sub
+
+    ''' <summary>
+    ''' Shows channel ReadNo1: values, texts, pattern guide, lamps and read state. A copied or
+    ''' loaded channel is shown from DataRD_copy by the "1" routines.
+    ''' </summary>
+    Public Sub ChannelShow()
+        If Copytflg(ReadNo1) Or LoadflgCH(ReadNo1) Then
+            ParaChk1(ReadNo1)
+            DataShow1(ReadNo1)
+            MoziShow1(ReadNo1)
+            uctParaSet1()
+        Else
+            ParaChk(ReadNo1)
+            DataShow(ReadNo1)
+            MoziShow(ReadNo1)
+            uctParaSet()
+        End If
+        StatusShow(ReadNo1)
+        readstatusshow(ReadNo1)
+    End Sub
+
+    ''' <summary>
+    ''' Records the window's client size and the bounds and font of each control, one array per
+    ''' nesting depth (MainFrm for the window's own controls, MainFrm_HasChi1..5 below them).
+    ''' j walks the controls in the same order and rescales them from these records.
+    ''' </summary>
+    Private Sub SaveSizes(ByVal frm As Form)
+        Main_WidSave = frm.ClientSize.Width
+        Main_HeiSave = frm.ClientSize.Height
+        SizeWalk(frm, 0, New Integer(5) {}, True)
+    End Sub
+
+    Private Sub j(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        x_scale = Me.ClientSize.Width / Main_WidSave
+        y_scale = Me.ClientSize.Height / Main_HeiSave
+        Me.SuspendLayout()
+        SizeWalk(Me, 0, New Integer(5) {}, False)
+        Me.ResumeLayout()
+    End Sub
+
+    Private Sub SizeWalk(ByVal parent As Control, ByVal depth As Integer, ByVal n() As Integer, ByVal save As Boolean)
+        Dim tbl() As ControlPositionType = {MainFrm, MainFrm_HasChi1, MainFrm_HasChi2, MainFrm_HasChi3, MainFrm_HasChi4, MainFrm_HasChi5}(depth)
+        For Each ctl As Control In parent.Controls
+            With tbl(n(depth))
+                If save Then
+                    .Left = ctl.Left : .Top = ctl.Top : .Width = ctl.Width : .Height = ctl.Height
+                    .Font = ctl.Font : .FontSize = ctl.Font.Size : .FontName = ctl.Font.Name
+                Else
+                    ctl.SetBounds(CInt(.Left * x_scale), CInt(.Top * y_scale), CInt(.Width * x_scale), CInt(.Height * y_scale))
+                    ctl.Font = New Font(.Font.FontFamily, Math.Max(6.0F, .FontSize * Math.Min(x_scale, y_scale)), .Font.Style)
+                End If
+            End With
+            n(depth) += 1
+            ' The pattern guide rescales its own children (uctPTNGuide_SizeChanged).
+            If depth < 5 AndAlso Not TypeOf ctl Is UserControl Then SizeWalk(ctl, depth + 1, n, save)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The lamp look of a button: the green and yellow styles light it, the others show it off.
+    ''' </summary>
+    Public Sub rectanglebut(ByVal but As Button, ByVal style As String)
+        If style.Contains("green") Then
+            but.BackColor = ONColor
+        ElseIf style.Contains("yellow") Then
+            but.BackColor = ONColor_yellow
+        Else
+            but.BackColor = ButtonColor
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Load of one unit's settings file (formSubDisp_LoadSave1Unit) and of all units' file
+    ''' (formSubDisp_LoadSave95Unit): the chosen file goes through ReadFile1 / ReadFile95 into
+    ''' DataRD_copy, then the shown channel is drawn again.
+    ''' </summary>
+    Public Sub fileload1()
+        Dim fn As String = fileopen()
+        If fn <> "" AndAlso ReadFile1(fn) Then ChannelShow()
+    End Sub
+
+    Public Sub fileload95()
+        Dim fn As String = fileopen()
+        If fn <> "" AndAlso ReadFile95(fn) Then ChannelShow()
+    End Sub
+
+    Private Function fileopen() As String
+        Using dlg As New OpenFileDialog
+            dlg.InitialDirectory = My.Application.Info.DirectoryPath & "\Setdata\"
+            dlg.Filter = "*.b2td(BCxDataFile)|*.b2td"
+            If dlg.ShowDialog(Me) = DialogResult.OK Then Return dlg.FileName
+        End Using
+        Return ""
+    End Function
+
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
         MsgBox(BCSBut(117).Top, BCSBut(117).Height, BCSBut(117).Width)
     End Sub

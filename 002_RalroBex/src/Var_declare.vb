@@ -874,4 +874,66 @@ Friend Module Var_declare
 
 #End Region
 
+    ''' <summary>
+    ''' Status bits and codes that the routines written with names share with their twins written
+    ''' with plain numbers (AllKmkSet / CH_AllKmkSet, SendDT / SendDTComRD, Monitor_RO / ComRD,
+    ''' MoziShow1 / MoziShow).
+    ''' </summary>
+    Friend Enum E_statCOM As Short
+        Comm_sleep = 0
+        Comm_ware = 1
+        Comerror_ware = &H200
+    End Enum
+    Friend Enum E_statErr As Integer
+        Comdat_OK = 0
+        Protcol_error = 99
+    End Enum
+    Friend Enum E_statOPR As Short
+        SetCancel_ware = &H100
+    End Enum
+    Friend Enum E_statRUN As Short
+        Run_sleep = 0
+    End Enum
+    Friend Enum E_statWin As Short
+        Ck = &H20
+    End Enum
+    Friend Enum E_statOck As Short
+        Ck = &H800
+    End Enum
+    Friend Enum SetSetNoBit As Short
+        _Non = 0
+        _bit4 = &H10
+    End Enum
+    Friend Const CST_ERRB6 As Short = &H40
+    Friend Enum DISNO As Short
+        DISPLAY73 = 73
+        DISPLAY74 = 74
+    End Enum
+    Friend Enum OcSt As Short
+        _KeyOk = &H40
+        _Ok = &H80
+    End Enum
+    Friend Enum ComSt As Integer
+        _Cut = 1
+        _SendRcvErr = &H1000
+        _Send = &H2000
+    End Enum
+    Friend Enum MnSt2 As Short
+        _MonitorComErr = &H400
+    End Enum
+    Friend Enum P2_Temp_LCD_Idx As Short
+        index29 = 29
+        index30 = 30
+        index35 = 35
+    End Enum
+    Friend Enum enumregu1 As Short
+        index2 = 2
+    End Enum
+    Friend Enum Protocol_list As Short
+        index0 = 0
+    End Enum
+    Friend Enum eProtocol As Short
+        MC = 0
+    End Enum
+
 End Module
