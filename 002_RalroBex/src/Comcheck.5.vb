@@ -271,18 +271,18 @@ Partial Public Class Comcheck
     ''' saved under the name "NewKidou".
     ''' </summary>
     Public Sub savecomset1()
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Protocol", PortPr.Protocol)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Instrument number", PortPr.SendAdr)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Port", PortPr.Port)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Speed", PortPr.Speed)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Databit", PortPr.Databit)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Parity", PortPr.Parity)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Stopbit", PortPr.Stopbit)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Timeout", PortPr.TimeOut)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Send", PortPr.Sendwait)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "Retry", PortPr.Retry)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "NewKidou", Kidou)
-        SaveSetting("TALVILIO TECHNOS", "SWM-BCx201M", "MaxNo", PortPr.MaxNo)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Protocol", PortPr.Protocol)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Instrument number", PortPr.SendAdr)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Port", PortPr.Port)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Speed", PortPr.Speed)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Databit", PortPr.Databit)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Parity", PortPr.Parity)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Stopbit", PortPr.Stopbit)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Timeout", PortPr.TimeOut)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Send", PortPr.Sendwait)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "Retry", PortPr.Retry)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "NewKidou", Kidou)
+        SaveSetting(REGNAME1, "SWM-BCx201M", "MaxNo", PortPr.MaxNo)
     End Sub
 #End Region
 End Class

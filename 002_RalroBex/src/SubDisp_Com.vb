@@ -36,7 +36,7 @@ Public Class SubDisp_Com
         ConnectMax.Text = My.Resources.msg121
 
         'ポート
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Port", "COM1")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Port", "COM1")
         ' COMn selects index n-1. Any unrecognised port selects index 0, COM1.
         Select Case TalvilioReg
             Case "COM1"
@@ -60,7 +60,7 @@ Public Class SubDisp_Com
         End Select
 
         'ボーレート
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Speed", "9600")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Speed", "9600")
         ' An unrecognised speed selects index 0, 9600.
         Select Case TalvilioReg
             Case "9600"
@@ -74,7 +74,7 @@ Public Class SubDisp_Com
         End Select
 
         'データビット
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Databit", "7")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Databit", "7")
         Select Case TalvilioReg
             Case "7"
                 CmbDatabit.SelectedIndex = 0
@@ -85,7 +85,7 @@ Public Class SubDisp_Com
         End Select
 
         'パリティビット
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Parity", 2)
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Parity", 2)
         ' The saved parity code and the list index run in opposite order. Code 2 selects index 0,
         ' code 1 selects index 1, and code 0 selects index 2. ComHancoChk and the OK handler use
         ' the same pairing.
@@ -101,7 +101,7 @@ Public Class SubDisp_Com
         End Select
 
         'ストップビット
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Stopbit", "1")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Stopbit", "1")
         Select Case TalvilioReg
             Case "1"
                 CmbStopbit.SelectedIndex = 0
@@ -112,7 +112,7 @@ Public Class SubDisp_Com
         End Select
 
         'タイムアウト
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Timeout", "800")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Timeout", "800")
         ' Both the default "800" and any unrecognised value select index 7.
         Select Case TalvilioReg
             Case "100"
@@ -156,7 +156,7 @@ Public Class SubDisp_Com
         End Select
 
         'スタンバイディレイ
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Send", "0")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "Send", "0")
         ' An unrecognised delay selects index 0, "0".
         Select Case TalvilioReg
             Case "0"
@@ -190,7 +190,7 @@ Public Class SubDisp_Com
         End Select
 
         'リトライ回数
-        det = Val(GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Retry", "3"))
+        det = Val(GetSetting(REGNAME1, "SWM-BCx201M", "Retry", "3"))
         det = det - 1
         If det < 0 Then det = 0
 
@@ -222,9 +222,9 @@ Public Class SubDisp_Com
 
         ' 修正 2010/05/14
         'サーバー最大接続数
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "MaxNo", "1") '1はダミー
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo", "1") '1はダミー
         If (TalvilioReg >= "1") AndAlso (TalvilioReg <= "95") Then
-            numMaxConnect.Value = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "MaxNo", "")
+            numMaxConnect.Value = GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo", "")
         Else
             ' NumericUpDown only accepts 1 to 95 (Minimum and Maximum set in the designer).
             ' Anything that fails the check falls back to 1.
@@ -232,7 +232,7 @@ Public Class SubDisp_Com
         End If
 
         '新規起動フラグ
-        TalvilioReg = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Newkidou", "0")
+        TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "NewKidou", "0")
         ' Only "0" and "1" change the box. Any other saved value leaves it unchecked, as the
         ' designer creates it.
         Select Case TalvilioReg
@@ -257,22 +257,22 @@ Public Class SubDisp_Com
         ComHancoChk = False
 
         '---< ポート >---
-        If CmbPort.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Port", "") Then
+        If CmbPort.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Port", "") Then
             ComHancoChk = True
         End If
 
         '---< スピード >---
-        If CmbSpeed.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Speed", "") Then
+        If CmbSpeed.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Speed", "") Then
             ComHancoChk = True
         End If
 
         '---< データビット >---
-        If CmbDatabit.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Databit", "") Then
+        If CmbDatabit.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Databit", "") Then
             ComHancoChk = True
         End If
 
         '---< パリティビット >---
-        Parity = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Parity", "")
+        Parity = GetSetting(REGNAME1, "SWM-BCx201M", "Parity", "")
         ParityStr = ""
         Select Case Parity
             Case 0
@@ -289,34 +289,34 @@ Public Class SubDisp_Com
         End If
 
         '---< ストップビット >---
-        If CmbStopbit.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Stopbit", "") Then
+        If CmbStopbit.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Stopbit", "") Then
             ComHancoChk = True
         End If
 
         '---< タイムアウト >---
-        If CmbTimeout.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Timeout", "") Then
+        If CmbTimeout.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Timeout", "") Then
             ComHancoChk = True
         End If
 
         '---< スタンバイディレイ >---
-        If CmbSend.Text <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Send", "") Then
+        If CmbSend.Text <> GetSetting(REGNAME1, "SWM-BCx201M", "Send", "") Then
             ComHancoChk = True
         End If
 
         '---< リトライ >---
-        Retry = GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "Retry", "")
+        Retry = GetSetting(REGNAME1, "SWM-BCx201M", "Retry", "")
         If CmbRetry.Text <> (Retry - 1) Then
             ComHancoChk = True
         End If
 
         '---< 新規起動フラグ--->
-        If CB_1.Checked <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "NewKidou", "") Then
+        If CB_1.Checked <> GetSetting(REGNAME1, "SWM-BCx201M", "NewKidou", "") Then
             ComHancoChk = True
         End If
 
         '------ ' 修正 2010/05/14 V1.0.0.1
         ' -- サーバー最大接続数 --
-        If numMaxConnect.Value <> GetSetting("TALVILIO LORBEVIO", "SWM-BCx201M", "MaxNo", "") Then
+        If numMaxConnect.Value <> GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo", "") Then
             ComHancoChk = True
         End If
 
