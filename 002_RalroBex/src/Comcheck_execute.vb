@@ -32,7 +32,7 @@ Partial Public Class Comcheck
     '################################################################
 
     ''' <summary>通信エラー表示処理</summary>
-    Private Sub ShowMSGError()
+    Friend Sub ShowMSGError()
         Dim No As Long = 0
         Dim msg As String
 
