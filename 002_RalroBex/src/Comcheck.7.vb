@@ -12,7 +12,7 @@ Partial Public Class Comcheck
 
         ' レスポンス受信完了待ち
 
-        If Var_declare.response_wait = False Then
+        If Var_declare.response_wait = True Then
             Exit Sub
         End If
 

@@ -23,4 +23,22 @@ Module Form_Initialize
         Next
     End Sub
 
+    ''' <summary>
+    ''' Reads the channel names that SubDisp_Name writes to DataFile1 (one quoted name per line);
+    ''' a channel without a saved name is called as SubDisp_Name numbers it ("No.00").
+    ''' </summary>
+    Public Sub ReadNameFile()
+        Dim h As Integer = FreeFile()
+        For i As Integer = 0 To 94
+            Ch_Name(i) = "No." & Format(i, "00")
+        Next
+        If Not IO.File.Exists(DataFile1) Then Exit Sub
+        FileOpen(h, DataFile1, OpenMode.Input, OpenAccess.Read)
+        For i As Integer = 0 To 94
+            If EOF(h) Then Exit For
+            Input(h, Ch_Name(i))
+        Next
+        FileClose(h)
+    End Sub
+
 End Module

@@ -16,8 +16,8 @@ Public Class SplashScreen1
         Comchk.getcomproperty()
         Demo_Flg = (Kidou = 1)
         Connect_Max = PortPr.MaxNo - 1
-        ItemTableLoad()
-        NameFileLoad()
+        ReadDataFile()
+        ReadNameFile()
         _graphSystemInfor = New ShinkoTechChart.GraphSystemInfor
 
         ShowInTaskbar = False
