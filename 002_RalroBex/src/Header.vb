@@ -97,11 +97,11 @@ Partial Module Header
             If (ComStat And 2) Then
                 BCSPort.PortClose()
             End If
-            BCSPort = Nothing
             offline_flg = True
             If Comchk.ComHandleChk = True Then
                 BCSPort.PortClose()
             End If
+            BCSPort = Nothing
             offline_flg = False
             MainDisp.UctRemove()
 

@@ -385,25 +385,16 @@ Partial Public Class MainDisp
         Saveflg = CStr(MsgBox(My.Resources.msgbox003, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.msgbox004))
         If Saveflg = vbYes Then
             Try
-                ' If XMLWrite throws, Demo_Flg, Kidou and savecomset1 are skipped. The exception
-                ' is dropped and End still runs.
+                ' If XMLWrite throws, Demo_Flg and savecomset1 are skipped. The exception is
+                ' dropped and Monitor_end still closes the port and ends the program.
                 _graphSystemInfor.XMLWrite()
-                ' Demo_Flg and Kidou both follow the same checkbox CB_1.
-                If SubDisp_Com.CB_1.Checked Then
-                    Demo_Flg = True
-                Else
-                    Demo_Flg = False
-                End If
-                If SubDisp_Com.CB_1.Checked Then
-                    Kidou = 1
-                Else
-                    Kidou = 0
-                End If
+                ' Demo_Flg follows the checkbox CB_1, whose state the settings dialog keeps in Kidou.
+                Demo_Flg = (Kidou = 1)
                 Comchk.savecomset1()                                                                        ' ###0066↓↓
             Catch ex As Exception
 
             End Try
-            End
+            Monitor_end()
 
         Else
             e.Cancel = True
@@ -422,7 +413,8 @@ Partial Public Class MainDisp
         Dim HTxt As String                                                                              'ラベルの名前の格納
         Dim lbno As UShort
 
-        ' Nothing opens while the channel reports an online error.
+        ' The cell belongs to the shown channel. Nothing opens while it reports an online error.
+        SetNo = ReadNo1
         If onlining_error(SetNo) Then
             MsgBox(My.Resources.msgbox061, MsgBoxStyle.OkOnly, My.Resources.msg000)
             Return

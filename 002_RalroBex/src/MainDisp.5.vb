@@ -8,7 +8,7 @@ Partial Public Class MainDisp
     Inherits System.Windows.Forms.Form
 
 #Region " SV設定画面表示 "
-    Private Sub SVset(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SVset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles svtxb.Click
         ' Does nothing unless bit &H8 of MonStat is set.
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         Dim nBlkData As Integer
@@ -70,7 +70,7 @@ Partial Public Class MainDisp
 #End Region
 
 #Region " プログラムセットボタン "
-    Private Sub progset(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub progset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles proglbl.Click
 
         Dim ZZ As UShort
 
@@ -102,7 +102,7 @@ Partial Public Class MainDisp
 #End Region
 
 #Region " ﾏﾆｭｱﾙ出力(Y)の変更"
-    Private Sub MVset(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MVset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mv1txb.Click
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         ' Manual output also requires bit &H400 of STATUS2 for the current unit.
         If (Var_declare.STATUS2(Header.ReadNo1) And &H400) = 0 Then Exit Sub
@@ -149,6 +149,8 @@ Partial Public Class MainDisp
         ' "045" gives 45. Button 118 is then handled as item 141.
         nTHI = CUShort(Val(Mid(tag, 8, 3)))
         If nTHI = 118 Then nTHI = 141
+        ' The unit label of button 118 (item 141) is the last one, BCSLbl(117).
+        Dim unitLbl As Label = BCSLbl(Math.Min(nTHI, 118) - 1)
 
         Header.ParaChk(Header.ReadNo1)
 
@@ -178,12 +180,12 @@ Partial Public Class MainDisp
                         Or nTHI = 31 Then
 
                             If Var_declare.DataRD(Header.ReadNo1, nTHI - 1) = -1 Then
-                                Subdisp_set.lblValue.Text = "---- " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = "---- " & unitLbl.Text
                                 Subdisp_set.txtValue.Text = CStr(-1)
                                 Subdisp_set.txtMin.Text = "--"          '分
                                 Subdisp_set.txtSec.Text = "--"              '秒
                             Else
-                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & unitLbl.Text
                                 ' The stored value is in seconds and is split into minutes and
                                 ' seconds, e.g. 125 gives "02" and "05".
                                 Subdisp_set.txtMin.Text = Format(Var_declare.DataRD(Header.ReadNo1, nTHI - 1) \ 60, "00")          '分
@@ -192,7 +194,7 @@ Partial Public Class MainDisp
                             End If
                             Subdisp_set.cmdtimebut.Enabled = True
                         Else
-                            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & BCSLbl(nTHI - 1).Text
+                            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & unitLbl.Text
                             Subdisp_set.txtMin.Text = Format(Var_declare.DataRD(Header.ReadNo1, nTHI - 1) \ 60, "00")          '分
                             Subdisp_set.txtSec.Text = Format(Var_declare.DataRD(Header.ReadNo1, nTHI - 1) Mod 60, "00")              '秒
                             Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI - 1).ToString   'データテーブルからとりだし
@@ -221,11 +223,11 @@ Partial Public Class MainDisp
                             '追加
                             If Var_declare.DataRD(Header.ReadNo1, nTHI - 1) = 0 Then
                                 ' For items 39 and 51 a stored 0 is shown and edited as "0.5".
-                                Subdisp_set.lblValue.Text = "0.5" & " " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = "0.5" & " " & unitLbl.Text
                                 Subdisp_set.txtValue.Text = "0.5"   'データテーブルからとりだし
                                 Subdisp_set.txtSetDisp.Text = "0.5"
                             Else
-                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & unitLbl.Text
                                 Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI - 1).ToString   'データテーブルからとりだし
                                 Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1), 1)
                             End If
@@ -235,13 +237,13 @@ Partial Public Class MainDisp
                             If nTHI = 1 Then
                                 ' Item 1 alone is read from index 1, not index 0, for both the
                                 ' label and the edit fields.
-                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI)) & " " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI)) & " " & unitLbl.Text
                                 Subdisp_set.lblRange.Text = Header.MakeHani(nTHI)     '補正範囲取得
                                 Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
                                 Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI).ToString  'データテーブルからとりだし
                                 Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI), 1)
                             Else
-                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & BCSLbl(nTHI - 1).Text
+                                Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & unitLbl.Text
                                 Subdisp_set.lblRange.Text = Header.MakeHani(nTHI)     '補正範囲取得
                                 Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
                                 Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI - 1).ToString  'データテーブルからとりだし

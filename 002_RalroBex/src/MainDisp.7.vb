@@ -199,4 +199,48 @@ Partial Public Class MainDisp
 
 #End Region
 
+#Region "操作ボタン"
+
+    ''' <summary>
+    ''' The control buttons (Tag 0-5). AT is the item button of item 33. The others queue a write of
+    ''' their operation item as the setting dialogs do, switching against the lamp that StatusShow
+    ''' draws from STATUS2: HOLD item 119, ADV item 118 (a one-shot command 1), AUTO/MAN item 139,
+    ''' RUN/STOP item 108, OUT/OFF item 47.
+    ''' </summary>
+    Private Sub CtrlBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles atbut.Click, holdbut.Click, advbut.Click, autobut.Click, runbut.Click, outoffbut.Click
+        Dim items() As Short = {33, 119, 118, 139, 108, 47}
+        Dim lamps() As Integer = {0, &H4000, 0, &H400, &H1000, &H200}
+        Dim tg As Integer = CInt(CType(sender, Button).Tag)
+        If tg = 0 Then
+            BCSButton_Click(BCSBut(32), e)
+            Exit Sub
+        End If
+        If onlining_error(ReadNo1) Then
+            MsgBox(My.Resources.msgbox061, , My.Resources.msg000)
+            Exit Sub
+        End If
+        SetNo = ReadNo1
+        Dim v As Short = If(tg = 2 OrElse (STATUS2(ReadNo1) And lamps(tg)) = 0, 1S, 0S)
+        OCK.Sdt.shtKmk = items(tg)
+        OCK.Sdt.shtData = v
+        OCK.Sdt.strData = Microsoft.VisualBasic.Right("0000" & Hex(v), 4)
+        MonStat = MonStat Or &H400S
+        If (MonStat And &H8) <> 0 Then
+            MonStat = (MonStat And &HFFFFE7FF) Or &H200S
+        Else
+            MonStat = MonStat Or &H1800S
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The tabs are owner-drawn (DrawMode OwnerDrawFixed): each caption is the text MainDisp_init
+    ''' gives its page.
+    ''' </summary>
+    Private Sub TabControl1_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles TabControl1.DrawItem
+        e.DrawBackground()
+        TextRenderer.DrawText(e.Graphics, TabControl1.TabPages(e.Index).Text, e.Font, e.Bounds, e.ForeColor)
+    End Sub
+
+#End Region
+
 End Class
