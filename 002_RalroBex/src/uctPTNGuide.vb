@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Rescales its child controls from their original layout on resize and draws a white guide grid
-''' into picBox's image.
+''' and the program pattern into picBox's image.
 ''' </summary>
 Public Class uctPTNGuide
     Friend Structure ControlPositionType
@@ -85,6 +85,14 @@ Public Class uctPTNGuide
             If Graph.mHani.Limit_SL = value Then Exit Property
             Graph.mHani.Limit_SL = value
             If Repnt = True Then ZikuReCal()
+        End Set
+    End Property
+    ''' <summary>
+    ''' Same as UpScale: the upper limit of the scale.
+    ''' </summary>
+    Public WriteOnly Property SetValue(Optional ByVal Repnt As Boolean = True) As Single
+        Set(ByVal value As Single)
+            UpScale(Repnt) = value
         End Set
     End Property
 
@@ -175,6 +183,49 @@ Public Class uctPTNGuide
             g.Dispose()
             g = Nothing
         End Try
+    End Sub
+    ''' <summary>
+    ''' Draws the program pattern over the grid ZikuPaint left in picBox's image and refreshes
+    ''' picBox. S(0) is the start SV and S(1) to S(9) the SVs of steps 1 to 9, placed on the ten
+    ''' vertical grid lines, from DnScale at the bottom to UpScale at the top. nStep is the current
+    ''' step counted from 0 (-1 for none): its part is drawn thick, red while running (SV2, STATUS2
+    ''' &H1000), orange while held (SvMove, &H4000), gray otherwise; a dot at its end marks a wait
+    ''' (SVset, &H2000) or the program end (PEN, &H8000).
+    ''' </summary>
+    Public Sub PaintImage(ByVal S() As Single, ByVal nStep As Integer, ByVal SV2 As Boolean, ByVal SVset As Boolean, ByVal SvMove As Boolean, ByVal PEN As Boolean)
+        Dim pic As Image = picBox_Image()
+        Dim g As Graphics = Graphics.FromImage(pic)
+        Dim P(9) As PointF
+        Dim c As Color = Color.Gray
+        Dim sc As Single = Graph.mHani.Limit_SH - Graph.mHani.Limit_SL
+        Dim i As Short
+
+        g.SmoothingMode = Graph.mPen.SmoothingMode
+        Try
+            ' Without a scale range (e.g. before the unit is read) only the grid is shown.
+            If sc > 0 Then
+                For i = 0 To 9
+                    P(i) = New PointF((Graph.mImage.Width - 4) * i / 9, (Graph.mImage.Height - 4) * (Graph.mHani.Limit_SH - S(i)) / sc)
+                Next
+                Using pn As New Pen(If(Graph.mPen.Color.IsEmpty, SVColor, Graph.mPen.Color), Graph.mPen.Width)
+                    g.DrawLines(pn, P)
+                End Using
+                If nStep >= 0 And nStep <= 8 Then
+                    If SvMove Then
+                        c = Color.Orange
+                    ElseIf SV2 Then
+                        c = Color.Red
+                    End If
+                    Using pn As New Pen(c, Graph.mPen.Width + 2)
+                        g.DrawLine(pn, P(nStep), P(nStep + 1))
+                    End Using
+                    If SVset Or PEN Then g.FillEllipse(Brushes.Blue, P(nStep + 1).X - 4, P(nStep + 1).Y - 4, 8, 8)
+                End If
+            End If
+        Finally
+            g.Dispose()
+        End Try
+        picBox_Refress()
     End Sub
 
     Public Sub New()
