@@ -20,8 +20,6 @@ Public Class SplashScreen1
         ReadNameFile()
         _graphSystemInfor = New ShinkoTechChart.GraphSystemInfor
 
-        ShowInTaskbar = False
-        Opacity = 0
         BeginInvoke(Sub()
                         Hide()
                         SubDisp_Com.Show()

@@ -224,7 +224,7 @@ Public Class SubDisp_Com
         'サーバー最大接続数
         TalvilioReg = GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo", "1") '1はダミー
         If (TalvilioReg >= "1") AndAlso (TalvilioReg <= "95") Then
-            numMaxConnect.Value = GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo", "")
+            numMaxConnect.Value = TalvilioReg
         Else
             ' NumericUpDown only accepts 1 to 95 (Minimum and Maximum set in the designer).
             ' Anything that fails the check falls back to 1.
