@@ -203,12 +203,12 @@ Partial Public Class MainDisp
 
     ''' <summary>
     ''' The control buttons (Tag 0-5). AT is the item button of item 33. The others queue a write of
-    ''' their operation item as the setting dialogs do, switching against the lamp that StatusShow
-    ''' draws from STATUS2: HOLD item 119, ADV item 118 (a one-shot command 1), AUTO/MAN item 139,
-    ''' RUN/STOP item 108, OUT/OFF item 47.
+    ''' their command item as the setting dialogs do, switching against the lamp that StatusShow
+    ''' draws from STATUS2: HOLD item 138, ADV item 140 (a one-shot 1), AUTO/MAN item 139, RUN/STOP
+    ''' item 118, OUT/OFF item 119.
     ''' </summary>
     Private Sub CtrlBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles atbut.Click, holdbut.Click, advbut.Click, autobut.Click, runbut.Click, outoffbut.Click
-        Dim items() As Short = {33, 119, 118, 139, 108, 47}
+        Dim items() As Short = {33, 138, 140, 139, 118, 119}
         Dim lamps() As Integer = {0, &H4000, 0, &H400, &H1000, &H200}
         Dim tg As Integer = CInt(CType(sender, Button).Tag)
         If tg = 0 Then
@@ -239,6 +239,184 @@ Partial Public Class MainDisp
     Private Sub TabControl1_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles TabControl1.DrawItem
         e.DrawBackground()
         TextRenderer.DrawText(e.Graphics, TabControl1.TabPages(e.Index).Text, e.Font, e.Bounds, e.ForeColor)
+    End Sub
+
+#End Region
+
+#Region "メニュー"
+
+    Private Sub SensorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SensorToolStripMenuItem.Click
+        Subdisp_sensor.ShowDialog(Me)
+    End Sub
+
+    Private Sub ChannelToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ChannelToolStripMenuItem.Click
+        SubDisp_Name.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The settings dialog from the running program: MonStat &amp;H80 lets its Cancel return here; OK
+    ''' has saved the settings, and the line is checked again with them.
+    ''' </summary>
+    Private Sub CommunicationConditionsTToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CommunicationConditionsTToolStripMenuItem.Click
+        MonStat = MonStat Or &H80S
+        If SubDisp_Com.ShowDialog(Me) = DialogResult.OK Then CommState = CState.DOINIT
+        MonStat = MonStat And Not &H80S
+    End Sub
+
+    Private Sub AllChannel_ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AllChannel_ToolStripMenuItem.Click
+        Sub_AllDisp.Show(Me)
+    End Sub
+
+    Private Sub Graph_ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Graph_ToolStripMenuItem.Click
+        Chart.Show(Me)
+    End Sub
+
+    Private Sub CommunincationErrorInformationToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CommunincationErrorInformationToolStripMenuItem.Click
+        Sub_error.Show(Me)
+    End Sub
+
+    Private Sub VerToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles VerToolStripMenuItem.Click
+        Sub_about.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The help text shipped beside the program.
+    ''' </summary>
+    Private Sub HelpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpToolStripMenuItem.Click
+        MsgBox(IO.File.ReadAllText(IO.Path.Combine(My.Application.Info.DirectoryPath, "Help.txt")), MsgBoxStyle.Information, My.Resources.msg017)
+    End Sub
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitToolStripMenuItem.Click
+        Close()
+    End Sub
+
+    Private Sub cominfo_but_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cominfo_but.Click
+        comgrb.Visible = True
+        comgrb.BringToFront()
+        Comchk.ComInfo()
+    End Sub
+
+    Private Sub aboutcom_but_Click(ByVal sender As Object, ByVal e As EventArgs) Handles aboutcom_but.Click
+        comgrb.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Writes the items of the shown channel that are marked for export (BtnExport): name, value and
+    ''' unit as the window shows them.
+    ''' </summary>
+    Private Sub ExportEToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportEToolStripMenuItem.Click
+        Using dlg As New SaveFileDialog
+            dlg.Filter = "*.csv|*.csv"
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Using w As New IO.StreamWriter(dlg.FileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                w.WriteLine(Ch_Name(ReadNo1))
+                For i As Integer = 0 To AdrNo
+                    If BtnExport(i) Then w.WriteLine(BCSBut(i).Text & "," & BCSText(i).Text & "," & BCSLbl(i).Text)
+                Next
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Prints the window as one page (MAX_PAGE_COUNT) through the print preview.
+    ''' </summary>
+    Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintToolStripMenuItem.Click
+        prtGamen = New Bitmap(Width, Height)
+        DrawToBitmap(prtGamen, New Rectangle(0, 0, Width, Height))
+        _pageNumber = 0
+        Using doc As New Printing.PrintDocument, dlg As New PrintPreviewDialog
+            AddHandler doc.PrintPage, AddressOf PrintPage
+            dlg.Document = doc
+            dlg.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
+        Dim r As Rectangle = e.MarginBounds
+        Dim k As Single = Math.Min(r.Width / prtGamen.Width, r.Height / prtGamen.Height)
+        e.Graphics.DrawImage(prtGamen, r.X, r.Y, prtGamen.Width * k, prtGamen.Height * k)
+        _pageNumber += 1
+        e.HasMorePages = _pageNumber < MAX_PAGE_COUNT
+    End Sub
+
+    ''' <summary>
+    ''' Logging: Start asks for the CSV file and starts Logging_Timer, which adds the monitored values
+    ''' of each connected channel every second; Stop ends it.
+    ''' </summary>
+    Private Sub mnu_Start_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_Start.Click
+        Using dlg As New SaveFileDialog
+            dlg.Filter = "*.csv|*.csv"
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            LogFile = dlg.FileName
+        End Using
+        Logging_flg = True
+        Logging_Timer.Interval = 1000
+        Logging_Timer.Start()
+        ToolStripStatusLabel2.BackColor = ONColor
+        mnu_Start.Enabled = False
+        mnu_Stop.Enabled = True
+    End Sub
+
+    Private Sub mnu_Stop_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_Stop.Click
+        Logging_flg = False
+        Logging_Timer.Stop()
+        ToolStripStatusLabel2.BackColor = SystemColors.Control
+        mnu_Start.Enabled = True
+        mnu_Stop.Enabled = False
+    End Sub
+
+    Private LogFile As String
+
+    Private Sub Logging_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Logging_Timer.Tick
+        Dim t As String = Date.Now.ToString("yyyy/MM/dd HH:mm:ss")
+        Using w As New IO.StreamWriter(LogFile, True, System.Text.Encoding.GetEncoding("Shift-JIS"))
+            For i As Short = 0 To Connect_Max
+                If Connectflg(i) Then
+                    w.WriteLine(t & "," & Ch_Name(i) & "," & MakeText2(i, 120, DataRD(i, 119)) & "," & MakeText2(i, 123, DataRD(i, 122)) _
+                                & "," & MakeText2(i, 121, DataRD(i, 120)) & "," & MakeText2(i, 122, DataRD(i, 121)))
+                End If
+            Next
+        End Using
+    End Sub
+
+    Private Sub SendingAndReceivingOfTheSettingValueGToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SendingAndReceivingOfTheSettingValueGToolStripMenuItem.Click
+        formSubDisp_TRS.Show(Me)
+    End Sub
+
+    Private Sub UnittounitSettingValueCopyJToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UnittounitSettingValueCopyJToolStripMenuItem.Click
+        If UnitConnected() Then formSubDisp_Copy.Show(Me)
+    End Sub
+
+    Private Sub SettingValueCopyOnTheScreenCToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SettingValueCopyOnTheScreenCToolStripMenuItem.Click
+        formSubDisp_File.Show(Me)
+    End Sub
+
+    Private Sub UnitYToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UnitYToolStripMenuItem.Click
+        If UnitConnected() Then formSubDisp_LoadSave1Unit.Show(Me)
+    End Sub
+
+    Private Sub UnitsAToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UnitsAToolStripMenuItem.Click
+        formSubDisp_LoadSave95Unit.Show(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The windows that list the connected channels and select the first: one must be connected.
+    ''' </summary>
+    Private Function UnitConnected() As Boolean
+        If Array.IndexOf(Connectflg, True, 0, Connect_Max + 1) >= 0 Then Return True
+        MsgBox(My.Resources.msgbox035, MsgBoxStyle.OkOnly, My.Resources.msg000)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' File › All Data: every setting of every connected unit is read again.
+    ''' </summary>
+    Private Sub AllDataAToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AllDataAToolStripMenuItem.Click
+        tmMain.Stop()
+        For i As Short = 0 To Connect_Max
+            If Connectflg(i) Then ReadUnit(i)
+        Next
+        tmMain.Start()
     End Sub
 
 #End Region

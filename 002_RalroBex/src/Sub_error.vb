@@ -37,6 +37,7 @@ Public Class Sub_error
         Application.DoEvents()
         Dim strActionFolder As String
         strActionFolder = My.Application.Info.DirectoryPath & "\History\"
+        System.IO.Directory.CreateDirectory(strActionFolder)
 
         Dim objdi As New System.IO.DirectoryInfo(strActionFolder)
         Dim bb() As System.IO.FileInfo = objdi.GetFiles("*.csv", _
@@ -245,6 +246,7 @@ Public Class Sub_error
         Static EmpWriteFlg As Boolean = False
         ''***ファイル名***
         HysDir = My.Application.Info.DirectoryPath & "\History\"
+        System.IO.Directory.CreateDirectory(HysDir)
         ' Month and day are not zero-padded, so the file names do not sort by date as plain text.
         path = HysDir & "His" & Year(Date.Now) & "_" & Month(Date.Now) & "_" & DateAndTime.Day(Date.Now) & ".csv"
         ''***ファイルパスの存在をチェック***
