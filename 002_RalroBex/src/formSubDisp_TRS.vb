@@ -113,6 +113,21 @@ Public Class formSubDisp_TRS
 
     Private Sub formSubDisp_TRS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Call formSubDisp_Copy_init()
+        tmRefresh.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The controls stay locked while a read or write run goes on (MonStat &amp;H30) and come back
+    ''' when it ends.
+    ''' </summary>
+    Private Sub tmRefresh_Tick(sender As Object, e As EventArgs) Handles tmRefresh.Tick
+        If (MonStat And &H30) = 0 AndAlso Not btnEND.Enabled Then
+            TRS_cmbName.Enabled = True
+            btnSend.Enabled = True
+            btnReci.Enabled = True
+            btnEND.Enabled = True
+            btnSTOP.Enabled = False
+        End If
     End Sub
 
     Private Sub btnEND_Click(sender As Object, e As EventArgs) Handles btnEND.Click
