@@ -269,7 +269,7 @@ Partial Module Header
         'バージョン
         Dim vx As String = My.Application.Info.Version.ToString
         vx = Replace(vx, ".", Nothing)       '区切り文字を削除
-        DataRD(ReadNo1, 134) = CShort(vx)
+        DataRD(i, 134) = CShort(vx)
 
         If Connectflg(i) = True Then
 
