@@ -164,6 +164,9 @@ Partial Public Class MainDisp
 
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
+        ' Under Mono the tab pages get their designed size only once the tab control has its window;
+        ' the group boxes below are sized from them.
+        Dim tabWindow As IntPtr = TabControl1.Handle
 
         ' The groups, buttons, guide control and patterns are built before MainDisp_init, which
         ' then sets their texts and the form size.

@@ -21,7 +21,7 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub comTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
         Comchk.ComRD()
-        If MonState = 0 Then comTimer.Start()
+        If MonState = 0 AndAlso CommState <> CState.DOREAD1CH Then comTimer.Start()
     End Sub
 
     ''' <summary>
