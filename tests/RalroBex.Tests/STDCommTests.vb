@@ -6,7 +6,7 @@ Public Class STDCommTests
     <InlineData(2, "07", ":02870176" & vbCrLf)>
     <InlineData(3, "07", ChrW(2) & ChrW(&H87) & ChrW(1) & ChrW(&H72) & ChrW(&H30))>
     Public Sub TalksToUnits(protocol As Integer, unknown As String, nak As String)
-        Dim start As String = Path.GetTempFileName()
+        Dim start As String = IO.Path.GetTempFileName()
         File.WriteAllLines(start, {"0,0100,-200", "1,0102,7"})
         Using line As New SimLine(2, start)
             Dim c As New STDComm With {.Port = line.Port, .SelectProtocol = protocol, .TimeOut = 3000, .ComMsgCheck = True}
@@ -30,6 +30,6 @@ Public Class STDCommTests
 
     <Fact>
     Public Sub PortOpenFailsOnMissingPort()
-        Assert.False(New STDComm With {.Port = Path.Combine(Path.GetTempPath(), "NoSuchCOM9")}.PortOpen())
+        Assert.False(New STDComm With {.Port = IO.Path.Combine(IO.Path.GetTempPath(), "NoSuchCOM9")}.PortOpen())
     End Sub
 End Class

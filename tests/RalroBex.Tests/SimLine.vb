@@ -4,13 +4,13 @@
 ''' </summary>
 Public Class SimLine
     Implements IDisposable
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-    Public ReadOnly Port As String = Path.Combine(Folder, "COM1")
+    Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+    Public ReadOnly Port As String = IO.Path.Combine(Folder, "COM1")
     Private ReadOnly socat As Process
 
     Public Sub New(n As Integer, Optional start As String = "")
         Directory.CreateDirectory(Folder)
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitSim.exe")
+        Dim exe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitSim.exe")
         socat = Process.Start(New ProcessStartInfo("socat", $"pty,link={Port},raw,echo=0 ""EXEC:mono {exe} {n} {start}""") With {.UseShellExecute = False})
         For i As Integer = 1 To 100
             If File.Exists(Port) Then Exit For

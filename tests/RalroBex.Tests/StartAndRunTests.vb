@@ -1,0 +1,56 @@
+
+''' <summary>The start (issue: the program starts) and the communication run.</summary>
+<Collection("program")>
+Public Class StartAndRunTests
+    Private ReadOnly run As ProgramRun
+
+    Public Sub New(run As ProgramRun)
+        Me.run = run
+    End Sub
+
+    <Fact>
+    Public Sub StartShowsMainWindowWithNamesAndItemTable()
+        Ui.Run(Sub()
+                   Assert.True(P.Forms.MainDisp.Visible)
+                   Assert.Equal({"No.00", "No.01"}, P.Forms.MainDisp.Cmb_CH.Items.Cast(Of String))
+                   Assert.Equal("0100", Com_Kmk(120))
+                   Assert.Equal(142, Com_Wrn.Max())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StartUploadsAndMonitorsEachUnit()
+        Ui.Run(Sub()
+                   Assert.Equal({"1370", "1370"}, {DataRD(0, 72), DataRD(1, 72)})
+                   Assert.True(Ui.Wait(Function() DataRD(0, 119) = "253" AndAlso DataRD(1, 119) = "180"))
+                   Assert.True(Ui.Wait(Function() P.Forms.MainDisp.svtxb.Text = "300"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QueuedWriteReachesTheUnit()
+        Ui.Run(Sub()
+                   SetNo = 0
+                   OCK.Sdt.shtKmk = "74"
+                   OCK.Sdt.shtData = "-100"
+                   OCK.Sdt.strData = "FF9C"
+                   MonStat = MonStat Or &H600S
+                   Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 73) = "-100"))
+               End Sub)
+        Assert.Equal(-100, run.UnitValue(0, "006F"))
+    End Sub
+
+    <Fact>
+    Public Sub NoAnswerLeavesTheErrorStateAndRunsOn()
+        Ui.Run(Sub()
+                   Dim port As String = PortPr.Port
+                   PortPr.Port = "COM9"
+                   CommState = CState.DOINIT
+                   Assert.True(Ui.Wait(Function() CommState = CState.DOCHECK AndAlso P.Forms.MainDisp.ToolStripStateCom.Text = "NG"))
+                   Assert.Equal(RalroBex.My.Resources.msgbox024, P.Forms.MainDisp.ToolStripStateMsg.Text)
+                   PortPr.Port = port
+                   CommState = CState.DOINIT
+                   Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)))
+               End Sub)
+    End Sub
+End Class
