@@ -45,9 +45,13 @@ Public Class StartAndRunTests
         Ui.Run(Sub()
                    Dim port As String = PortPr.Port
                    PortPr.Port = "COM9"
+                   ' The search of the other ports that follows is stopped with its Cancel.
+                   Ui.OnTick = Sub() If P.Forms.SubDisp_WaitDisp.Visible Then P.Forms.SubDisp_WaitDisp.Cmd_Cancel.PerformClick()
                    CommState = CState.DOINIT
                    Assert.True(Ui.Wait(Function() CommState = CState.DOCHECK AndAlso P.Forms.MainDisp.ToolStripStateCom.Text = "NG"))
                    Assert.Equal(RalroBex.My.Resources.msgbox024, P.Forms.MainDisp.ToolStripStateMsg.Text)
+                   Ui.OnTick = Sub()
+                               End Sub
                    PortPr.Port = port
                    CommState = CState.DOINIT
                    Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)))

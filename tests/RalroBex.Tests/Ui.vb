@@ -3,11 +3,14 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Runs the program's windows for the tests on one thread of their own (the program's default form
 ''' instances belong to the thread that makes them), and answers its message boxes: each text is
-''' recorded in Boxes and the box closed with Answer.
+''' recorded in Boxes and the box closed with Answer. OnTick runs with them, also inside the
+''' program's own message loops.
 ''' </summary>
 Public Module Ui
     Public ReadOnly Boxes As New List(Of String)
     Public Answer As DialogResult = DialogResult.OK
+    Public OnTick As Action = Sub()
+                              End Sub
     Private ReadOnly jobs As New Concurrent.BlockingCollection(Of Action)
     Private worker As Thread
 
@@ -51,6 +54,7 @@ Public Module Ui
     End Function
 
     Private Sub AnswerBoxes(sender As Object, e As EventArgs)
+        OnTick()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
                 Boxes.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
