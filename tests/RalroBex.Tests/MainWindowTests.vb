@@ -1,0 +1,75 @@
+''' <summary>The main window: item buttons, keypad, option list, control buttons, channel switch.</summary>
+<Collection("program")>
+Public Class MainWindowTests
+    Private ReadOnly run As ProgramRun
+
+    Public Sub New(run As ProgramRun)
+        Me.run = run
+    End Sub
+
+    ''' <summary>Types v on the keypad of item 1 (the SV button) and presses OK; False when refused.</summary>
+    Private Shared Function Keypad(v As String) As Boolean
+        P.Forms.MainDisp.Cmb_CH.SelectedIndex = 0
+        P.Forms.MainDisp.BCSBut(0).PerformClick()
+        With P.Forms.Subdisp_set
+            .ActiveControl = .txtSetDisp
+            .txtSetDisp.Text = v
+            .txtSetDisp.Modified = True
+            If Not .ValidateChildren() Then
+                .cmdCancel.PerformClick()
+                Return False
+            End If
+            .cmdOk.PerformClick()
+        End With
+        Return Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 1) = v)
+    End Function
+
+    <Fact>
+    Public Sub KeypadValueReachesTheUnitAndOutOfRangeIsRefused()
+        Ui.Run(Sub() Assert.True(Keypad("250")))
+        Assert.Equal(250, run.UnitValue(0, "1000"))
+        Ui.Boxes.Clear()
+        Ui.Run(Sub()
+                   Assert.False(Keypad("2000"))
+                   Assert.Equal(0, MonStat And &H400)
+               End Sub)
+        Assert.Equal(RalroBex.My.Resources.msgbox006, Ui.Boxes.Distinct().Single())
+        Assert.Equal(250, run.UnitValue(0, "1000"))
+    End Sub
+
+    <Fact>
+    Public Sub OptionThroughSelectionReachesTheUnit()
+        For Each v In {1, 0}
+            Ui.Run(Sub()
+                       Dim m As MainDisp = P.Forms.MainDisp
+                       m.GetType().GetMethod("progset", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m, {m.proglbl, EventArgs.Empty})
+                       With P.Forms.SubDisp_Select
+                           .MyOpt(v).Checked = True
+                           .OptButton_Validated(.MyOpt(v), Nothing)
+                           .BtnOK.PerformClick()
+                       End With
+                       Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 101) = CStr(v)))
+                   End Sub)
+            Assert.Equal(v, run.UnitValue(0, "00E0"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ControlButtonWritesItsItem()
+        Ui.Run(Sub()
+                   P.Forms.MainDisp.outoffbut.PerformClick()
+                   Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0))
+               End Sub)
+        Assert.Equal(1, run.UnitValue(0, "00E3"))
+    End Sub
+
+    <Fact>
+    Public Sub ChannelSwitchShowsTheOtherUnit()
+        Ui.Run(Sub()
+                   P.Forms.MainDisp.Cmb_CH.SelectedIndex = 1
+                   Assert.True(Ui.Wait(Function() P.Forms.MainDisp.svtxb.Text = "200"))
+                   P.Forms.MainDisp.Cmb_CH.SelectedIndex = 0
+                   Assert.True(Ui.Wait(Function() P.Forms.MainDisp.svtxb.Text = "300"))
+               End Sub)
+    End Sub
+End Class
