@@ -305,17 +305,26 @@ Partial Public Class MainDisp
     ''' unit as the window shows them.
     ''' </summary>
     Private Sub ExportEToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportEToolStripMenuItem.Click
-        Using dlg As New SaveFileDialog
-            dlg.Filter = "*.csv|*.csv"
-            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-            Using w As New IO.StreamWriter(dlg.FileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
-                w.WriteLine(Ch_Name(ReadNo1))
-                For i As Integer = 0 To AdrNo
-                    If BtnExport(i) Then w.WriteLine(BCSBut(i).Text & "," & BCSText(i).Text & "," & BCSLbl(i).Text)
-                Next
-            End Using
+        Dim fn As String = CsvFile()
+        If fn <> "" Then ExportCsv(fn)
+    End Sub
+
+    Friend Sub ExportCsv(ByVal fn As String)
+        Using w As New IO.StreamWriter(fn, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
+            w.WriteLine(Ch_Name(ReadNo1))
+            For i As Integer = 0 To AdrNo
+                If BtnExport(i) Then w.WriteLine(BCSBut(i).Text & "," & BCSText(i).Text & "," & BCSLbl(i).Text)
+            Next
         End Using
     End Sub
+
+    Private Function CsvFile() As String
+        Using dlg As New SaveFileDialog
+            dlg.Filter = "*.csv|*.csv"
+            If dlg.ShowDialog(Me) = DialogResult.OK Then Return dlg.FileName
+        End Using
+        Return ""
+    End Function
 
     ''' <summary>
     ''' Prints the window as one page (MAX_PAGE_COUNT) through the print preview.
@@ -344,11 +353,12 @@ Partial Public Class MainDisp
     ''' of each connected channel every second; Stop ends it.
     ''' </summary>
     Private Sub mnu_Start_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_Start.Click
-        Using dlg As New SaveFileDialog
-            dlg.Filter = "*.csv|*.csv"
-            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-            LogFile = dlg.FileName
-        End Using
+        Dim fn As String = CsvFile()
+        If fn <> "" Then LogStart(fn)
+    End Sub
+
+    Friend Sub LogStart(ByVal fn As String)
+        LogFile = fn
         Logging_flg = True
         Logging_Timer.Interval = 1000
         Logging_Timer.Start()

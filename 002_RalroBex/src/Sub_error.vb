@@ -49,7 +49,7 @@ Public Class Sub_error
 
             If aa IsNot Nothing Then
                 flg = 0
-                For Each datestr In System.IO.File.ReadAllLines(strActionFolder & aa.ToString, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                For Each datestr In System.IO.File.ReadAllLines(strActionFolder & aa.Name, System.Text.Encoding.GetEncoding("Shift-JIS"))
                     flg = flg + 1
                     ' The first two lines of each file are skipped, because HysSave writes a title
                     ' line and a header row before any entry.
