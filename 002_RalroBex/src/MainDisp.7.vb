@@ -331,7 +331,9 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintToolStripMenuItem.Click
         prtGamen = New Bitmap(Width, Height)
-        DrawToBitmap(prtGamen, New Rectangle(0, 0, Width, Height))
+        Using g As Graphics = Graphics.FromImage(prtGamen)
+            g.CopyFromScreen(Location, Point.Empty, Size)
+        End Using
         _pageNumber = 0
         Using doc As New Printing.PrintDocument, dlg As New PrintPreviewDialog
             AddHandler doc.PrintPage, AddressOf PrintPage
