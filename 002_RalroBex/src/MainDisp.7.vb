@@ -254,13 +254,19 @@ Partial Public Class MainDisp
     End Sub
 
     ''' <summary>
-    ''' The settings dialog from the running program: MonStat &amp;H80 lets its Cancel return here; OK
-    ''' has saved the settings, and the line is checked again with them.
+    ''' The settings dialog from the running program, beside the enabled main window (its closing
+    ''' reads a disabled one as a line failure): MonStat &amp;H80 lets its Cancel return here; after
+    ''' OK, which has saved the settings, the line is checked again with them.
     ''' </summary>
     Private Sub CommunicationConditionsTToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CommunicationConditionsTToolStripMenuItem.Click
         MonStat = MonStat Or &H80S
-        If SubDisp_Com.ShowDialog(Me) = DialogResult.OK Then CommState = CState.DOINIT
+        AddHandler SubDisp_Com.FormClosed, AddressOf ComSetClosed
+        SubDisp_Com.Show(Me)
+    End Sub
+
+    Private Sub ComSetClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
         MonStat = MonStat And Not &H80S
+        If CType(sender, Form).DialogResult = DialogResult.OK Then CommState = CState.DOINIT
     End Sub
 
     Private Sub AllChannel_ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AllChannel_ToolStripMenuItem.Click
