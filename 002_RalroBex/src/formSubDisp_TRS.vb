@@ -121,7 +121,7 @@ Public Class formSubDisp_TRS
     ''' when it ends.
     ''' </summary>
     Private Sub tmRefresh_Tick(sender As Object, e As EventArgs) Handles tmRefresh.Tick
-        If (MonStat And &H30) = 0 AndAlso Not btnEND.Enabled Then
+        If (MonStat And &H30) = 0 AndAlso (btnSTOP.Enabled OrElse Not btnEND.Enabled) Then
             TRS_cmbName.Enabled = True
             btnSend.Enabled = True
             btnReci.Enabled = True

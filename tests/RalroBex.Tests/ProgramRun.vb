@@ -21,6 +21,7 @@ Public Class ProgramRun
                    s.Show()
                    Ui.Wait(Function() P.Forms.SubDisp_Com.Visible)
                    P.Forms.SubDisp_Com.numMaxConnect.Value = 2
+                   P.Forms.SubDisp_Com.CB_1.Checked = False
                    P.Forms.SubDisp_Com.BtnOk.PerformClick()
                    Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso (MonStat And &H10) = 0)
                End Sub)

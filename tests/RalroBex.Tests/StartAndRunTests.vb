@@ -48,13 +48,13 @@ Public Class StartAndRunTests
                    ' The search of the other ports that follows is stopped with its Cancel.
                    Ui.OnTick = Sub() If P.Forms.SubDisp_WaitDisp.Visible Then P.Forms.SubDisp_WaitDisp.Cmd_Cancel.PerformClick()
                    CommState = CState.DOINIT
-                   Assert.True(Ui.Wait(Function() CommState = CState.DOCHECK AndAlso P.Forms.MainDisp.ToolStripStateCom.Text = "NG"))
+                   Assert.True(Ui.Wait(Function() CommState = CState.DOCHECK AndAlso P.Forms.MainDisp.ToolStripStateCom.Text = "NG"), $"{CommState} {P.Forms.MainDisp.ToolStripStateCom.Text} {MonStat}")
                    Assert.Equal(RalroBex.My.Resources.msgbox024, P.Forms.MainDisp.ToolStripStateMsg.Text)
                    Ui.OnTick = Sub()
                                End Sub
                    PortPr.Port = port
                    CommState = CState.DOINIT
-                   Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)))
+                   Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)), $"{CommState} {downloaded_flag(0)} {downloaded_flag(1)} {Connectflg(1)} {MonStat}")
                End Sub)
     End Sub
 End Class
