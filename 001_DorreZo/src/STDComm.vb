@@ -79,12 +79,19 @@ Public Class STDComm
         sp.Close()
     End Sub
 
+    ' The buffer clears are quiet on a failing line: the exchange that follows reports it (8021).
     Public Sub RecvBufClear()
-        If sp.IsOpen Then sp.DiscardInBuffer()
+        Try
+            If sp.IsOpen Then sp.DiscardInBuffer()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Public Sub SendBufClear()
-        If sp.IsOpen Then sp.DiscardOutBuffer()
+        Try
+            If sp.IsOpen Then sp.DiscardOutBuffer()
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>

@@ -20,7 +20,18 @@ Partial Public Class MainDisp
     ''' (Timer_SS(1) sets MonState 0), so slow exchanges do not pile up.
     ''' </summary>
     Private Sub comTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
-        Comchk.ComRD()
+        If Not tmMain.Enabled AndAlso Not runBusy AndAlso (MonStat And &H400) <> 0 Then
+            ' SubDisp_Select stops the run for an input type write: the write goes here, then the run goes on.
+            QueuedWrite()
+            tmMain.Start()
+        Else
+            Comchk.ComRD()
+        End If
+        ' The error message goes when the line answers again.
+        If ToolStripStateCom.Text = "OK" Then
+            ToolStripStateMsg.Text = ""
+            ToolStripStateMsg.BackColor = Color.Transparent
+        End If
         If MonState = 0 AndAlso CommState <> CState.DOREAD1CH Then comTimer.Start()
     End Sub
 
@@ -28,8 +39,11 @@ Partial Public Class MainDisp
     ''' The communication run: carries out the request that the windows leave in CommState, and a
     ''' value queued by Subdisp_set or SubDisp_Select (MonStat &amp;H400).
     ''' </summary>
+    Private runBusy As Boolean
+
     Private Sub tmMain_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmMain.Tick
         tmMain.Stop()
+        runBusy = True
         Select Case CommState
             Case CState.DOINIT
                 LineCheck()
@@ -46,6 +60,7 @@ Partial Public Class MainDisp
                 ChannelShow()
         End Select
         If (MonStat And &H400) <> 0 Then QueuedWrite()
+        runBusy = False
         tmMain.Start()
     End Sub
 
@@ -56,6 +71,15 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub LineCheck()
         Timer_SS(0)
+        ' The number of units set in the dialog: the channel list follows it.
+        Connect_Max = PortPr.MaxNo - 1
+        If ReadNo1 > Connect_Max Then Cmb_CH.SelectedIndex = 0
+        Do While Cmb_CH.Items.Count > Connect_Max + 1
+            Cmb_CH.Items.RemoveAt(Connect_Max + 1)
+        Loop
+        Do While Cmb_CH.Items.Count <= Connect_Max
+            Cmb_CH.Items.Add(Ch_Name(Cmb_CH.Items.Count))
+        Loop
         MonStat = MonStat And Not &H48S
         CommState = CState.DOPORT
         GrBox_ComState.Visible = True
@@ -67,10 +91,9 @@ Partial Public Class MainDisp
             SubDisp_WaitDisp.Show(Me)
             ok = Comchk.ComChk_NonC5() OrElse ((MonStat And &H40) = 0 AndAlso Comchk.ComChk_C5())
             SubDisp_WaitDisp.Close()
-            If ok Then
-                Comchk.Com2OCK()
-                Comchk.LoadComSet()
-            End If
+            ' After a failed search the line takes the configured settings again.
+            If ok Then Comchk.Com2OCK()
+            Comchk.LoadComSet()
             Comchk.Protocol_Update1(0)
         End If
         GrBox_ComState.Visible = False
@@ -88,6 +111,7 @@ Partial Public Class MainDisp
             ToolStripStateMsg.BackColor = Color.Red
         End If
         CommState = CState.DOCHECK
+        Comchk.ComInfo()
         MonStat = MonStat Or 8
         ChannelShow()
         Timer_SS(1)
@@ -390,8 +414,11 @@ Partial Public Class MainDisp
         Using w As New IO.StreamWriter(LogFile, True, System.Text.Encoding.GetEncoding("Shift-JIS"))
             For i As Short = 0 To Connect_Max
                 If Connectflg(i) Then
+                    ' MV2 is shown negative, as the main window shows it.
+                    Dim mv2 As String = MakeText2(i, 122, DataRD(i, 121))
+                    If mv2 <> "0.0" Then mv2 = "-" & mv2
                     w.WriteLine(t & "," & Ch_Name(i) & "," & MakeText2(i, 120, DataRD(i, 119)) & "," & MakeText2(i, 123, DataRD(i, 122)) _
-                                & "," & MakeText2(i, 121, DataRD(i, 120)) & "," & MakeText2(i, 122, DataRD(i, 121)))
+                                & "," & MakeText2(i, 121, DataRD(i, 120)) & "," & mv2)
                 End If
             Next
         End Using

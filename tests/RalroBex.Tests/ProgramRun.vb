@@ -23,7 +23,9 @@ Public Class ProgramRun
                    P.Forms.SubDisp_Com.numMaxConnect.Value = 2
                    P.Forms.SubDisp_Com.CB_1.Checked = False
                    P.Forms.SubDisp_Com.BtnOk.PerformClick()
-                   Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso (MonStat And &H10) = 0)
+                   If Not Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso (MonStat And &H10) = 0) Then
+                       Throw New Exception($"The program is not ready: {P.Forms.MainDisp.Cmb_CH.Items.Count} channels listed, units uploaded {downloaded_flag(0)} {downloaded_flag(1)}")
+                   End If
                End Sub)
     End Sub
 

@@ -57,4 +57,22 @@ Public Class StartAndRunTests
                    Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)), $"{CommState} {downloaded_flag(0)} {downloaded_flag(1)} {Connectflg(1)} {MonStat}")
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub NumberOfUnitsFromTheMenuIsListedAndMonitoredAtOnce()
+        For Each n As Integer In {1, 2}
+            Ui.Run(Sub()
+                       P.Forms.MainDisp.CommunicationConditionsTToolStripMenuItem.PerformClick()
+                       P.Forms.SubDisp_Com.numMaxConnect.Value = n
+                       P.Forms.SubDisp_Com.BtnOk.PerformClick()
+                       Assert.True(Ui.Wait(Function() P.Forms.MainDisp.Cmb_CH.Items.Count = n AndAlso Connectflg(n - 1) AndAlso (MonStat And &H10) = 0), $"{P.Forms.MainDisp.Cmb_CH.Items.Count} {Connectflg(0)} {Connectflg(1)} {CommState} {MonStat} {Ui.Boxes.LastOrDefault()}")
+                       Dim polled As New HashSet(Of Integer)
+                       Ui.OnTick = Sub() polled.Add(ReadNo0)
+                       Ui.Wait(Function() False, 2000)
+                       Ui.OnTick = Sub()
+                                   End Sub
+                       Assert.Equal(Enumerable.Range(0, n), polled.OrderBy(Function(u) u))
+                   End Sub)
+        Next
+    End Sub
 End Class
