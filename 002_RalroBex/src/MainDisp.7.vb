@@ -275,6 +275,8 @@ Partial Public Class MainDisp
 
     Private Sub ChannelToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ChannelToolStripMenuItem.Click
         SubDisp_Name.ShowDialog(Me)
+        ' Its Load adds the name boxes: each rename opens a new window.
+        SubDisp_Name.Dispose()
     End Sub
 
     ''' <summary>

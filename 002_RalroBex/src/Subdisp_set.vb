@@ -638,6 +638,8 @@ Public Class Subdisp_set
              cmd1.Click, cmdCe.Click, cmdtimebut.Click
 
         Dim TextKey() As Char = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", "-"}
+        ' The box as it is now: after a refused entry the box keeps the focus and LostFocus does not come.
+        TextIchi()
         ' Moves focus away from the keypad button, in the direction given by blnMs.
         Me.TopLevelControl.SelectNextControl(Me, blnMs, True, True, True)
 

@@ -7,7 +7,7 @@ Public Class MainWindowTests
         Me.run = run
     End Sub
 
-    ''' <summary>Types v on the keypad of item 1 (the SV button) and presses OK; False when refused.</summary>
+    ''' <summary>Types v on the keypad of item 1 (the SV button) and presses OK; False when refused (the keypad stays open).</summary>
     Private Shared Function Keypad(v As String) As Boolean
         P.Forms.MainDisp.Cmb_CH.SelectedIndex = 0
         P.Forms.MainDisp.BCSBut(0).PerformClick()
@@ -15,10 +15,7 @@ Public Class MainWindowTests
             .ActiveControl = .txtSetDisp
             .txtSetDisp.Text = v
             .txtSetDisp.Modified = True
-            If Not .ValidateChildren() Then
-                .cmdCancel.PerformClick()
-                Return False
-            End If
+            If Not .ValidateChildren() Then Return False
             .cmdOk.PerformClick()
         End With
         Return Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 1) = v)
@@ -32,9 +29,19 @@ Public Class MainWindowTests
         Ui.Run(Sub()
                    Assert.False(Keypad("2000"))
                    Assert.Equal(0, MonStat And &H400)
+                   ' CE, then a new number on the keypad's own keys.
+                   With P.Forms.Subdisp_set
+                       For Each key As Button In {.cmdCe, .cmd2, .cmd6, .cmd0}
+                           key.PerformClick()
+                       Next
+                       Assert.Equal("260", .txtSetDisp.Text)
+                       Assert.True(.ValidateChildren())
+                       .cmdOk.PerformClick()
+                   End With
+                   Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 1) = "260"))
                End Sub)
         Assert.Equal(RalroBex.My.Resources.msgbox006, Ui.Boxes.Distinct().Single())
-        Assert.Equal(250, run.UnitValue(0, "1000"))
+        Assert.Equal(260, run.UnitValue(0, "1000"))
     End Sub
 
     <Fact>
@@ -51,6 +58,24 @@ Public Class MainWindowTests
                        Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 101) = CStr(v)))
                    End Sub)
             Assert.Equal(v, run.UnitValue(0, "00E0"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub InputTypeAndTheWriteAfterItReachTheUnit()
+        For Each v In {1, 0}
+            Ui.Run(Sub()
+                       P.Forms.MainDisp.Cmb_CH.SelectedIndex = 0
+                       P.Forms.MainDisp.TabControl1.SelectedIndex = 5
+                       P.Forms.MainDisp.BCSBut(71).PerformClick()
+                       With P.Forms.SubDisp_Select
+                           .MyOpt(v).Checked = True
+                           .OptButton_Validated(.MyOpt(v), Nothing)
+                           .BtnOK.PerformClick()
+                       End With
+                       Assert.True(Ui.Wait(Function() (MonStat And &H400) = 0 AndAlso DataRD(0, 71) = CStr(v)))
+                   End Sub)
+            Assert.Equal(v, run.UnitValue(0, "006D"))
         Next
     End Sub
 

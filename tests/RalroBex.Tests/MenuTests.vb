@@ -9,20 +9,25 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ChannelNameIsSavedShownAndReadAtStart()
-        Ui.OnTick = Sub()
-                        If P.Forms.SubDisp_Name.Visible Then
-                            P.Forms.SubDisp_Name.Controls.Find("MyText1", True)(0).Text = "Oven B"
-                            P.Forms.SubDisp_Name.OK.PerformClick()
-                        End If
-                    End Sub
+        ' Renamed twice in one run.
+        For Each name As String In {"Oven B", "Oven C"}
+            Ui.OnTick = Sub()
+                            If Application.OpenForms.OfType(Of SubDisp_Name).Any() Then
+                                P.Forms.SubDisp_Name.Controls.Find("MyText1", True)(0).Text = name
+                                P.Forms.SubDisp_Name.OK.PerformClick()
+                            End If
+                        End Sub
+            Ui.Run(Sub()
+                       P.Forms.MainDisp.ChannelToolStripMenuItem.PerformClick()
+                       Ui.OnTick = Sub()
+                                   End Sub
+                       Assert.Equal(name, P.Forms.MainDisp.Cmb_CH.Items(1))
+                   End Sub)
+        Next
         Ui.Run(Sub()
-                   P.Forms.MainDisp.ChannelToolStripMenuItem.PerformClick()
-                   Ui.OnTick = Sub()
-                               End Sub
-                   Assert.Equal("Oven B", P.Forms.MainDisp.Cmb_CH.Items(1))
                    Ch_Name(1) = Nothing
                    ReadNameFile()
-                   Assert.Equal({"No.00", "Oven B"}, {Ch_Name(0), Ch_Name(1)})
+                   Assert.Equal({"No.00", "Oven C"}, {Ch_Name(0), Ch_Name(1)})
                End Sub)
     End Sub
 
@@ -46,7 +51,7 @@ Public Class MenuTests
                End Sub)
         Dim ticks = File.ReadAllLines(fn).GroupBy(Function(l) l.Split(","c)(0)).ToList()
         Assert.NotEmpty(ticks)
-        Assert.All(ticks, Sub(t) Assert.Equal({"No.00", "1"}, {t.First().Split(","c)(1), CStr(t.Count() - 1)}))
+        Assert.All(ticks, Sub(t) Assert.Equal({"No.00", "-7.8", "1"}, {t.First().Split(","c)(1), t.First().Split(","c)(5), CStr(t.Count() - 1)}))
     End Sub
 
     <Fact>

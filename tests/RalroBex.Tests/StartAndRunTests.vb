@@ -15,6 +15,7 @@ Public Class StartAndRunTests
                    Assert.Equal({"No.00", "No.01"}, P.Forms.MainDisp.Cmb_CH.Items.Cast(Of String))
                    Assert.Equal("0100", Com_Kmk(120))
                    Assert.Equal(142, Com_Wrn.Max())
+                   Assert.Equal({"COM1", "9600"}, {P.Forms.MainDisp.ToolStripStatuscom.Text, P.Forms.MainDisp.ToolStripStatusspeed.Text})
                End Sub)
     End Sub
 
@@ -50,12 +51,22 @@ Public Class StartAndRunTests
                    CommState = CState.DOINIT
                    Assert.True(Ui.Wait(Function() CommState = CState.DOCHECK AndAlso P.Forms.MainDisp.ToolStripStateCom.Text = "NG"), $"{CommState} {P.Forms.MainDisp.ToolStripStateCom.Text} {MonStat}")
                    Assert.Equal(RalroBex.My.Resources.msgbox024, P.Forms.MainDisp.ToolStripStateMsg.Text)
+                   Assert.Equal({"COM9", "COM9"}, {BCSPort.Port, P.Forms.MainDisp.ToolStripStatuscom.Text})
                    Ui.OnTick = Sub()
                                End Sub
                    PortPr.Port = port
                    CommState = CState.DOINIT
-                   Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1)), $"{CommState} {downloaded_flag(0)} {downloaded_flag(1)} {Connectflg(1)} {MonStat}")
+                   Assert.True(Ui.Wait(Function() downloaded_flag(0) AndAlso downloaded_flag(1) AndAlso CommState = CState.DOCHECK AndAlso Connectflg(1) AndAlso P.Forms.MainDisp.ToolStripStateMsg.Text = ""), $"{CommState} {downloaded_flag(0)} {downloaded_flag(1)} {Connectflg(1)} {MonStat}")
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LineThatFailsAndComesBackIsMonitoredAgain()
+        Dim lost As Func(Of Boolean) = Function() Directory.GetFiles(IO.Path.Combine(RalroBex.My.MyProject.Application.Info.DirectoryPath, "History")).Any(Function(f) File.ReadAllText(f).Contains(RalroBex.My.Resources.Subalarm_msg070))
+        run.Line.Stop()
+        Ui.Run(Sub() Assert.True(Ui.Wait(Function() Not Connectflg(0) AndAlso Not Connectflg(1) AndAlso lost())))
+        run.Line.Start()
+        Ui.Run(Sub() Assert.True(Ui.Wait(Function() Connectflg(0) AndAlso Connectflg(1) AndAlso DataRD(1, 119) = "180")))
     End Sub
 
     <Fact>
