@@ -359,18 +359,22 @@ Partial Public Class MainDisp
     End Function
 
     ''' <summary>
-    ''' Prints the window as one page (MAX_PAGE_COUNT) through the print preview.
+    ''' Prints the window as one page (MAX_PAGE_COUNT) on the printer chosen in the print dialog,
+    ''' taken from the screen once the menu has closed (DoEvents).
     ''' </summary>
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintToolStripMenuItem.Click
-        prtGamen = New Bitmap(Width, Height)
+        Application.DoEvents()
+        Dim r As Rectangle = RectangleToScreen(ClientRectangle)
+        prtGamen = New Bitmap(r.Width, r.Height)
         Using g As Graphics = Graphics.FromImage(prtGamen)
-            g.CopyFromScreen(Location, Point.Empty, Size)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
         End Using
         _pageNumber = 0
-        Using doc As New Printing.PrintDocument, dlg As New PrintPreviewDialog
+        Using doc As New Printing.PrintDocument, dlg As New PrintDialog
             AddHandler doc.PrintPage, AddressOf PrintPage
             dlg.Document = doc
-            dlg.ShowDialog(Me)
+            dlg.UseEXDialog = True
+            If dlg.ShowDialog(Me) = DialogResult.OK Then doc.Print()
         End Using
     End Sub
 

@@ -8,7 +8,6 @@ Public Class Sub_AllDisp
         ' While these are set, SubDisp_Name renames the rows.
         Header.AllDisp_flg = True
         Header.tabNo1 = 0
-        DG_1.Rows.Add(Header.Connect_Max + 1)
         ShowAll()
         Timer1.Start()
     End Sub
@@ -32,6 +31,11 @@ Public Class Sub_AllDisp
         Dim i As Short
         Dim c As Integer
         Dim s As String
+        ' One row a channel, also when the number of units changes while the window is open.
+        If DG_1.Rows.Count <= Header.Connect_Max Then DG_1.Rows.Add(Header.Connect_Max + 1 - DG_1.Rows.Count)
+        Do While DG_1.Rows.Count > Header.Connect_Max + 1
+            DG_1.Rows.RemoveAt(Header.Connect_Max + 1)
+        Loop
         For i = 0 To Header.Connect_Max
             With DG_1.Rows(i)
                 If Header.Connectflg(i) = False Then
