@@ -315,7 +315,7 @@ Partial Public Class MainDisp
     ''' The help text shipped beside the program.
     ''' </summary>
     Private Sub HelpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpToolStripMenuItem.Click
-        MsgBox(IO.File.ReadAllText(IO.Path.Combine(My.Application.Info.DirectoryPath, "Help.txt")), MsgBoxStyle.Information, My.Resources.msg017)
+        MsgBox(IO.File.ReadAllText(IO.Path.Combine(My.Application.Info.DirectoryPath, "Help.txt")), MsgBoxStyle.Information, My.Resources.msg017.Split("("c)(0))
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitToolStripMenuItem.Click
