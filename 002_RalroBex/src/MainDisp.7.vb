@@ -35,12 +35,13 @@ Partial Public Class MainDisp
         If MonState = 0 AndAlso CommState <> CState.DOREAD1CH Then comTimer.Start()
     End Sub
 
+    ' True while tmMain_Tick runs (it stops tmMain meanwhile).
+    Private runBusy As Boolean
+
     ''' <summary>
     ''' The communication run: carries out the request that the windows leave in CommState, and a
     ''' value queued by Subdisp_set or SubDisp_Select (MonStat &amp;H400).
     ''' </summary>
-    Private runBusy As Boolean
-
     Private Sub tmMain_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmMain.Tick
         tmMain.Stop()
         runBusy = True
