@@ -32,10 +32,7 @@ Public Class Sub_AllDisp
         Dim c As Integer
         Dim s As String
         ' One row a channel, also when the number of units changes while the window is open.
-        If DG_1.Rows.Count <= Header.Connect_Max Then DG_1.Rows.Add(Header.Connect_Max + 1 - DG_1.Rows.Count)
-        Do While DG_1.Rows.Count > Header.Connect_Max + 1
-            DG_1.Rows.RemoveAt(Header.Connect_Max + 1)
-        Loop
+        DG_1.RowCount = Header.Connect_Max + 1
         For i = 0 To Header.Connect_Max
             With DG_1.Rows(i)
                 If Header.Connectflg(i) = False Then
