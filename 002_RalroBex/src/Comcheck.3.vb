@@ -99,6 +99,7 @@ Partial Public Class Comcheck
                     End If
 
                 Catch ex As Exception
+                    OCK.strRecv = ""
                     CommErrorShow()
                 Finally
                     If sKmk = Com_Kmk(72) Then
@@ -146,6 +147,7 @@ Partial Public Class Comcheck
                             End If
                             '2012.07.09
                         Catch ex As Exception
+                            OCK.strRecv = ""
                             CommErrorShow()
                         End Try
 
@@ -221,7 +223,9 @@ Partial Public Class Comcheck
                                     End If
                             End Select
                         Else
+                            ' A failed read-back leaves bit &H40 set and the write unconfirmed.
                             ComStat = ComStat Or &H40
+                            Return ret
                         End If
                     End If
 

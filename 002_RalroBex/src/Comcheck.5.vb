@@ -78,6 +78,7 @@ Partial Public Class Comcheck
             End If
         Catch ex As Exception
             Call CommErrorShow()
+            kihenkoukmk_readflg = False
             Exit Sub
         End Try
         OCK.GetOK = CType(ComErrMk(OCK.strRecv), Ecst)

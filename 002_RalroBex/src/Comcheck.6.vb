@@ -54,7 +54,8 @@ Partial Public Class Comcheck
         'コミュニケーション5の場合
         OCK.Sdt.strSub = " "
         OCK.Sdt.strCommand.Read = " "
-        OCK.Sdt.strDatanum = OCK.Sdt.strBytenum = ""
+        OCK.Sdt.strDatanum = ""
+        OCK.Sdt.strBytenum = ""
         '.........................................................
         '2015.07.21 シリアルポートが無いときはエラー
         rti = System.IO.Ports.SerialPort.GetPortNames()
@@ -192,19 +193,20 @@ RETRY_STEP:
                                         If Err.Number = 8018 Or Err.Number = 8021 Then
                                             Call Beep()
                                             Call Beep()
-                                            ' Only errors 8018 and 8021 retry. If the failing port
+                                            ' Only errors 8018 and 8021 go on. If the failing port
                                             ' is the last one listed, the search ends with False.
-                                            ' Otherwise the jump to RETRY_STEP starts the For
-                                            ' again from the first port, not from the next one.
+                                            ' Otherwise the search goes on with the next port.
                                             If i = rti.Length - 1 Then
                                                 RtnChk = False
                                                 ComStat = ComStat And Not 2       ' 通信エラー
+                                                Call BCSPort.PortClose()
                                                 GoTo RETURN_STEP
                                             Else
-                                                GoTo RETRY_STEP
+                                                GoTo NEXT_PORT
                                             End If
                                         Else
                                             ComStat = ComStat And Not 1         ' 通信エラー
+                                            Call BCSPort.PortClose()
                                             GoTo RETURN_STEP
                                         End If
                                     End Try
@@ -290,6 +292,7 @@ Error_Rtn:                'プロトコル3の場合に押されたときのエ�
                     GoTo RETURN_STEP
                 End If
             End If
+NEXT_PORT:
         Next
 
         ' This line is reached only when every port and setting has been tried without an answer,
@@ -297,6 +300,7 @@ Error_Rtn:                'プロトコル3の場合に押されたときのエ�
         Call BCSPort.PortClose()            'COMポートのクローズ
         ComStat = ComStat And Not 1  ' 通信エラー
 RETURN_STEP:
+        Application.UseWaitCursor = False
         ComChk_C5 = RtnChk
 
     End Function
@@ -396,6 +400,7 @@ RETURN_STEP:
                             GoTo RETURN_STEP:
                         Else
                             ComStat = ComStat And Not 1         ' 通信エラー
+                            Call BCSPort.PortClose()
                             GoTo RETURN_STEP
                         End If
                     End Try
@@ -451,7 +456,8 @@ RETURN_STEP:
                     Send_String = Chr(32 + (ComNo - 1))
                     OCK.Sdt.strSub = " "
                     OCK.Sdt.strCommand.Read = " "
-                    OCK.Sdt.strDatanum = OCK.Sdt.strBytenum = ""
+                    OCK.Sdt.strDatanum = ""
+                    OCK.Sdt.strBytenum = ""
 
                 Case 2, 3  'プロトコル2,3
                     Send_String = Microsoft.VisualBasic.Right("00" & Hex(ComNo), 2)
@@ -465,7 +471,8 @@ RETURN_STEP:
                     Send_String = Chr(32 + (ComNo - 1))
                     OCK.Sdt.strSub = " "
                     OCK.Sdt.strCommand.Read = " "
-                    OCK.Sdt.strDatanum = OCK.Sdt.strBytenum = ""
+                    OCK.Sdt.strDatanum = ""
+                    OCK.Sdt.strBytenum = ""
             End Select
 
             Dim ComPort As String
@@ -497,6 +504,7 @@ RETURN_STEP:
                             Exit For
                         Else
                             ComStat = ComStat And Not 1         ' 通信エラー
+                            Call BCSPort.PortClose()
                             Exit For
                         End If
                     End Try

@@ -24,6 +24,7 @@ Partial Public Class Comcheck
         End If
 
         Static Kmk() As Int16 = {75, 103, 120, 139}
+        Dim blockRead As Boolean = False
 
         Try
 
@@ -125,10 +126,11 @@ Partial Public Class Comcheck
                                                               , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
                             End Select
 
-                            ' Restored before the reply check below, so the substituted block
-                            ' reply is handled as item 103, not as the 18-word block.
+                            ' Restored for the rest of the sweep; blockRead has the reply below
+                            ' handled as the 18-word block.
                             Header.icomm = 103
                             Header.Com_Koumoku = Com_Kmk(Header.icomm)
+                            blockRead = True
                         End If
                     Else
 
@@ -275,7 +277,7 @@ Partial Public Class Comcheck
 
             OCK.GetOK = ComErrMk(OCK.strRecv)
             If OCK.GetOK = Ecst._OK Then
-                If Header.Com_Koumoku = Com_Kmk(120) Then
+                If Header.Com_Koumoku = Com_Kmk(120) OrElse blockRead Then
                     ' TEMP,SV2,SV3,SV4読込
 
                     For k = 0 To 17
@@ -332,7 +334,7 @@ Partial Public Class Comcheck
                 End If
 
             Else
-                If Header.Com_Koumoku = Com_Kmk(120) Then
+                If Header.Com_Koumoku = Com_Kmk(120) OrElse blockRead Then
                     ' TEMP,SV2,SV3,SV4読込
                     For i = 0 To 17
                         DataRD_block_ComRD(Header.ReadNo0, i) = Nothing
@@ -444,7 +446,7 @@ Partial Public Class Comcheck
 
             If BCSPort.PortOpen Then
                 BCSPort.PortClose()
-                ComStat = ComStat And Not 2
+                ComStat = ComStat And Not 1
             End If
 
         End If
@@ -452,7 +454,7 @@ Partial Public Class Comcheck
         MonStat = MonStat And Not 8
         MonStat = MonStat Or 1024
 
-        MsgBox(My.Resources.msgbox029, vbAbortRetryIgnore + vbExclamation + vbYesNo, My.Resources.msg000)
+        MsgBox(My.Resources.msgbox029, vbExclamation, My.Resources.msg000)
 
     End Sub
 

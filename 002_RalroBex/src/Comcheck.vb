@@ -80,8 +80,8 @@ Partial Public Class Comcheck
                     Case Chr(21)
                         Eck_Adr = RecDT.Substring(2, 1)                     'エラーアドレス
                         ' The character after the NAK is a digit from 1 to 5 that picks the error
-                        ' in the order listed.
-                        Return Choose(CShort(Eck_Adr), Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat)
+                        ' in the order listed; any other code is an error of no listed kind.
+                        Return If(Choose(CShort(Eck_Adr), Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat), E_statErr.Protcol_error)
                     Case Else
                         Return E_statErr.Protcol_error
                 End Select
@@ -102,9 +102,10 @@ Partial Public Class Comcheck
                         ' The error code is looked up in ECK and turned into a 1-based choice
                         ' index. "03" is found at 4, and (4 + 2) / 2 = 3 gives _OutRange. "12" is
                         ' found at 8 and gives 5, _KeyStat. A code not in ECK gives (-1 + 2) / 2 =
-                        ' 0.5, which rounds to 0, and Choose returns Nothing for index 0.
+                        ' 0.5, which rounds to 0; Choose returns Nothing for index 0, and the reply
+                        ' counts as an error of no listed kind.
                         Eck_Adr_num = CType(((ECK.IndexOf(Eck_Adr) + 2) / 2), UShort)
-                        Return Choose(Eck_Adr_num, Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat)   '"83"ｴﾗｰ発生 03ｺﾏﾝﾄﾞ
+                        Return If(Choose(Eck_Adr_num, Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat), E_statErr.Protcol_error)   '"83"ｴﾗｰ発生 03ｺﾏﾝﾄﾞ
                     Case Else
                         Return E_statErr.Protcol_error
                 End Select
@@ -139,7 +140,7 @@ Partial Public Class Comcheck
                         ' 4-5 hold the third received byte, the one after the function code.
                         Eck_Adr_num = CType(((ECK.IndexOf(Eck_Adr) + 2) / 2), UShort)
 
-                        Return Choose(Eck_Adr_num, Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat) '03又は16ｺﾏﾝﾄﾞｴﾗｰ
+                        Return If(Choose(Eck_Adr_num, Ecst._NonCmd, Ecst._NonItem, Ecst._OutRange, Ecst._ATStat, Ecst._KeyStat), E_statErr.Protcol_error) '03又は16ｺﾏﾝﾄﾞｴﾗｰ
                     Case Else
                         Return E_statErr.Protcol_error
                 End Select
@@ -355,6 +356,7 @@ Partial Public Class Comcheck
         End If
 
         '実行中指示を設定
+        OCK.Sdt.strRecv = ""
         Try
             ComStat = ComStat Or E_statCOM.Comm_ware
 
@@ -367,8 +369,8 @@ Partial Public Class Comcheck
         Catch ex As Exception
             CommErrorShow()
         End Try
-        ' This line runs even in demo mode or after an exception. In those cases strRecv still
-        ' holds the previous reply, and that reply is what gets judged.
+        ' In demo mode or after an exception nothing was received, and the empty reply counts as
+        ' no answer.
         OCK.Sdt.GetOK = ComErrMk(OCK.Sdt.strRecv)
 
 
@@ -512,11 +514,10 @@ Partial Public Class Comcheck
                         For Each KMK_no In Com_Wrn
                             ' DoEvents lets the cancel flag be set from the window between items.
                             Application.DoEvents()
-                            ' A cancel ends only the current unit's item loop and clears the flag.
-                            ' In all-units mode the next unit is still written.
+                            ' A cancel clears the flag and ends the write of every unit.
                             If (RunStat And E_statOPR.SetCancel_ware) <> E_statRUN.Run_sleep Then
                                 RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
-                                Exit For
+                                Exit Sub
                             End If
 
                             ' When Comm_ware has been cleared, for example by CommErrorShow, the
@@ -686,7 +687,7 @@ Partial Public Class Comcheck
                                     Sleep_Run(1)
                                     If OneKmkSet(SetNo, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, False, False, 255, 0, 0) Then
                                         'パラメータ進捗状況?
-                                        If download_flag(JDT_no) Then
+                                        If download_flag(SetNo) Then
 
                                             RaiseEvent AllRdPrg(SetNo, Prg)
                                         End If
@@ -708,14 +709,14 @@ Partial Public Class Comcheck
                                         If DataRD(SetNo, 134) < 4 Then '機種?4末満
                                             If Not (KMK_no = 115 OrElse KMK_no = 116 OrElse KMK_no = 117) Then
                                                 'パラメータ進捗状況?
-                                                If download_flag(JDT_no) Then
+                                                If download_flag(SetNo) Then
 
                                                     RaiseEvent AllRdPrg(SetNo, Prg)
                                                 End If
                                             End If
                                         Else
                                             'パラメータ進捗状況?
-                                            If download_flag(JDT_no) Then
+                                            If download_flag(SetNo) Then
 
                                                 RaiseEvent AllRdPrg(SetNo, Prg)
                                             End If

@@ -517,7 +517,7 @@ LoopOut:
                 ' Item 105 needs bit 1 plus one of three option layouts: 512 and 1024 without 32;
                 ' 32 without 512 and 1024; or none of 32, 512, 1024 and 128. It also needs channel
                 ' 81 or 82 to equal 4 or 5.
-                If (OPUSENew(ii) And 512) <> 0 AndAlso (OPUSENew(ii) And 1024) <> 0 AndAlso (OPUSE(ii) And 32) = 0 Then
+                If (OPUSENew(ii) And 512) <> 0 AndAlso (OPUSENew(ii) And 1024) <> 0 AndAlso (OPUSENew(ii) And 32) = 0 Then
                     If DataRD(ii, 81) = 4 Or DataRD(ii, 81) = 5 Or DataRD(ii, 82) = 4 Or DataRD(ii, 82) = 5 Then
                         Disp3Item(105, True)
                     Else

@@ -23,7 +23,7 @@ Partial Module Header
             MainDisp.tabgrb(1).Visible = False
             TabVisible(1) = False
             MainDisp.tabgrb(2).Visible = True
-            TabVisible(2) = False
+            TabVisible(2) = True
             ' The tab choice below depends only on DataRD_copy(ii, 101), in both arms. When it is
             ' 2, tab 12 is decided from event settings 83/84. Otherwise tabs 0, 1 and 2 are
             ' decided from option bit &H1 and settings 81/82. DataRD(ii, 101) itself decides only
@@ -67,7 +67,7 @@ Partial Module Header
                         MainDisp.tabgrb(1).Visible = False
                         TabVisible(1) = False
                         MainDisp.tabgrb(0).Visible = True
-                        TabVisible(0) = False
+                        TabVisible(0) = True
                     End If
                 Else
                     ' Tab 12 appears when either event setting is 15. Items 109–111 follow
@@ -640,7 +640,7 @@ Partial Module Header
             ' the other terms. Item 105 needs bit &H1, setting 81 or 82 equal to 4 or 5, and one
             ' of the three option combinations tested below.
             If OPUSENew(ii) And &H1 Then
-                If (OPUSENew(ii) And &H200) <> 0 And (OPUSENew(ii) And &H400) <> 0 And ((OPUSE(ii) And &H20) = False) Then
+                If (OPUSENew(ii) And &H200) <> 0 And (OPUSENew(ii) And &H400) <> 0 And ((OPUSENew(ii) And &H20) = False) Then
                     If (DataRD_copy(ii, 81) = 4) Or (DataRD_copy(ii, 81) = 5) Or (DataRD_copy(ii, 82) = 4) Or (DataRD_copy(ii, 82) = 5) Then
                         Disp3Item(105, True)
                     Else

@@ -68,7 +68,9 @@ Partial Module Header
 
 
         For Cnt = 0 To Connect_Max
-            System.Array.Copy(Com_Skc, 0, DataRD, AdrNo, AdrNo + 1)
+            For k As Short = 1 To AdrNo + 1
+                DataRD(Cnt, k - 1) = Com_Skc(k)
+            Next
             OPUSENew(Cnt) = DataRD(Cnt, 135)
             SETTYPENew(Cnt) = DataRD(Cnt, 136)
             DataKB(Cnt, 119) = False
@@ -124,7 +126,7 @@ Partial Module Header
                 End If
 
             Catch ex As Exception
-
+                MsgBox(My.Resources.msgbox012, MsgBoxStyle.Critical, My.Resources.msg000)
             End Try
         End With
 
@@ -175,7 +177,7 @@ Partial Module Header
                 End If
 
             Catch ex As Exception
-
+                MsgBox(My.Resources.msgbox012, MsgBoxStyle.Critical, My.Resources.msg000)
             End Try
         End With
 
@@ -189,8 +191,6 @@ Partial Module Header
 
         'ファイルに書く
 
-        'ファイルを開く
-        Dim sw As New StreamWriter(Filename, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
         Dim i As Short
         Dim jj As Integer
         Dim readb As New System.Text.StringBuilder(AdrNo)
@@ -236,8 +236,10 @@ Partial Module Header
         Next i
 
         line = readb.ToString
+        ' The file is opened only once its text is made, and closed before it is marked read-only.
+        'ファイルを開く
+        Dim sw As New StreamWriter(Filename, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
         sw.WriteLine(line)
-        ' The file is closed before it is marked read-only.
         sw.Dispose()
 
 
@@ -255,8 +257,6 @@ Partial Module Header
 
         'ファイルに書く
 
-        'ファイルを開く
-        Dim sw As New StreamWriter(Filename, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
         Dim i As Short
         Dim jj As Integer
         Dim readb As New System.Text.StringBuilder(AdrNo)
@@ -297,6 +297,8 @@ Partial Module Header
         End If
 
         line = readb.ToString
+        'ファイルを開く
+        Dim sw As New StreamWriter(Filename, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
         sw.WriteLine(line)
         sw.Dispose()
 
@@ -319,7 +321,7 @@ Partial Module Header
         Dim No As Integer
         Dim strArray() As String
         Dim ch As Short
-        Dim Save(1, AdrNo) As String
+        Dim Save(,) As String = CType(DataRD_copy.Clone, String(,))
         Dim attr As FileAttribute
 
         ch = nSaveEqNo
@@ -397,7 +399,7 @@ Partial Module Header
         Dim Adr As Short
         Dim strArray() As String
         Dim ch As Short, No As Short
-        Dim Save(94, AdrNo) As String
+        Dim Save(,) As String = CType(DataRD.Clone, String(,))
         Dim attr As FileAttribute
 
         '現在の設定値をコピー
@@ -468,7 +470,7 @@ Partial Module Header
         Dim Adr As Integer
         Dim strArray() As String
         Dim ch As Short, No As Short
-        Dim Save(94, AdrNo) As String
+        Dim Save(,) As String = CType(DataRD_copy.Clone, String(,))
         Dim attr As FileAttribute
 
         Try

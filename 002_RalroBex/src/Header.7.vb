@@ -434,8 +434,8 @@ Partial Module Header
                                     ' Compares the raw stored values before MakeText scaling, so
                                     ' both sides must be on the same raw scale. The upper limit is
                                     ' stored &H27 or negated &H34, depending on which is larger
-                                    ' raw. The lower limit is always a negated value: from &H33
-                                    ' when stored &H28 exceeds negated &H33, otherwise from &H34.
+                                    ' raw. The lower limit is negated &H33 when stored &H28
+                                    ' exceeds it, otherwise stored &H28.
                                     If Val(DataRD(SetNo, &H27S)) > -Val(DataRD(SetNo, &H34S)) Then
                                         OCK.SHI.HightSet = MakeText(&H28S, DataRD(SetNo, &H27S), False)
                                     Else
@@ -444,7 +444,7 @@ Partial Module Header
                                     If Val(DataRD(SetNo, &H28S)) > -Val(DataRD(SetNo, &H33S)) Then
                                         OCK.SHI.LowSet = -CSng(MakeText(&H34S, DataRD(SetNo, &H33S), False))
                                     Else
-                                        OCK.SHI.LowSet = -CSng(MakeText(&H35S, DataRD(SetNo, &H34S), False))
+                                        OCK.SHI.LowSet = MakeText(&H29S, DataRD(SetNo, &H28S), False)
                                     End If
                                     ReDim msgstr(4)
                                     msgstr(0) = Format(OCK.SHI.LowSet, "0.0")

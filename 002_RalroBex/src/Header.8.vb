@@ -264,7 +264,7 @@ Partial Module Header
                                     If Val(DataRD_copy(SetNo, 40)) > -Val(DataRD_copy(SetNo, 51)) Then
                                         OCK.SHI.LowSet = -MakeText(52, DataRD_copy(SetNo, 51), False)
                                     Else
-                                        OCK.SHI.LowSet = -MakeText(53, DataRD_copy(SetNo, 52), False)
+                                        OCK.SHI.LowSet = MakeText(41, DataRD_copy(SetNo, 40), False)
                                     End If
                                     MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 End If

@@ -386,13 +386,13 @@ Partial Public Class MainDisp
         If Saveflg = vbYes Then
             Try
                 ' If XMLWrite throws, Demo_Flg and savecomset1 are skipped. The exception is
-                ' dropped and Monitor_end still closes the port and ends the program.
+                ' shown and Monitor_end still closes the port and ends the program.
                 _graphSystemInfor.XMLWrite()
                 ' Demo_Flg follows the checkbox CB_1, whose state the settings dialog keeps in Kidou.
                 Demo_Flg = (Kidou = 1)
                 Comchk.savecomset1()                                                                        ' ###0066↓↓
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.msg000)
             End Try
             Monitor_end()
 

@@ -342,8 +342,8 @@ Public Class SubDisp_Com
             ' mode.
             If (Header.Monitor_Sflg = True) Or (Header.Demo_Flg = True) Then
                 If ComHancoChk() = True Then
-                    ' The answer is not read, so saving continues whether OK or Cancel is pressed.
-                    MsgBox(My.Resources.msg123, MsgBoxStyle.OkCancel, My.Resources.msg000)
+                    ' Cancel leaves the dialog open with nothing saved.
+                    If MsgBox(My.Resources.msg123, MsgBoxStyle.OkCancel, My.Resources.msg000) = MsgBoxResult.Cancel Then Exit Sub
                 End If
             End If
 
@@ -378,7 +378,7 @@ Public Class SubDisp_Com
             'パリティビット
             If CmbParity.Text = "" Then
                 CmbParity.Text = "EVEN"
-                PortPr.Parity = CmbParity.Text
+                PortPr.Parity = 2
             Else
                 Select Case CmbParity.Text
                     Case "EVEN"
@@ -438,7 +438,7 @@ Public Class SubDisp_Com
                 Case "4000"
                     PortPr.TimeOut = CmbTimeout.Text
                 Case Else
-                    CmbTimeout.SelectedIndex = 1
+                    CmbTimeout.SelectedIndex = 7
                     PortPr.TimeOut = 800
             End Select
 
@@ -483,7 +483,7 @@ Public Class SubDisp_Com
                     ' the offset that Load applies, so index 2 gives 3.
                     PortPr.Retry = Format(CmbRetry.SelectedIndex + 1)
                 Case Else
-                    CmbRetry.SelectedIndex = 4
+                    CmbRetry.SelectedIndex = 2
                     PortPr.Retry = 3
             End Select
 

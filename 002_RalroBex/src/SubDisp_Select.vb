@@ -309,7 +309,8 @@ Public Class SubDisp_Select
             GrBoxName.Height = CInt((MyOpt(9).Top + 35))
 
         Else
-            GrBoxName.Height = CInt((MyOpt(TopPos).Top + 35))
+            ' Past 12 options, option 11 is the lowest row.
+            GrBoxName.Height = CInt((MyOpt(Math.Min(TopPos, 11)).Top + 35))
 
         End If
 

@@ -101,10 +101,8 @@ Public Class Sub_error
             End If
         End If
         almidx += 1
-        ' When DataRD(Ds, 84) is 19 the upper alarm is skipped and almidx is not advanced, so
-        ' later alarms shift down one slot. The lower alarm then uses slot 1 instead of 2, and
-        ' disconnection uses slot 4 instead of 5. A change of that value between calls maps the
-        ' stored states to different alarms.
+        ' When DataRD(Ds, 84) is 19 the upper alarm is skipped; its slot stays reserved, so every
+        ' alarm keeps its slot whatever that value is.
         If DataRD(Ds, 84) <> 19 Then
             If (STATUS(Ds) And 8) = 8 Then    '上限アラームON
                 If AlmState(almidx, Ds) = False Then
@@ -119,8 +117,8 @@ Public Class Sub_error
                     HysWrite(almstr, Ds)
                 End If
             End If
-            almidx += 1
         End If
+        almidx += 1
         If (STATUS(Ds) And 2048) = 2048 Then    '下限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
@@ -314,7 +312,7 @@ Public Class Sub_error
                             Case MsgBoxResult.No
 
                             ' On Yes every file is deleted and the grid is emptied. An exception
-                            ' on any file stops the remaining deletions and is discarded by the
+                            ' on any file stops the remaining deletions and is shown by the
                             ' Catch.
                             Case MsgBoxResult.Yes
                                 aa.Delete()
@@ -328,7 +326,7 @@ Public Class Sub_error
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.msg000)
         End Try
 
     End Sub

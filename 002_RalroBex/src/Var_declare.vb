@@ -339,20 +339,20 @@ Friend Module Var_declare
 
 #Region "   ビット"
     Public Const B0 As Short = 1 ^ 0
-    Public Const B1 As Short = 1 ^ 1
-    Public Const B2 As Short = 1 ^ 2
-    Public Const B3 As Short = 1 ^ 3
-    Public Const B4 As Short = 1 ^ 4
-    Public Const B5 As Short = 1 ^ 5
-    Public Const B6 As Short = 1 ^ 6
-    Public Const B7 As Short = 1 ^ 7
-    Public Const B8 As Short = 1 ^ 8
-    Public Const B9 As Short = 1 ^ 9
-    Public Const B10 As Short = 1 ^ 10
-    Public Const B11 As Short = 1 ^ 11
-    Public Const B12 As Short = 1 ^ 12
-    Public Const B13 As Short = 1 ^ 13
-    Public Const B14 As Short = 1 ^ 14
+    Public Const B1 As Short = 2 ^ 1
+    Public Const B2 As Short = 2 ^ 2
+    Public Const B3 As Short = 2 ^ 3
+    Public Const B4 As Short = 2 ^ 4
+    Public Const B5 As Short = 2 ^ 5
+    Public Const B6 As Short = 2 ^ 6
+    Public Const B7 As Short = 2 ^ 7
+    Public Const B8 As Short = 2 ^ 8
+    Public Const B9 As Short = 2 ^ 9
+    Public Const B10 As Short = 2 ^ 10
+    Public Const B11 As Short = 2 ^ 11
+    Public Const B12 As Short = 2 ^ 12
+    Public Const B13 As Short = 2 ^ 13
+    Public Const B14 As Short = 2 ^ 14
     ''' <summary>
     ''' Bit 15 is the sign bit of a 16-bit Short, so it is written as -32768. The literal 32768
     ''' would not fit in a Short. As a mask it has the same pattern as &amp;H8000.

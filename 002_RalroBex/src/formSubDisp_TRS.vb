@@ -39,7 +39,7 @@ Public Class formSubDisp_TRS
         '   遠隔モードチェック（制御権表示中はチェックしない）
         '============================================================
         If Connectflg(xi) = False Then
-            rtc = MsgBox(My.Resources.msgbox030, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.YesNo, My.Resources.msg000)
+            rtc = MsgBox(My.Resources.msgbox030, MsgBoxStyle.Exclamation, My.Resources.msg000)
             '<msgbox030> 通信が切断されています。　書込を中止しますか？
             Exit Sub
         End If
@@ -149,12 +149,13 @@ Public Class formSubDisp_TRS
     Private Sub btnReci_Click(sender As Object, e As EventArgs) Handles btnReci.Click
         Dim rtc As String       ' load/save用応答
 
+        ' The target is taken from the list before it is checked.
+        Call cmbBox_SelectedIndexChangedCore()
         If Not Connectflg(nTargetEqNo) Then
-            rtc = MsgBox(My.Resources.msgbox035, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.YesNo, My.Resources.msg000)
+            rtc = MsgBox(My.Resources.msgbox035, MsgBoxStyle.Exclamation, My.Resources.msg000)
             '<msgbox035> 通信が切断されています。　読込を中止しますか？
             Exit Sub
         End If
-        Call cmbBox_SelectedIndexChangedCore()
         If notread Then
             notread = False
         End If

@@ -221,7 +221,7 @@ Public Class Subdisp_sensor
         End If
     End Sub
     ''' <summary>
-    ''' Only digits, "-", ".", Backspace, arrows, Escape and Enter get through. Every other key is
+    ''' Only digits, "-", ".", Backspace, Escape and Enter get through. Every other key is
     ''' dropped.
     ''' </summary>
     Private Sub ten1txb_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ten1txb.KeyPress, ten2txb.KeyPress, ten1txb2.KeyPress, ten2txb2.KeyPress
@@ -264,8 +264,8 @@ Public Class Subdisp_sensor
                     End If
                 End If
             Case "."
-                ' With no decimal places a point cannot be typed.
-                If pointvalue = 0 Then
+                ' With no decimal places, or a point already typed, a point cannot be typed.
+                If pointvalue = 0 OrElse InStr(sender.text, ".") > 0 Then
                     If sender.forecolor = Color.Red Then
                         sender.forecolor = Color.Black
                     End If
@@ -280,6 +280,8 @@ Public Class Subdisp_sensor
                     sender.forecolor = Color.Black
                 End If
             Case Chr(Keys.Left), Chr(Keys.Right)
+                ' Arrow keys never reach KeyPress; these codes are "%" and "'", which are dropped.
+                e.Handled = True
             Case Chr(Keys.Escape)  'do nothing'
             ' Enter steps through the boxes in order: ten1, ten2, then the two corrected values,
             ' then Output.

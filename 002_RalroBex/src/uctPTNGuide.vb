@@ -296,8 +296,10 @@ Public Class uctPTNGuide
         ' The image is replaced with a blank bitmap on every resize, so the grid is gone until
         ' ZikuReCal runs again.
         bMap = New Bitmap(picBox.Width, picBox.Height)
+        Dim oldImage As Image = picBox.Image
         picBox.Image = bMap.Clone
         bMap.Dispose()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         Me.ResumeLayout()
     End Sub
 

@@ -62,6 +62,43 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SelectionOfSixteenOptionsShowsThemAll()
+        Ui.Run(Sub()
+                   P.Forms.MainDisp.Cmb_CH.SelectedIndex = 0
+                   P.Forms.MainDisp.TabControl1.SelectedTab = P.Forms.MainDisp.BCSBut(60).Parent.Parent
+                   P.Forms.MainDisp.BCSBut(60).PerformClick()
+                   With P.Forms.SubDisp_Select
+                       Assert.Equal(16, .MyOpt.Length)
+                       Assert.All(.MyOpt, Sub(o) Assert.True(o.Bottom <= .GrBoxName.Height))
+                       .BtnCancel.PerformClick()
+                   End With
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub JoinedSpanRangeEndsAtTheLowerLowLimit()
+        Ui.Run(Sub()
+                   Dim pid = OCK.PID, op As Short = OPUSE(0), k() As Integer = {33, 39, 40, 49, 51, 52}
+                   Dim rd() As String = k.Select(Function(i) DataRD(0, i)).ToArray(), cp() As String = k.Select(Function(i) DataRD_copy(0, i)).ToArray()
+                   SetNo = 0
+                   OPUSE(0) = op Or &H100S
+                   OCK.PID = Ecst._NonCmd
+                   For j As Integer = 0 To 5
+                       DataRD(0, k(j)) = {"1", "1000", "-500", "1", "100", "200"}(j)
+                       DataRD_copy(0, k(j)) = DataRD(0, k(j))
+                   Next
+                   Dim range As String = Format(CSng(MakeText(41, -500)), "0.0") & " " & RalroBex.My.Resources.msg038 & " " & Format(CSng(MakeText(40, 1000)), "0.0")
+                   Assert.Equal({range, range}, {MakeHani(103), MakeHani_copy(103)})
+                   For j As Integer = 0 To 5
+                       DataRD(0, k(j)) = rd(j)
+                       DataRD_copy(0, k(j)) = cp(j)
+                   Next
+                   OPUSE(0) = op
+                   OCK.PID = pid
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InputTypeAndTheWriteAfterItReachTheUnit()
         For Each v In {1, 0}
             Ui.Run(Sub()

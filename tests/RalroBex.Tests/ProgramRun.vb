@@ -12,7 +12,7 @@ Public Class ProgramRun
 
     Public Sub New()
         Dim start As String = IO.Path.GetTempFileName()
-        File.WriteAllLines(start, {"0,0100,253", "0,0103,300", "0,006E,1370", "0,006F,-200", "0,010D,4", "0,0102,78",
+        File.WriteAllLines(start, {"0,0100,253", "0,0103,300", "0,006E,1370", "0,006F,-200", "0,010D,4", "0,0102,78", "0,0002,4",
                                    "1,0100,180", "1,0103,200", "1,006E,1370", "1,006F,-200"})
         Line = New SimLine(2, start)
         Directory.SetCurrentDirectory(Line.Folder)

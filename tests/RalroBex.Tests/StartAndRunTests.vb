@@ -25,6 +25,20 @@ Public Class StartAndRunTests
                    Assert.Equal({"1370", "1370"}, {DataRD(0, 72), DataRD(1, 72)})
                    Assert.True(Ui.Wait(Function() DataRD(0, 119) = "253" AndAlso DataRD(1, 119) = "180"))
                    Assert.True(Ui.Wait(Function() P.Forms.MainDisp.svtxb.Text = "300"))
+                   ' The block read in the item-103 sweep does not land in item 103 (register 00E5, 0).
+                   Assert.False(Ui.Wait(Function() DataRD(0, 102) <> "0", 3000), DataRD(0, 102))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RefusalWithAnUnlistedCodeIsNoSuccess()
+        Ui.Run(Sub()
+                   Dim p As Integer = BCSPort.SelectProtocol
+                   For Each r In {(0, ChrW(21) & "!7AE" & ChrW(3)), (2, ":01830478" & vbCrLf), (3, ChrW(1) & ChrW(&H83) & ChrW(4) & ChrW(0) & ChrW(0))}
+                       BCSPort.SelectProtocol = r.Item1
+                       Assert.Equal(99, Header.Comchk.ComErrMk(r.Item2))
+                   Next
+                   BCSPort.SelectProtocol = p
                End Sub)
     End Sub
 
@@ -75,6 +89,11 @@ Public Class StartAndRunTests
             Ui.Run(Sub()
                        P.Forms.MainDisp.CommunicationConditionsTToolStripMenuItem.PerformClick()
                        P.Forms.SubDisp_Com.numMaxConnect.Value = n
+                       ' Cancel in the confirmation keeps the dialog open with nothing saved.
+                       Ui.Answer = DialogResult.Cancel
+                       P.Forms.SubDisp_Com.BtnOk.PerformClick()
+                       Ui.Answer = DialogResult.OK
+                       Assert.True(P.Forms.SubDisp_Com.Visible AndAlso PortPr.MaxNo = 3 - n AndAlso GetSetting(REGNAME1, "SWM-BCx201M", "MaxNo") = CStr(3 - n))
                        P.Forms.SubDisp_Com.BtnOk.PerformClick()
                        Assert.True(Ui.Wait(Function() P.Forms.MainDisp.Cmb_CH.Items.Count = n AndAlso Connectflg(n - 1) AndAlso (MonStat And &H10) = 0), $"{P.Forms.MainDisp.Cmb_CH.Items.Count} {Connectflg(0)} {Connectflg(1)} {CommState} {MonStat} {Ui.Boxes.LastOrDefault()}")
                        Dim polled As New HashSet(Of Integer)

@@ -46,6 +46,8 @@ Public Class UserMenuTests
         Ui.Boxes.Clear()
         Ui.Run(Sub()
                    With P.Forms.formSubDisp_TRS
+                       ' A target left on an unconnected channel gives way to the one chosen.
+                       nTargetEqNo = 2
                        .btnReci.PerformClick()
                        Assert.True(Ui.Wait(Function() .btnSend.Enabled))
                        Assert.Equal(old, DataRD(1, 77))
@@ -117,7 +119,7 @@ Public Class UserMenuTests
 
     <Fact>
     Public Sub SaveThenLoadGivesBackTheValuesAndThe1UnitLoadRefusesA95UnitFile()
-        Dim f1 As String = IO.Path.GetTempFileName(), f95 As String = IO.Path.GetTempFileName()
+        Dim f1 As String = IO.Path.GetTempFileName(), f95 As String = IO.Path.GetTempFileName(), bad As String = IO.Path.GetTempFileName()
         Ui.Boxes.Clear()
         Ui.Run(Sub()
                    P.Forms.MainDisp.UnitYToolStripMenuItem.PerformClick()
@@ -133,10 +135,17 @@ Public Class UserMenuTests
                    P.Forms.MainDisp.UnitsAToolStripMenuItem.PerformClick()
                    Header.ReadFile95(f95)
                    Assert.True(Loaded(0) AndAlso Loaded(1))
+                   ' Files too short to load leave what was loaded.
+                   File.WriteAllText(bad, "1,2,3")
+                   Assert.False(Header.ReadFile1(bad))
+                   File.WriteAllText(bad, String.Join(",", Enumerable.Repeat("0", 250)))
+                   Assert.False(Header.ReadFile95(bad))
+                   Assert.True(Loaded(0) AndAlso Loaded(1))
                    P.Forms.formSubDisp_LoadSave95Unit.Close()
                    P.Forms.MainDisp.AllDataAToolStripMenuItem.PerformClick()
                End Sub)
         File.Delete(f1)
         File.Delete(f95)
+        File.Delete(bad)
     End Sub
 End Class
