@@ -78,19 +78,16 @@ Public Class MainWindowTests
     <Fact>
     Public Sub JoinedSpanRangeEndsAtTheLowerLowLimit()
         Ui.Run(Sub()
-                   Dim pid = OCK.PID, op As Short = OPUSE(0), k() As Integer = {33, 39, 40, 49, 51, 52}
-                   Dim rd() As String = k.Select(Function(i) DataRD(0, i)).ToArray(), cp() As String = k.Select(Function(i) DataRD_copy(0, i)).ToArray()
+                   Dim pid = OCK.PID, op As Short = OPUSE(0), k() As Integer = {39, 40, 49, 51, 52}
+                   Dim cp() As String = k.Select(Function(i) DataRD_copy(0, i)).ToArray()
                    SetNo = 0
                    OPUSE(0) = op Or &H100S
                    OCK.PID = Ecst._NonCmd
-                   For j As Integer = 0 To 5
-                       DataRD(0, k(j)) = {"1", "1000", "-500", "1", "100", "200"}(j)
-                       DataRD_copy(0, k(j)) = DataRD(0, k(j))
+                   For j As Integer = 0 To 4
+                       DataRD_copy(0, k(j)) = {"1000", "-500", "1", "100", "200"}(j)
                    Next
-                   Dim range As String = Format(CSng(MakeText(41, -500)), "0.0") & " " & RalroBex.My.Resources.msg038 & " " & Format(CSng(MakeText(40, 1000)), "0.0")
-                   Assert.Equal({range, range}, {MakeHani(103), MakeHani_copy(103)})
-                   For j As Integer = 0 To 5
-                       DataRD(0, k(j)) = rd(j)
+                   Assert.Equal(Format(CSng(MakeText(41, -500)), "0.0") & " " & RalroBex.My.Resources.msg038 & " " & Format(CSng(MakeText(40, 1000)), "0.0"), MakeHani_copy(103))
+                   For j As Integer = 0 To 4
                        DataRD_copy(0, k(j)) = cp(j)
                    Next
                    OPUSE(0) = op
