@@ -4,8 +4,8 @@
 ''' </summary>
 Public Class STDComm
     Private ReadOnly sp As New SerialPort("COM1", 9600, Parity.Even, 7, StopBits.One)
-    Private ReadOnly lk As New Object
-    Private last As String = ""
+    Private ReadOnly exchangeLock As New Object
+    Private lastReply As String = ""
 
     Public Property TimeOut As Integer = 800        'ms each attempt waits for the whole reply
     Public Property Sendwait As Integer             'ms before each transmission
@@ -22,10 +22,10 @@ Public Class STDComm
             Return sp.PortName
         End Get
         Set(value As String)
-            Dim o As Boolean = sp.IsOpen
+            Dim wasOpen As Boolean = sp.IsOpen
             sp.Close()
             sp.PortName = value
-            If o Then PortOpen()
+            If wasOpen Then PortOpen()
         End Set
     End Property
 
@@ -101,24 +101,24 @@ Public Class STDComm
     ''' 8021 when the line fails.
     ''' </summary>
     Public Function RWcomm(ByVal sAdr As String, ByVal sSub As String, ByVal sCmd As String, ByVal sKmk As String, ByVal sData As String, ByVal Rtry As Integer, ByVal Dtnum As String, ByVal Bnum As String) As String
-        SyncLock lk
-            last = ""
+        SyncLock exchangeLock
+            lastReply = ""
             If Not sp.IsOpen Then Err.Raise(8018, "DorreZo.STDComm", "Port not open")
-            Dim q As String = Request(sAdr, sSub, sCmd, sKmk, sData, Dtnum)
+            Dim query As String = Request(sAdr, sSub, sCmd, sKmk, sData, Dtnum)
             For i As Integer = 1 To Math.Max(Rtry, 1)
                 Try
                     Thread.Sleep(Sendwait)
                     sp.DiscardInBuffer()
-                    sp.Write(q)
-                    Dim r As String = "", t As Date = Now.AddMilliseconds(TimeOut)
-                    Do While Now < t
-                        sp.ReadTimeout = Math.Max(1, CInt((t - Now).TotalMilliseconds))
-                        r &= ChrW(sp.ReadByte())
-                        Dim f As String = Reply(r)
-                        If f Is Nothing Then Continue Do
-                        If ComMsgCheck AndAlso Not Valid(f, q) Then Exit Do
-                        last = f
-                        Return f
+                    sp.Write(query)
+                    Dim received As String = "", deadline As Date = Now.AddMilliseconds(TimeOut)
+                    Do While Now < deadline
+                        sp.ReadTimeout = Math.Max(1, CInt((deadline - Now).TotalMilliseconds))
+                        received &= ChrW(sp.ReadByte())
+                        Dim frame As String = Reply(received)
+                        If frame Is Nothing Then Continue Do
+                        If ComMsgCheck AndAlso Not Valid(frame, query) Then Exit Do
+                        lastReply = frame
+                        Return frame
                     Loop
                 Catch ex As TimeoutException
                 Catch ex As Exception
@@ -131,67 +131,67 @@ Public Class STDComm
 
     ''' <summary>Data word DataNo (from 1) of RecvData, or of the last reply, as 4 hex digits; "" past the data.</summary>
     Public Function GetNData(Optional ByVal RecvData As String = Nothing, Optional ByVal DataNo As Integer = 1) As String
-        SyncLock lk
-            Dim t As String = If(RecvData, last), h As Integer = 8, e As Integer = 3
+        SyncLock exchangeLock
+            Dim frame As String = If(RecvData, lastReply), head As Integer = 8, tail As Integer = 3
             Select Case SelectProtocol
                 Case 2
-                    h = 7 : e = 4
+                    head = 7 : tail = 4
                 Case 3
-                    t = String.Concat(t.Select(Function(c) AscW(c).ToString("X2")))
-                    h = 6 : e = 4
+                    frame = String.Concat(frame.Select(Function(c) AscW(c).ToString("X2")))
+                    head = 6 : tail = 4
             End Select
-            If 4 * DataNo > t.Length - h - e Then Return ""
-            Return t.Substring(h + 4 * (DataNo - 1), 4)
+            If 4 * DataNo > frame.Length - head - tail Then Return ""
+            Return frame.Substring(head + 4 * (DataNo - 1), 4)
         End SyncLock
     End Function
 
     ' Modbus: a one-char address Chr(32 + n) is unit n = slave n + 1; two chars are the slave in hex.
     ' " " and "$" read (03), "P" writes (06), other commands go out as the function code. Bnum is not sent.
     Private Function Request(sAdr As String, sSub As String, sCmd As String, sKmk As String, sData As String, Dtnum As String) As String
-        Dim n As String = If(Dtnum Like "[0-9A-F][0-9A-F][0-9A-F][0-9A-F]", Dtnum, "0001")
+        Dim count As String = If(Dtnum Like "[0-9A-F][0-9A-F][0-9A-F][0-9A-F]", Dtnum, "0001")
         If SelectProtocol <> 2 AndAlso SelectProtocol <> 3 Then
-            Dim b As String = sAdr & sSub & sCmd & sKmk & If(sCmd = "$", n, sData)
-            Return Chr(2) & b & Sum(b).ToString("X2") & Chr(3)
+            Dim body As String = sAdr & sSub & sCmd & sKmk & If(sCmd = "$", count, sData)
+            Return Chr(2) & body & Sum(body).ToString("X2") & Chr(3)
         End If
-        Dim f As String
+        Dim functionCode As String
         Select Case sCmd
-            Case " ", "$" : f = "03"
-            Case "P" : f = "06"
-            Case Else : f = sCmd
+            Case " ", "$" : functionCode = "03"
+            Case "P" : functionCode = "06"
+            Case Else : functionCode = sCmd
         End Select
-        Dim m As String = If(sAdr.Length = 1, (AscW(sAdr) - 31).ToString("X2"), sAdr) & f & sKmk & If(f = "06", sData, n)
-        If SelectProtocol = 2 Then Return ":" & m & Sum(Bytes(m)).ToString("X2") & vbCrLf
-        m = Bytes(m)
-        Dim c As Integer = Crc(m)
-        Return m & ChrW(c And &HFF) & ChrW(c >> 8)
+        Dim message As String = If(sAdr.Length = 1, (AscW(sAdr) - 31).ToString("X2"), sAdr) & functionCode & sKmk & If(functionCode = "06", sData, count)
+        If SelectProtocol = 2 Then Return ":" & message & Sum(Bytes(message)).ToString("X2") & vbCrLf
+        message = Bytes(message)
+        Dim check As Integer = Crc(message)
+        Return message & ChrW(check And &HFF) & ChrW(check >> 8)
     End Function
 
     ' The whole reply frame at the end of what came in so far, or Nothing.
-    Private Function Reply(r As String) As String
+    Private Function Reply(received As String) As String
         Select Case SelectProtocol
             Case 2
-                Dim i As Integer = r.IndexOf(":")
-                If i >= 0 AndAlso r.EndsWith(vbLf) Then Return r.Substring(i)
+                Dim i As Integer = received.IndexOf(":")
+                If i >= 0 AndAlso received.EndsWith(vbLf) Then Return received.Substring(i)
             Case 3
-                If r.Length < 5 Then Return Nothing
-                Dim fn As Integer = AscW(r(1))
-                Dim n As Integer = If((fn And &H80) <> 0, 5, If(fn = 3, 5 + AscW(r(2)), 8))
-                If r.Length >= n Then Return r.Substring(0, n)
+                If received.Length < 5 Then Return Nothing
+                Dim fn As Integer = AscW(received(1))
+                Dim length As Integer = If((fn And &H80) <> 0, 5, If(fn = 3, 5 + AscW(received(2)), 8))
+                If received.Length >= length Then Return received.Substring(0, length)
             Case Else
-                Dim i As Integer = r.IndexOfAny({Chr(6), Chr(21)})
-                If i >= 0 AndAlso r.EndsWith(Chr(3)) Then Return r.Substring(i)
+                Dim i As Integer = received.IndexOfAny({Chr(6), Chr(21)})
+                If i >= 0 AndAlso received.EndsWith(Chr(3)) Then Return received.Substring(i)
         End Select
         Return Nothing
     End Function
 
-    Private Function Valid(f As String, q As String) As Boolean
+    Private Function Valid(frame As String, query As String) As Boolean
         Select Case SelectProtocol
             Case 2
-                Return Sum(Bytes(f.Substring(1, f.Length - 3))) = 0 AndAlso f.Substring(1, 2) = q.Substring(1, 2)
+                Return Sum(Bytes(frame.Substring(1, frame.Length - 3))) = 0 AndAlso frame.Substring(1, 2) = query.Substring(1, 2)
             Case 3
-                Return Crc(f) = 0 AndAlso f(0) = q(0)
+                Return Crc(frame) = 0 AndAlso frame(0) = query(0)
             Case Else
-                Return Sum(f.Substring(1, f.Length - 4)).ToString("X2") = f.Substring(f.Length - 3, 2) AndAlso f(1) = q(1)
+                Return Sum(frame.Substring(1, frame.Length - 4)).ToString("X2") = frame.Substring(frame.Length - 3, 2) AndAlso frame(1) = query(1)
         End Select
     End Function
 
