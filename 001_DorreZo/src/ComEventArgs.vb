@@ -13,14 +13,14 @@ Public Class ComEventArgs
     End Property
     Public Property ErrMsg() As String
         Get
-            Return m_Errmsg
+            Return m_ErrMsg
         End Get
         Set(value As String)
-            m_Errmsg = value
+            m_ErrMsg = value
         End Set
     End Property
 
 
-    Private m_Errmsg As String
+    Private m_ErrMsg As String
     Private m_ErrCode As Integer
 End Class
