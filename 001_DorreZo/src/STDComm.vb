@@ -134,9 +134,9 @@ Public Class STDComm
         SyncLock exchangeLock
             Dim frame As String = If(RecvData, lastReply), head As Integer = 8, tail As Integer = 3
             Select Case SelectProtocol
-                Case 2
+                Case ProtStat._DTComOLD
                     head = 7 : tail = 4
-                Case 3
+                Case ProtStat._DTCom
                     frame = String.Concat(frame.Select(Function(c) AscW(c).ToString("X2")))
                     head = 6 : tail = 4
             End Select
@@ -149,7 +149,7 @@ Public Class STDComm
     ' " " and "$" read (03), "P" writes (06), other commands go out as the function code. Bnum is not sent.
     Private Function Request(sAdr As String, sSub As String, sCmd As String, sKmk As String, sData As String, Dtnum As String) As String
         Dim count As String = If(Dtnum Like "[0-9A-F][0-9A-F][0-9A-F][0-9A-F]", Dtnum, "0001")
-        If SelectProtocol <> 2 AndAlso SelectProtocol <> 3 Then
+        If SelectProtocol <> ProtStat._DTComOLD AndAlso SelectProtocol <> ProtStat._DTCom Then
             Dim body As String = sAdr & sSub & sCmd & sKmk & If(sCmd = "$", count, sData)
             Return Chr(2) & body & Sum(body).ToString("X2") & Chr(3)
         End If
@@ -160,7 +160,7 @@ Public Class STDComm
             Case Else : functionCode = sCmd
         End Select
         Dim message As String = If(sAdr.Length = 1, (AscW(sAdr) - 31).ToString("X2"), sAdr) & functionCode & sKmk & If(functionCode = "06", sData, count)
-        If SelectProtocol = 2 Then Return ":" & message & Sum(Bytes(message)).ToString("X2") & vbCrLf
+        If SelectProtocol = ProtStat._DTComOLD Then Return ":" & message & Sum(Bytes(message)).ToString("X2") & vbCrLf
         message = Bytes(message)
         Dim check As Integer = Crc(message)
         Return message & ChrW(check And &HFF) & ChrW(check >> 8)
@@ -169,10 +169,10 @@ Public Class STDComm
     ' The whole reply frame at the end of what came in so far, or Nothing.
     Private Function Reply(received As String) As String
         Select Case SelectProtocol
-            Case 2
+            Case ProtStat._DTComOLD
                 Dim i As Integer = received.IndexOf(":")
                 If i >= 0 AndAlso received.EndsWith(vbLf) Then Return received.Substring(i)
-            Case 3
+            Case ProtStat._DTCom
                 If received.Length < 5 Then Return Nothing
                 Dim fn As Integer = AscW(received(1))
                 Dim length As Integer = If((fn And &H80) <> 0, 5, If(fn = 3, 5 + AscW(received(2)), 8))
@@ -186,9 +186,9 @@ Public Class STDComm
 
     Private Function Valid(frame As String, query As String) As Boolean
         Select Case SelectProtocol
-            Case 2
+            Case ProtStat._DTComOLD
                 Return Sum(Bytes(frame.Substring(1, frame.Length - 3))) = 0 AndAlso frame.Substring(1, 2) = query.Substring(1, 2)
-            Case 3
+            Case ProtStat._DTCom
                 Return Crc(frame) = 0 AndAlso frame(0) = query(0)
             Case Else
                 Return Sum(frame.Substring(1, frame.Length - 4)).ToString("X2") = frame.Substring(frame.Length - 3, 2) AndAlso frame(1) = query(1)
