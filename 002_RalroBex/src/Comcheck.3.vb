@@ -1,5 +1,3 @@
-Imports ShinkoComm.Shinko
-Imports ShinkoComm.CommandFrames.Shinko
 
 Partial Public Class Comcheck
 

@@ -1,8 +1,6 @@
 Imports System.IO.Ports
 Imports System.Runtime.InteropServices
 
-Imports SWM_BCS
-Imports RalroBex.ErrCode
 Imports RalroBex.Var_declare
 Imports RalroBex.Header
 

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports Microsoft.Win32
-Imports SHINKO_TECH_MMS
 Imports System.Reflection
 Partial Module Header
     ''' <summary>

@@ -1,7 +1,6 @@
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Xml.XPath
 Imports Microsoft.VisualBasic.Logging
-Imports Microsoft.Reporting.WinForms
 Imports RalroBex.Var_declare
 Imports RalroBex.Form_Initialize
 Imports System.Security.Cryptography

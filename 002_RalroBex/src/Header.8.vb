@@ -1,6 +1,5 @@
 Imports ShinkoTechChart
 Imports System.Resources
-Imports RalroBex.ClsFileCtrl
 Imports RalroBex.Var_declare
 
 Partial Module Header

@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 Imports System.Threading
-Imports ShinkoComm
 
 
 Partial Public Class MainDisp

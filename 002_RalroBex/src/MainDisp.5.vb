@@ -1,4 +1,3 @@
-Imports TalvilioTechChart102
 Imports DorreZo
 Imports System.IO.Ports
 Imports System.Threading.Timer

@@ -1,8 +1,6 @@
-Imports ShinkoTechChart102
 Imports DorreZo
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
-Imports Microsoft.Reporting.WinForms
 
 Partial Public Class MainDisp
     Inherits Form
