@@ -102,10 +102,10 @@ RETRY_STEP:
                         'プロトコル3の場合は7ビットを除く
                         If m = 3 Then
                             ' With protocol 3 the 7-bit formats (k = 0, 1, 2) are skipped.
-                            ' Error_Rtn sits just before Next k, so the jump only moves on to the
+                            ' NEXT_FORMAT sits just before Next k, so the jump only moves on to the
                             ' next format.
                             If k = 0 Or k = 1 Or k = 2 Then
-                                GoTo Error_Rtn
+                                GoTo NEXT_FORMAT
                             End If
                         End If
                         If k = 0 Then
@@ -264,7 +264,7 @@ RETRY_STEP:
                             GoTo RETURN_STEP
 
                         End If
-Error_Rtn:                'プロトコル3の場合に押されたときのエラールート
+NEXT_FORMAT:              'プロトコル3の場合に押されたときのエラールート
                     Next
                     '中断ボタンを押されたときの動作
                     System.Windows.Forms.Application.DoEvents()
@@ -521,7 +521,7 @@ RETURN_STEP:
                         ComPort = BCSPort.Port
                         ' A reply that is not OK skips to the close below and goes on with the
                         ' next unit number.
-                        GoTo RETURN_STEP:
+                        GoTo NEXT_UNIT:
 
                     End If
                 Else
@@ -532,7 +532,7 @@ RETURN_STEP:
                     Call Err.Clear()
                 End If
             End Try
-RETURN_STEP:
+NEXT_UNIT:
             If Comchk.ComportChk1() Then
                 Call BCSPort.PortClose()            'COMポートのクローズ
                 ComStat = ComStat And Not 1   ' 通信中
