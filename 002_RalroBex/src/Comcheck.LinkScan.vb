@@ -71,7 +71,6 @@ Partial Public Class Comcheck
         End If
 
         '...........................................................
-RETRY_STEP:
         ' This scan tries every port returned by GetPortNames, and each port tries 3 speeds × 6
         ' data formats × 2 stop bits × 95 addresses, which is up to 3420 sends per port. The first
         ' reply that passes ComErrMk ends the whole search.
