@@ -478,7 +478,7 @@ Partial Public Class Comcheck
         '             : 
         '   戻り値    : なし
         '*************************************************************************
-        Dim r As Boolean = False
+        Dim RDChk As Boolean = False
         Dim JDT_no As Short
         Dim KMK_no As Short
         Dim Kmk_Chk As Boolean
@@ -563,11 +563,11 @@ Partial Public Class Comcheck
                                             ' "012C".
                                             OCK.Sdt.strData = Right("0000" & Hex(DataRD(JDT_no, KMK_no - 1)), 4)
                                         Else
-                                            r = True
+                                            RDChk = True
                                         End If
 
                                         ' For item 118 set to "0001" in single-item mode, the
-                                        ' write passes False instead of r.
+                                        ' write passes False instead of RDChk.
                                         If KMK_no = 118 AndAlso KmkMode = KmkR._OneKmk AndAlso OCK.Sdt.strData = "0001" Then
                                             Sleep_Run(1)
                                             If OneKmkSet(JDT_no, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, False, False, 255, 0, 0) Then
@@ -592,7 +592,7 @@ Partial Public Class Comcheck
                                         Else
                                             '** チェックデジット扱って設定OKで来ない。
                                             Sleep_Run(1)
-                                            If OneKmkSet(JDT_no, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, r, False, 255, 0, 0) Then
+                                            If OneKmkSet(JDT_no, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, RDChk, False, 255, 0, 0) Then
                                                 ' When DataRD item 134 is below 4, items 115 to 117
                                                 ' are written without raising a progress event.
                                                 If DataRD(JDT_no, 134) < 4 Then '機種?4末満
@@ -680,7 +680,7 @@ Partial Public Class Comcheck
                                 If KmkMode <> KmkR._OneKmk Then
                                     OCK.Sdt.strData = Right("0000" & Hex(DataRD(SetNo, KMK_no - 1)), 4)
                                 Else
-                                    r = True
+                                    RDChk = True
                                 End If
 
                                 If KMK_no = 118 AndAlso KmkMode = KmkR._OneKmk AndAlso OCK.Sdt.strData = "0001" Then
@@ -705,7 +705,7 @@ Partial Public Class Comcheck
                                 Else
                                     '** チェックデジット扱って設定OKで来ない。
                                     Sleep_Run(1)
-                                    If OneKmkSet(SetNo, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, r, False, 255, 0, 0) Then
+                                    If OneKmkSet(SetNo, KMK_no, Com_Kmk(KMK_no), OCK.Sdt.strData, RDChk, False, 255, 0, 0) Then
                                         If DataRD(SetNo, 134) < 4 Then '機種?4末満
                                             If Not (KMK_no = 115 OrElse KMK_no = 116 OrElse KMK_no = 117) Then
                                                 'パラメータ進捗状況?

@@ -55,7 +55,7 @@ Partial Public Class Comcheck
     ''' <param name="sKmk"></param>
     ''' <remarks>全項目の最新の値を読込む</remarks>
     Friend Sub CH_AllKmkSet(Optional ByVal sKmk As Short = 0)
-        Dim G_init As Boolean = False
+        Dim RDChk As Boolean = False
         Dim Kmk_Nmb As Short
         Dim TargetEQNO As Short = 0
 
@@ -161,7 +161,7 @@ Partial Public Class Comcheck
                                         OCK.Sdt.strData = Right("0000" & Hex(DataRD(TargetEQNO, kmk - 1)), 4)
                                     End If
                                 Else
-                                    G_init = True
+                                    RDChk = True
                                 End If
                                 If kmk = 118 AndAlso enmRead = KmkR._OneKmk AndAlso OCK.Sdt.strData = "0001" Then '注意742
                                     Sleep_Run(1)
@@ -183,7 +183,7 @@ Partial Public Class Comcheck
                                     End If
                                 Else
                                     Sleep_Run(1)
-                                    If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, G_init, False, 255, 0, 0) = True Then
+                                    If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, RDChk, False, 255, 0, 0) = True Then
                                         If Copytflg(TargetEQNO) Or LoadflgCH(TargetEQNO) Then
                                             ' While element 134 is below 4, items 115 to 117 are
                                             ' sent but raise no progress event.
@@ -269,7 +269,7 @@ Partial Public Class Comcheck
                             OCK.Sdt.strData = Right("0000" & Hex(DataRD(TargetEQNO, kmk - 1)), 4)
                         End If
                     Else
-                        G_init = True
+                        RDChk = True
                     End If
                     If kmk = 118 AndAlso enmRead = KmkR._OneKmk AndAlso OCK.Sdt.strData = "0001" Then '注意742
                         Sleep_Run(1)
@@ -288,7 +288,7 @@ Partial Public Class Comcheck
                         End If
                     Else
                         Sleep_Run(1)
-                        If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, G_init, False, 255, 0, 0) = True Then
+                        If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, RDChk, False, 255, 0, 0) = True Then
                             If Copytflg(TargetEQNO) Or LoadflgCH(TargetEQNO) Then
                                 If DataRD_copy(TargetEQNO, 134) >= 4 Then
                                     If download_flag(TargetEQNO) Then RaiseEvent AllRdPrg(TargetEQNO, Kmk_Nmb)
