@@ -28,7 +28,7 @@ Partial Public Class Comcheck
         Dim SendChar As String
         Dim strParityNbit As String
         Dim RECEIVE As String = ""
-        Dim rti As String()
+        Dim portNames As String()
 
         BCSPort.TimeOut = PortPr.TimeOut
         ' The send wait is forced to 0 while scanning to keep thousands of attempts short. It is
@@ -56,11 +56,11 @@ Partial Public Class Comcheck
         OCK.Sdt.strBytenum = ""
         '.........................................................
         '2015.07.21 シリアルポートが無いときはエラー
-        rti = System.IO.Ports.SerialPort.GetPortNames()
+        portNames = System.IO.Ports.SerialPort.GetPortNames()
 
         ' With no serial ports at all, bit 8192 of ComStat is cleared and the function returns
         ' False without opening anything.
-        If rti.Length > 0 Then
+        If portNames.Length > 0 Then
 
             ComStat = ComStat Or 8192     '2015.07.21
 
@@ -74,12 +74,12 @@ Partial Public Class Comcheck
         ' This scan tries every port returned by GetPortNames, and each port tries 3 speeds × 6
         ' data formats × 2 stop bits × 95 addresses, which is up to 3420 sends per port. The first
         ' reply that passes ComErrMk ends the whole search.
-        For i = 0 To rti.Length - 1
+        For i = 0 To portNames.Length - 1
             If Comchk.ComportChk1() Then
                 Call BCSPort.PortClose()
             End If
 
-            BCSPort.Port = rti(i)           '2015.07.21 Edit
+            BCSPort.Port = portNames(i)     '2015.07.21 Edit
 
             ''============================================================================
             If BCSPort.PortOpen = True Then
@@ -193,7 +193,7 @@ Partial Public Class Comcheck
                                             ' Only errors 8018 and 8021 go on. If the failing port
                                             ' is the last one listed, the search ends with False.
                                             ' Otherwise the search goes on with the next port.
-                                            If i = rti.Length - 1 Then
+                                            If i = portNames.Length - 1 Then
                                                 RtnChk = False
                                                 ComStat = ComStat And Not 2       ' 通信エラー
                                                 Call BCSPort.PortClose()
@@ -352,16 +352,16 @@ RETURN_STEP:
 
         Try
 
-            Dim rti As String()
-            rti = System.IO.Ports.SerialPort.GetPortNames()
+            Dim portNames As String()
+            portNames = System.IO.Ports.SerialPort.GetPortNames()
             '2013.06.12
-            If rti.Length > 0 Then
+            If portNames.Length > 0 Then
                 ComStat = ComStat Or 8192
             Else
                 ComStat = ComStat And Not 8192
                 GoTo RETURN_STEP:
             End If
-            For Each Port1 As String In rti
+            For Each Port1 As String In portNames
                 System.Windows.Forms.Application.DoEvents()
 
                 If Comchk.ComportChk1() Then

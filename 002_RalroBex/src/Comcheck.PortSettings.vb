@@ -11,7 +11,7 @@ Partial Public Class Comcheck
     Public Sub getcomproperty()
 
         Dim strData As String
-        Dim lngData As Short
+        Dim retryData As Short
 
         'Protocol En/De かな区別
         strData = GetSetting("SHINKO LORBEVIO", "SWM-BCx201M", "Protocol", "1")
@@ -186,14 +186,14 @@ Partial Public Class Comcheck
         End Select
 
         'Retry
-        lngData = Val(GetSetting("SHINKO LORBEVIO", "SWM-BCx201M", "Retry", "3"))
+        retryData = Val(GetSetting("SHINKO LORBEVIO", "SWM-BCx201M", "Retry", "3"))
         ' The stored count is lowered by one and then kept only in 1 to 10, so stored 2 to 11 pass
         ' unchanged, while 1, 0, negatives and anything over 11 become 3. For example, stored "5"
         ' gives 4, so Retry is 5, and stored "1" gives 0, so Retry is 3.
-        lngData = lngData - 1
-        If lngData < 0 Then lngData = 0
-        If 1 <= lngData And lngData < 11 Then
-            PortPr.Retry = lngData + 1
+        retryData = retryData - 1
+        If retryData < 0 Then retryData = 0
+        If 1 <= retryData And retryData < 11 Then
+            PortPr.Retry = retryData + 1
         Else
             PortPr.Retry = 3
         End If
