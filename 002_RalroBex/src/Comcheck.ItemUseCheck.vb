@@ -181,7 +181,7 @@ Partial Public Class Comcheck
 
                     Case 33
                         If WRChk Then 'OK_INPT_A_A(1次)の入力条件
-                            If OCK.PID = Ecst._OK OrElse OCK.PID = Ecst._NonItem Then 'OKだと入力不可
+                            If OCK.PID = Ecst._OnOff OrElse OCK.PID = Ecst._PI Then 'OKだと入力不可
                                 Chk = False
                             Else
                                 Chk = True
@@ -193,7 +193,7 @@ Partial Public Class Comcheck
                     Case 46
                         If WRChk Then 'OK_INPT_A_A(2次)の入力条件
                             ' For whole numbers, the sensor test refuses 30 through 35.
-                            If OCK.PID <> Ecst._ATStat OrElse (29 < OCK.UDS.sensor AndAlso OCK.UDS.sensor < 36) Then
+                            If OCK.PID <> Ecst._PID OrElse (29 < OCK.UDS.sensor AndAlso OCK.UDS.sensor < 36) Then
                                 Chk = False '2次状態(ATSTAT)以外 またはWT Or ALARM(スタート入力可の状態)なら入力不可
                             Else
                                 Chk = True

@@ -241,7 +241,7 @@ Partial Public Class Comcheck
                     ' For item 33 the label depends on OCK.PID, and the memo gets the text from
                     ' geterrormemo appended for the value that was sent.
                     If sttKmk = 33 Then
-                        If OCK.PID = Ecst._ATStat Then
+                        If OCK.PID = Ecst._PID Then
                             ' The resource key is "btn" plus the three-digit item number, so
                             ' sttKmk 33 gives "btn033".
                             errorkmkname(errorno) = My.Resources.ResourceManager.GetString("btn" & Format$(errorkmkstt(errorno), "000"))
