@@ -131,9 +131,8 @@ Partial Public Class Comcheck
                     BCSPort.TimeOut = PortPr.TimeOut
                 End If
                 Sleep_Run(1)
-                ' With Option Strict Off the unit number string is added numerically, so the
-                ' address character is Chr(32 + ii); unit 1 goes out as Chr(33).
-                OCK.Sdt.strAdr = Chr(32 + ii.ToString)
+                ' The address character is Chr(32 + ii); unit 1 goes out as Chr(33).
+                OCK.Sdt.strAdr = Chr(32 + ii)
                 ' In demo mode nothing is sent, so strRecv and GetOK keep their values from the
                 ' previous exchange.
                 If Demo_Flg = False Then '通信(ON/OFF)

@@ -10,7 +10,7 @@ Partial Public Class Comcheck
             Sleep_Run(1)
             ' Unit address is one character offset from space, so unit 1 is sent as Chr(33), "!",
             ' and unit 2 as Chr(34).
-            OCK.Sdt.strAdr = "" & Chr(32 + CDbl(iNo.ToString))
+            OCK.Sdt.strAdr = Chr(32 + iNo)
             If Demo_Flg = False Then
                 ' In demo mode nothing is sent and strRecv keeps the previous reply, so ComErrMk
                 ' below checks that old reply again.

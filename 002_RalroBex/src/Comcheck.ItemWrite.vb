@@ -87,7 +87,7 @@ Partial Public Class Comcheck
                     If Demo_Flg = False Then
                         ' The address character is Chr(32 + iNo). iNo 1 gives "!" (33), and iNo 3
                         ' gives "#" (35).
-                        OCK.Sdt.strAdr = Chr(32 + iNo.ToString)
+                        OCK.Sdt.strAdr = Chr(32 + iNo)
                         OCK.strRecv = Comchk.SendDT(OCK.Sdt.strAdr, OCK.Sdt.strSub, OCK.Sdt.strCommand.Write, OCK.Sdt.strKoumoku, _
                                SendDT2, OCK.Sdt.Retry, OCK.Sdt.strDatanum, OCK.Sdt.strBytenum)
                     Else
@@ -137,7 +137,7 @@ Partial Public Class Comcheck
                             Sleep_Run(1)
                             If Demo_Flg = False Then
                                 '2017.03.18
-                                OCK.Sdt.strAdr = Chr(32 + iNo.ToString)
+                                OCK.Sdt.strAdr = Chr(32 + iNo)
                                 OCK.strRecv = Comchk.SendDT(OCK.Sdt.strAdr, OCK.Sdt.strSub, OCK.Sdt.strCommand.Read, OCK.Sdt.strKoumoku, _
                                "", OCK.Sdt.Retry, OCK.Sdt.strDatanum, OCK.Sdt.strBytenum)
                             Else

@@ -556,7 +556,7 @@ NEXT_UNIT:
 
         For I = 0 To Connect_Max
             '機器アドレス設定
-            OCK.Sdt.strAdr = Chr(32 + I.ToString)
+            OCK.Sdt.strAdr = Chr(32 + I)
             ' Items 136 and 137 are stored in DataRD columns 135 and 136, one less than the item
             ' number.
             For j = 136 To 137

@@ -63,7 +63,7 @@ Partial Public Class Comcheck
                 BCSPort.SendBufClear()
                 BCSPort.EventsCheck = False
                 'SEND
-                OCK.Sdt.strAdr = Chr(32 + CDbl(Header.ReadNo0.ToString))
+                OCK.Sdt.strAdr = Chr(32 + Header.ReadNo0)
 
                 If Header.Com_Koumoku = Com_Kmk(120) Then
                     ' TEMP,SV2,SV3,SV4読込

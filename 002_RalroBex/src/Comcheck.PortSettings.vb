@@ -217,9 +217,8 @@ Partial Public Class Comcheck
 
             BCSPort.EventsCheck = False
 
-            ' With implicit conversion the sum is numeric, so unit 1 gives Chr(33) and unit 2
-            ' gives Chr(34).
-            OCK.Sdt.strAdr = Chr(32 + i.ToString)
+            ' The address is Chr(32 + unit), so unit 1 gives Chr(33) and unit 2 gives Chr(34).
+            OCK.Sdt.strAdr = Chr(32 + i)
             Com_Koumoku = Com_Kmk(120)
             ' The timeout is raised to the stored setting only when the port's current value is
             ' below 800. A value of 800 or more is left as it is.

@@ -217,7 +217,7 @@ Partial Public Class Comcheck
             Case 0 'SHINKOプロトコル
                 ' The TALVILIO address is a single character, the unit number plus 32. Unit 1 is
                 ' Chr(33) "!" and unit 10 is Chr(42) "*".
-                OCK.Sdt.strAdr = CType(Chr(32 + CDbl(str)), String)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
+                OCK.Sdt.strAdr = Chr(32 + i)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
                 OCK.Sdt.strSub = " "
             Case 2 ' ModbusRTU ASCIIモード
                 ' Hex converts the decimal text to hex, padded to two digits. Unit 10 gives "0A"
@@ -228,7 +228,7 @@ Partial Public Class Comcheck
                 OCK.Sdt.strAdr = Right("00" & Hex(str), 2)                      'ｱﾄﾞﾚｽｾｯﾄ 01～99
                 OCK.Sdt.strSub = "00"                                       'ｻﾌﾞｱﾄﾞﾚｽｾｯﾄ
             Case Else
-                OCK.Sdt.strAdr = CType(Chr(32 + CDbl(str)), String)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
+                OCK.Sdt.strAdr = Chr(32 + i)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
                 OCK.Sdt.strSub = " "
         End Select
 
@@ -308,7 +308,7 @@ Partial Public Class Comcheck
                 ' first unit that answers. Connectflg is left unchanged for the addresses after
                 ' it.
                 For i As Integer = 0 To PortPr.MaxNo
-                    OCK.Sdt.strAdr = CType(Chr(32 + CDbl(i.ToString)), String)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
+                    OCK.Sdt.strAdr = Chr(32 + i)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
                     OCK.Sdt.strRecv = SendDT(OCK.Sdt.strAdr, OCK.Sdt.strSub, OCK.Sdt.strCommand.Read, "0000", , 1, OCK.Sdt.strDatanum, OCK.Sdt.strBytenum)
                     OCK.Sdt.GetOK = ComErrMk(OCK.Sdt.strRecv)
                     If OCK.Sdt.GetOK = Ecst._OK Then
@@ -509,7 +509,7 @@ Partial Public Class Comcheck
                 ' number).
                 For JDT_no = 0 To Header.Connect_Max
                     If Demo_Flg = False Then
-                        OCK.Sdt.strAdr = CType(Chr(32 + CDbl(JDT_no.ToString)), String)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
+                        OCK.Sdt.strAdr = Chr(32 + JDT_no)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
 
                         For Each KMK_no In Com_Wrn
                             ' DoEvents lets the cancel flag be set from the window between items.
@@ -639,7 +639,7 @@ Partial Public Class Comcheck
 
             Else                                          '設定対象のセットNoSINGLE         非設定対象はExit Sub
                 ' Single-item mode writes only to unit SetNo.
-                OCK.Sdt.strAdr = CType(Chr(32 + CDbl(SetNo.ToString)), String)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
+                OCK.Sdt.strAdr = Chr(32 + SetNo)   'ｱﾄﾞﾚｽｾｯﾄ 01～99
                 For Each KMK_no In Com_Wrn
                     Application.DoEvents()
 

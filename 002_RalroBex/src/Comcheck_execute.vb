@@ -80,9 +80,9 @@ Partial Public Class Comcheck
 
             If enmRead = KmkR._AllRD Then
                 If Not Header.Demo_Flg Then
-                    ' With a numeric left operand, 32 + "3" adds as numbers, so target 3 gives
-                    ' Chr(35) and target 0 gives a space.
-                    OCK.Sdt.strAdr = Chr(32 + TargetEQNO.ToString)
+                    ' The address is Chr(32 + target), so target 3 gives Chr(35) and target 0
+                    ' gives a space.
+                    OCK.Sdt.strAdr = Chr(32 + TargetEQNO)
                     For Each kmk As Short In Com_Wrn
                         System.Windows.Forms.Application.DoEvents()
                         ' Register 33 is skipped here so that it is sent only from the repeat pass
@@ -225,7 +225,7 @@ Partial Public Class Comcheck
                     Next
                 End If
             Else
-                OCK.Sdt.strAdr = Chr(32 + TargetEQNO.ToString)
+                OCK.Sdt.strAdr = Chr(32 + TargetEQNO)
                 ' In single-item mode, abort leaves with Exit For, and skipped items use Continue
                 ' For instead of Exit Do.
                 For Each kmk As Short In Com_Wrn
@@ -419,7 +419,7 @@ chk_Loop:
                         End If
                         Call Sleep_Run(1)
                         Try
-                            OCK.Sdt.strAdr = Chr(32 + kouteiNo.ToString)
+                            OCK.Sdt.strAdr = Chr(32 + kouteiNo)
                             OCK.strRecv = Comchk.SendDT(OCK.Sdt.strAdr, OCK.Sdt.strSub, OCK.Sdt.strCommand.Read, OCK.Sdt.strKoumoku, "", OCK.Sdt.Retry, OCK.Sdt.strDatanum, OCK.Sdt.strBytenum)
                         Catch ex As Exception
                             '通信エラーが発生した時の処理
