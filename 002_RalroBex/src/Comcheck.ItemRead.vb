@@ -99,7 +99,7 @@ Partial Public Class Comcheck
             ' And binds tighter than Or, so this tests MaxNo = 1, MonStat2 bit 64 or MonStat bit
             ' 16. Any of these gives a single bar.
             If PortPr.MaxNo = 1 Or MonStat2 And 64 Or MonStat And 16 Then
-                Subdisp_Wait.WaitBar.Value = CInt(cProgress)
+                Subdisp_Wait.WaitBar.Value = cProgress
             Else
                 ' Each unit gets 14 steps of the bar, e.g. i = 2 with cProgress = 5 gives 33.
                 Subdisp_Wait.WaitBar.Value = 14 * i + cProgress
@@ -112,7 +112,7 @@ Partial Public Class Comcheck
                     If (RunStat And 256) Then
                         formSubDisp_Copy.pgrProcess.Value = 0
                     Else
-                        formSubDisp_Copy.pgrProcess.Value = CInt(cProgress)
+                        formSubDisp_Copy.pgrProcess.Value = cProgress
                     End If
                     formSubDisp_Copy.pgrProcess.Refresh()
                 End If
@@ -120,7 +120,7 @@ Partial Public Class Comcheck
                     If (RunStat And 256) Then
                         formSubDisp_Copy.pgrProcess.Value = 0
                     Else
-                        formSubDisp_Copy.pgrProcess.Value = CInt(cProgress)
+                        formSubDisp_Copy.pgrProcess.Value = cProgress
                     End If
                     formSubDisp_Copy.pgrProcess.Refresh()
                 End If
