@@ -24,7 +24,6 @@ Partial Public Class Comcheck
         Dim i As Short, j As Short, k As Short, l As Short, m As Short, n As Short
         Dim AdrStart As Short, AdrEnd As Short
         Dim RtnChk As Boolean
-        Dim Port As String
         Dim SendChar As String
         Dim strParityNbit As String
         Dim RECEIVE As String = ""
@@ -38,7 +37,6 @@ Partial Public Class Comcheck
         '=== 2013.09.11 追加 ===
         RtnChk = False
         Application.UseWaitCursor = True
-        Port = Nothing
         BCSPort.Port = "COM1"
         m = 0
         '2013.11.06
@@ -223,8 +221,6 @@ Partial Public Class Comcheck
                                         Call BCSPort.PortClose()            'COMポートのクローズ
                                         ComStat = ComStat And Not 1  ' 通信中
                                         GoTo RETURN_STEP
-                                    Else
-                                        Port = BCSPort.Port
                                     End If
                                 Next
 
@@ -313,9 +309,7 @@ RETURN_STEP:
         ' ComChk_NonC5 tries each system port only once, with fixed settings of 9600 baud, 7 data
         ' bits, even parity, 1 stop bit and address 0. The first port whose reply passes ComErrMk
         ' gives True.
-        Dim ComNo As Byte
         Dim RtnChk As Boolean
-        Dim ComPort As String
         '-----------------------------------------------------
         '機能：通信可能ポート数→最終まで
         '-----------------------------------------------------
@@ -336,7 +330,6 @@ RETURN_STEP:
             BCSPort.PortClose()
         End If
 
-        ComNo = 0
         ' PortPr is reset to the same settings that are tried below, so after a successful check
         ' it describes the link that answered.
         PortPr.SendAdr = 0    '機器アドレス
@@ -348,7 +341,6 @@ RETURN_STEP:
         PortPr.Databit = "7"
 
         RtnChk = False
-        ComPort = Nothing
 
         Try
 
@@ -413,8 +405,6 @@ RETURN_STEP:
                         End If
                         GoTo RETURN_STEP:
 
-                    Else
-                        ComPort = BCSPort.Port
                     End If
                 Else
                     ComStat = ComStat And Not 1   ' 通信中
@@ -472,8 +462,6 @@ RETURN_STEP:
                     OCK.Sdt.strBytenum = ""
             End Select
 
-            Dim ComPort As String
-            ComPort = Nothing
             Try
                 System.Windows.Forms.Application.DoEvents()
                 If Comchk.ComportChk1() Then
@@ -517,7 +505,6 @@ RETURN_STEP:
                         End If
                         Exit For
                     Else
-                        ComPort = BCSPort.Port
                         ' A reply that is not OK skips to the close below and goes on with the
                         ' next unit number.
                         GoTo NEXT_UNIT:
@@ -634,8 +621,6 @@ NEXT_UNIT:
         ' currently lists. Callers use it to decide whether to close the port before switching to
         ' another.
         Dim RtnChk As Boolean = False
-        Dim Port1 As String
-        Port1 = PortPr.Port
 
         Dim j As String
         Dim portcom As String()

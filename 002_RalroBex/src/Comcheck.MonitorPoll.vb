@@ -437,7 +437,6 @@ Partial Public Class Comcheck
     ''' Stops monitoring. The port is closed only when ComportChk1 succeeds and the port is open.
     ''' </summary>
     Public Sub Monitor_Idle()
-        Dim mg As Boolean = False
 
         kihenkoukmk_readflg = False  'モニター開始　通信起動　変更
         doonline_flg = False

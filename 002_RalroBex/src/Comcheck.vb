@@ -62,7 +62,6 @@ Partial Public Class Comcheck
         Const ECK As String = "0102031112"                  'エラー内容格納(設定値チェック時)
         Dim Eck_Adr As String                               'エラーアドレス
         Dim RE_DT As String                                 '返答コマンド確認用
-        Dim Eck_Cd As String
         Dim Eck_Adr_num As UShort
         Dim i As Integer
 
@@ -276,7 +275,6 @@ Partial Public Class Comcheck
         '   戻り値    : True/False
         '*************************************************************************
         Dim Dmd As Boolean
-        Dim CfmData As String               '確認データー
 
         'デマンド実験
         If Demo_Flg Then
@@ -337,7 +335,6 @@ Partial Public Class Comcheck
         '   戻り値    : True/False
         '*************************************************************************
         Dim Dmd As Boolean
-        Dim CfmData As String               '確認データー
 
         'デマンド実験
         If Demo_Flg Then
@@ -481,13 +478,11 @@ Partial Public Class Comcheck
         Dim RDChk As Boolean = False
         Dim JDT_no As Short
         Dim KMK_no As Short
-        Dim Kmk_Chk As Boolean
         Dim KmkMode As KmkR
         ' Prg counts only the items that are actually sent, so skipped items do not advance the
         ' reported progress.
         Dim Prg As Short = 0        '  進捗状況 )  ＯＫよりチェックするため
         Dim cKmk As String
-        Dim g As Integer
 
 
         Try

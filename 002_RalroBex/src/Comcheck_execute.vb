@@ -335,7 +335,6 @@ Partial Public Class Comcheck
     Public Sub AllData_RD(Optional ByVal sKmk As Short = 0)
         Dim kouteiNo As Short
         Dim enmRead As KmkR
-        Dim G_init As Boolean = False
         Dim KmkNo As Short
         Dim i As Short = 0
 
