@@ -274,15 +274,6 @@ Partial Public Class Comcheck
         '             : 
         '   戻り値    : True/False
         '*************************************************************************
-        Dim Dmd As Boolean
-
-        'デマンド実験
-        If Demo_Flg Then
-            Dmd = True
-        Else
-            Dmd = False
-        End If
-
         SetComChk = False
 
         '通信有りをセット
@@ -300,7 +291,7 @@ Partial Public Class Comcheck
             ComStat = ComStat Or E_statCOM.Comm_ware
 
             ' In demo mode no unit is polled and the result stays False.
-            If Dmd = False Then
+            If Demo_Flg = False Then
 
                 ' Addresses 0 to MaxNo are tried with one attempt each, and the scan stops at the
                 ' first unit that answers. Connectflg is left unchanged for the addresses after
@@ -334,15 +325,6 @@ Partial Public Class Comcheck
         '             : 
         '   戻り値    : True/False
         '*************************************************************************
-        Dim Dmd As Boolean
-
-        'デマンド実験
-        If Demo_Flg Then
-            Dmd = True
-        Else
-            Dmd = False
-        End If
-
         SetComChk1 = False
 
         '通信有りをセット
@@ -357,7 +339,7 @@ Partial Public Class Comcheck
         Try
             ComStat = ComStat Or E_statCOM.Comm_ware
 
-            If Dmd = False Then                     'デマンド実験時は無効
+            If Demo_Flg = False Then                'デマンド実験時は無効
                 ' The address, command and retry count are taken from OCK.Sdt, so Protocol_Update1
                 ' or Protocol_Update_USBmode must have filled it first.
                 OCK.Sdt.strRecv = SendDT(OCK.Sdt.strAdr, OCK.Sdt.strSub, OCK.Sdt.strCommand.Read, "0000", , CShort(OCK.Sdt.Retry), OCK.Sdt.strDatanum, OCK.Sdt.strBytenum)
