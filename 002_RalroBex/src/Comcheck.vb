@@ -70,13 +70,13 @@ Partial Public Class Comcheck
             Case 0 'SHINKOプロトコル
                 RE_DT = Left(RecDT, 1)
                 Select Case RE_DT
-                    ' An empty reply or ESC counts as no answer and returns 6, the same value the
-                    ' other branches return for an empty reply.
-                    Case "", Chr(27)
-                        Return 6
-                    Case Chr(6)
+                    ' An empty reply or ESC counts as no answer and returns _NonRespon, the same
+                    ' value the other branches return for an empty reply.
+                    Case "", Chr(ESC)
+                        Return Ecst._NonRespon
+                    Case Chr(ACK)
                         Return E_statErr.Comdat_OK
-                    Case Chr(21)
+                    Case Chr(NAK)
                         Eck_Adr = RecDT.Substring(2, 1)                     'エラーアドレス
                         ' The character after the NAK is a digit from 1 to 5 that picks the error
                         ' in the order listed; any other code is an error of no listed kind.
@@ -93,7 +93,7 @@ Partial Public Class Comcheck
 
                 Select Case RE_DT
                     Case "", " "
-                        Return 6
+                        Return Ecst._NonRespon
                     Case "03", "06", "10"
                         Return E_statErr.Comdat_OK
                     Case "83", "86"
@@ -112,7 +112,7 @@ Partial Public Class Comcheck
             Case 3 ' ModbusNx232M
                 Dim strhex As String = Nothing
                 If IsNothing(RecDT) Or RecDT = "" Then              'タイムアウトチェック&受信データ長チェック
-                    Return 6
+                    Return Ecst._NonRespon
                 ElseIf RecDT.Length < 5 Then
                     Return E_statErr.Protcol_error
                 End If
@@ -130,7 +130,7 @@ Partial Public Class Comcheck
                 Select Case RE_DT
                     Case "", " "                                        'ブランク又はNON
 
-                        Return 6
+                        Return Ecst._NonRespon
                     Case "03", "06", "10"                               '正常処理
                         Return E_statErr.Comdat_OK
                     Case "83", "86", "90"
