@@ -49,7 +49,7 @@ Partial Public Class Comcheck
                 MsgBox(My.Resources.msgbox001 & vbNewLine & My.Resources.msgbox002, MsgBoxStyle.Critical, My.Resources.msg000)
             End If
             CommErrorShow = True
-            ComStat = ComStat And Not (&H2000)
+            ComStat = ComStat And Not (ComSt._Send)
         End If
     End Function
 
@@ -411,10 +411,10 @@ Partial Public Class Comcheck
         'SyncLockで処理をロック-----------------
         SyncLock lockThis
             '受信待機状態へ
-            If (ComStat And &H1) <> &H0 Then
+            If (ComStat And E_statCOM.Comm_ware) <> E_statCOM.Comm_sleep Then
 
             Else
-                ' When bit &H1 of ComStat is clear, the port is closed and reopened on every call.
+                ' When Comm_ware is clear in ComStat, the port is closed and reopened on every call.
                 ' When it is set, the open port is reused.
                 BCSPort.PortClose()             'ポートクローズ
 
