@@ -198,14 +198,14 @@ Partial Public Class Comcheck
 
                     MainDisp.ToolStripStateCom.Text = "NG"
                     MainDisp.ToolStripStateCom.BackColor = Color.Red
-                    If (OckStat And 64) <> 0 Then
+                    If (OckStat And OcSt._KeyOk) <> 0 Then
                         'ｵﾝﾗｲﾝｽﾀｰﾄｸﾘｱ
-                        OckStat = OckStat And Not 64
+                        OckStat = OckStat And Not (OcSt._KeyOk)
                     End If
 
-                    If (OckStat And 128) <> 0 Then
+                    If (OckStat And OcSt._Ok) <> 0 Then
                         'download中は完了となる
-                        OckStat = OckStat And Not 128
+                        OckStat = OckStat And Not (OcSt._Ok)
                     End If
                     chartConnect(Header.ReadNo0) = False
                     Header.ReadNo0 = Header.ReadNo0 + 1       '読込機器番号変更
@@ -232,9 +232,9 @@ Partial Public Class Comcheck
                 If Err.Number = 8018 _
                 OrElse Err.Number = 8021 Then   'ｿｹｯﾄオープンなし
                     Beep()
-                    ComStat = ComStat And Not 8192
-                    ComStat = ComStat Or 4096   'PortClose
-                    MonStat2 = MonStat2 Or 1024   '通信monitor
+                    ComStat = ComStat And (Not ComSt._Send)
+                    ComStat = ComStat Or ComSt._SendRcvErr   'PortClose
+                    MonStat2 = MonStat2 Or MnSt2._MonitorComErr   '通信monitor
                     Header.ReadNo0 = Header.ReadNo0 + 1       '読込機器番号変更
                     If Header.ReadNo0 > Header.Connect_Max Then
                         Header.ReadNo0 = 0
@@ -251,21 +251,21 @@ Partial Public Class Comcheck
 
                 MainDisp.ToolStripStateCom.Text = "NG"
                 MainDisp.ToolStripStateCom.BackColor = Color.Red
-                If (OckStat And 64) <> 0 Then
+                If (OckStat And OcSt._KeyOk) <> 0 Then
                     'ｵﾝﾗｲﾝｽﾀｰﾄｸﾘｱ
-                    OckStat = OckStat And Not 64
+                    OckStat = OckStat And Not (OcSt._KeyOk)
                 End If
 
-                If (OckStat And 128) <> 0 Then
+                If (OckStat And OcSt._Ok) <> 0 Then
                     'download中は完了となる
-                    OckStat = OckStat And Not 128
+                    OckStat = OckStat And Not (OcSt._Ok)
                 End If
                 KmkSet = 0
                 CommState = CState.DOCHECK
 
                 shinkocheck = 0
                 ' Clearing bit 1 makes SendDTComRD close and reopen the port before its next send.
-                ComStat = ComStat And Not 1
+                ComStat = ComStat And (Not ComSt._Cut)
                 Header.ReadNo0 = Header.ReadNo0 + 1       '読込機器番号変更
                 If Header.ReadNo0 > Header.Connect_Max Then
                     Header.ReadNo0 = 0
@@ -309,7 +309,7 @@ Partial Public Class Comcheck
                     Next
 
                     ComStat = ComStat And Not 8
-                    ComStat = ComStat And Not 4096
+                    ComStat = ComStat And Not (ComSt._SendRcvErr)
                     MainDisp.ToolStripStateCom.Text = "OK"
                     MainDisp.ToolStripStateCom.BackColor = comOKColor
 
@@ -323,7 +323,7 @@ Partial Public Class Comcheck
                     ' index 102 and item 75 at index 74.
                     DataKB(Header.ReadNo0, Header.icomm - 1) = False
                     ComStat = ComStat And Not 8
-                    ComStat = ComStat And Not 4096
+                    ComStat = ComStat And Not (ComSt._SendRcvErr)
                     DataRD(Header.ReadNo0, Header.icomm - 1) = Val("&H" & BCSPort.GetNData(Nothing, 1))
 
                     MainDisp.ToolStripStateCom.Text = "OK"
@@ -386,13 +386,13 @@ Partial Public Class Comcheck
 
             ' The port is opened only while ComStat bit 1 is clear. If the open fails, nothing is
             ' sent and "" is returned.
-            If (ComStat And 1) = 0 Then
+            If (ComStat And E_statCOM.Comm_ware) = E_statCOM.Comm_sleep Then
                 'open
                 BCSPort.PortClose()
                 If BCSPort.PortOpen Then
-                    ComStat = ComStat Or 1
+                    ComStat = ComStat Or E_statCOM.Comm_ware
                 Else
-                    ComStat = ComStat And Not 1
+                    ComStat = ComStat And Not (E_statCOM.Comm_ware)
 
                     Return ""
 
