@@ -93,17 +93,17 @@ Partial Public Class Comcheck
                             Do
 
                                 '中止が指令されているかを確認する
-                                If (RunStat And 256) Then
+                                If (RunStat And E_statOPR.SetCancel_ware) Then
                                     ' The abort bit is cleared before leaving, so the next run
                                     ' does not stop at once.
-                                    RunStat = RunStat And Not 256
+                                    RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                                     Exit Try
                                 End If
 
                                 '通信フラグのチェック
-                                If (ComStat And 1) = 0 Then Exit Sub
+                                If (ComStat And E_statCOM.Comm_ware) = E_statCOM.Comm_sleep Then Exit Sub
                                 'エラーフラグが発生したら表示をしてから終了する
-                                If (ComStat And 512) Then
+                                If (ComStat And E_statCOM.Comerror_ware) Then
 
                                     If errorno > 0 Then
                                         thread.Start()
@@ -120,7 +120,7 @@ Partial Public Class Comcheck
                                 ' progress count covers the items actually sent.
                                 Select Case Com_Kmk(kmk)
                                     Case "00E7"
-                                        If SETTYPENew(TargetEQNO) And 16 Then
+                                        If SETTYPENew(TargetEQNO) And SetSetNoBit._bit4 Then
                                             Kmk_Nmb += 1
                                         Else
                                             Exit Do
@@ -167,13 +167,13 @@ Partial Public Class Comcheck
                                     Sleep_Run(1)
                                     If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, False, False, 255, 0, 0) = False Then
                                         If writting_comerror = True Then
-                                            ' This path leaves with error bit 512 set but without
+                                            ' This path leaves with Comerror_ware set but without
                                             ' starting the message thread, unlike the flag check
                                             ' above.
-                                            ComStat = ComStat Or 512
-                                            OckStat = OckStat And Not 2048
-                                            MonStat = MonStat And Not 32
-                                            RunStat = RunStat And Not 256
+                                            ComStat = ComStat Or E_statCOM.Comerror_ware
+                                            OckStat = OckStat And Not (E_statOck.Ck)
+                                            MonStat = MonStat And Not (E_statWin.Ck)
+                                            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                                             Exit Sub
                                         Else
                                             'ここにはいらない
@@ -201,10 +201,10 @@ Partial Public Class Comcheck
                                         End If
                                     Else
                                         If writting_comerror Then
-                                            ComStat = ComStat Or 512
-                                            OckStat = OckStat And Not 2048
-                                            MonStat = MonStat And Not 32
-                                            RunStat = RunStat And Not 256
+                                            ComStat = ComStat Or E_statCOM.Comerror_ware
+                                            OckStat = OckStat And Not (E_statOck.Ck)
+                                            MonStat = MonStat And Not (E_statWin.Ck)
+                                            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                                             Exit Sub
                                         Else
                                             ' On a failure without writting_comerror, progress is
@@ -231,12 +231,12 @@ Partial Public Class Comcheck
                 For Each kmk As Short In Com_Wrn
                     System.Windows.Forms.Application.DoEvents()
                     '中止が指令されているかを確認する
-                    If (RunStat And 256) Then
-                        RunStat = RunStat And Not 256
+                    If (RunStat And E_statOPR.SetCancel_ware) Then
+                        RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                         Exit For
                     End If
                     '通信フラグのチェック
-                    If (ComStat And 1) = 0 Then Exit Sub
+                    If (ComStat And E_statCOM.Comm_ware) = E_statCOM.Comm_sleep Then Exit Sub
 
                     '設定がないならスキップ
                     If UseKmkChk(TargetEQNO, kmk, sKmk, enmRead, True) = False Then Continue For
@@ -246,7 +246,7 @@ Partial Public Class Comcheck
                     End If
                     Select Case Com_Kmk(kmk)
                         Case "00E7"
-                            If SETTYPENew(TargetEQNO) And 16 Then
+                            If SETTYPENew(TargetEQNO) And SetSetNoBit._bit4 Then
                                 Kmk_Nmb += 1
                             Else
                                 Continue For
@@ -275,10 +275,10 @@ Partial Public Class Comcheck
                         Sleep_Run(1)
                         If OneKmkSet(TargetEQNO, kmk, Com_Kmk(kmk), OCK.Sdt.strData, False, False, 255, 0, 0) = False Then
                             If writting_comerror = True Then
-                                ComStat = ComStat Or 512
-                                OckStat = OckStat And Not 2048
-                                MonStat = MonStat And Not 32
-                                RunStat = RunStat And Not 256
+                                ComStat = ComStat Or E_statCOM.Comerror_ware
+                                OckStat = OckStat And Not (E_statOck.Ck)
+                                MonStat = MonStat And Not (E_statWin.Ck)
+                                RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                                 Exit Sub
                             Else
                                 'ここにはいらない
@@ -306,24 +306,24 @@ Partial Public Class Comcheck
                             ' Unlike the all-items branch, a write error here does not end the
                             ' loop. The remaining items are still tried.
                             If writting_comerror Then
-                                ComStat = ComStat Or 512
-                                OckStat = OckStat And Not 2048
-                                MonStat = MonStat And Not 32
-                                RunStat = RunStat And Not 256
+                                ComStat = ComStat Or E_statCOM.Comerror_ware
+                                OckStat = OckStat And Not (E_statOck.Ck)
+                                MonStat = MonStat And Not (E_statWin.Ck)
+                                RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                             End If
                         End If
                     End If
                 Next
             End If
         Catch ex As Exception
-            ' The exception is not rethrown. Only error bit 512 records it.
-            ComStat = ComStat Or 512
+            ' The exception is not rethrown. Only Comerror_ware records it.
+            ComStat = ComStat Or E_statCOM.Comerror_ware
         Finally
             ' Finally runs on every exit, including Exit Sub and Exit Try, so these bits are
             ' always cleared on return.
-            MonStat = MonStat And Not 32
-            OckStat = OckStat And Not 2048
-            RunStat = RunStat And Not 256
+            MonStat = MonStat And Not (E_statWin.Ck)
+            OckStat = OckStat And Not (E_statOck.Ck)
+            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
         End Try
     End Sub
 
@@ -389,13 +389,13 @@ Partial Public Class Comcheck
                             If RunStat And 128 Then
                                 Exit Sub
                             End If
-                        ElseIf (RunStat And 256) Then
-                            RunStat = RunStat And Not 256
+                        ElseIf (RunStat And E_statOPR.SetCancel_ware) Then
+                            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                             Exit Do
                         End If
 
                         '通信フラグのチェック
-                        If (ComStat And 1) = 0 Then Exit Sub
+                        If (ComStat And E_statCOM.Comm_ware) = E_statCOM.Comm_sleep Then Exit Sub
 
 ' Items that UseKmkChk rejects are stepped over before the AdrNo_all check, so the count i covers
 ' only items that are read.
@@ -436,8 +436,8 @@ chk_Loop:
                             reading_comerror = True
                             ComStat = ComStat Or 256
                             MonStat = MonStat And Not 16
-                            OckStat = OckStat And Not 2048
-                            RunStat = RunStat And Not 256
+                            OckStat = OckStat And Not (E_statOck.Ck)
+                            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
                             Exit Sub
                         ElseIf OCK.GetOK = Ecst._OK Then
                             reading_comerror = False
@@ -487,8 +487,8 @@ chk_Loop:
             ComStat = ComStat Or 256
         Finally
             MonStat = MonStat And Not 16
-            OckStat = OckStat And Not 2048
-            RunStat = RunStat And Not 256
+            OckStat = OckStat And Not (E_statOck.Ck)
+            RunStat = RunStat And Not (E_statOPR.SetCancel_ware)
             ' Count is reset on every return, including the Exit Sub paths.
             Count = 0
         End Try
