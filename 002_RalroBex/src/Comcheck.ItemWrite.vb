@@ -17,41 +17,41 @@ Partial Public Class Comcheck
         Loop While MainDisp.comTimerFlag
 
         Dim ret As Boolean = False
-        ' Each skip branch below returns True without sending anything and clears bit 64 of
+        ' Each skip branch below returns True without sending anything and clears CST_ERRB6 in
         ' ComStat, so callers treat a refused setting as done.
         If DataRD(iNo, 80) > 2 AndAlso (sKmk = Com_Kmk(72) Or sKmk = Com_Kmk(108)) Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf (STATUS(iNo) And &H200) <> 0 AndAlso sKmk <> Com_Kmk(33) AndAlso sKmk <> Com_Kmk(45) AndAlso _
                 sKmk <> Com_Kmk(118) AndAlso sKmk <> Com_Kmk(119) AndAlso sKmk <> Com_Kmk(139) Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf (STATUS(iNo) And &H200) <> 0 AndAlso (STATUS(iNo) And &H400) = 0 AndAlso sKmk = Com_Kmk(33) AndAlso DataRD(iNo, 34) <> 0 AndAlso (SendDT2 = "0001" Or SendDT2 = "0002") Then
             ret = True
-            ComStat = ComStat And Not 64
+            ComStat = ComStat And Not CST_ERRB6
         ElseIf (STATUS(iNo) And &H200) <> 0 AndAlso (STATUS(iNo) And &H400) <> 0 AndAlso sKmk = Com_Kmk(33) AndAlso _
              DataRD(iNo, 34) <> 0 AndAlso (SendDT2 = "0001" Or SendDT2 = "0002") Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf (STATUS(iNo) And &H200) <> 0 AndAlso _
              sKmk = Com_Kmk(33) AndAlso DataRD(iNo, 34) = 0 AndAlso DataRD(iNo, 32) = 1 AndAlso (SendDT2 = "0000" Or SendDT2 = "0001" Or SendDT2 = "0002") Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf (STATUS2(iNo) And &H400) <> 0 AndAlso (sKmk = Com_Kmk(33) Or sKmk = Com_Kmk(102)) Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf (STATUS2(iNo) And &H200) <> 0 AndAlso (sKmk = Com_Kmk(33) Or sKmk = Com_Kmk(102)) Then
             ret = True
-            ComStat = ComStat And Not 64
+            ComStat = ComStat And Not CST_ERRB6
         ElseIf sKmk = Com_Kmk(33) AndAlso DataRD(iNo, 34) = 0 AndAlso DataRD(iNo, 32) = 0 AndAlso (SendDT2 = "0000" Or SendDT2 = "0002") Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf DataRD(iNo, 101) = 2 AndAlso sKmk = Com_Kmk(33) AndAlso DataRD(iNo, 138) = 0 AndAlso OCK.Sdt.shtData <> 0 Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         ElseIf DataRD(iNo, 101) = 2 AndAlso sKmk = Com_Kmk(102) AndAlso DataRD(iNo, 138) = 1 AndAlso (SendDT2 = "0002") Then
             ret = True
-            ComStat = ComStat And Not 64 '##############################
+            ComStat = ComStat And Not CST_ERRB6 '##############################
         Else
             ' While STATUS2 bit &H100 is set, item 33 goes on to the checks below only with
             ' "0000". The other listed items return at once as skipped.
@@ -60,22 +60,22 @@ Partial Public Class Comcheck
                     If (SendDT2 = "0000") Then
                     Else
                         ret = True
-                        ComStat = ComStat And Not 64 '##############################
+                        ComStat = ComStat And Not CST_ERRB6 '##############################
                         Return ret
                     End If
                 Else
                     ret = True
-                    ComStat = ComStat And Not 64 '##############################
+                    ComStat = ComStat And Not CST_ERRB6 '##############################
                     Return ret
                 End If
             End If
 
             If DataRD(iNo, 134) < 4 AndAlso (sKmk = Com_Kmk(115) Or sKmk = Com_Kmk(116) Or sKmk = Com_Kmk(117)) Then
                 ret = True
-                ComStat = ComStat And Not 64 '##############################
+                ComStat = ComStat And Not CST_ERRB6 '##############################
             ElseIf DataRD(iNo, 134) > 5 AndAlso DataRD(iNo, 114) = 1 AndAlso sKmk = Com_Kmk(33) AndAlso (SendDT2 = "0002") Then
                 ret = True
-                ComStat = ComStat And Not 64 '##############################
+                ComStat = ComStat And Not CST_ERRB6 '##############################
             Else
                 ' The timeout is restored before every send, so a longer timeout set elsewhere
                 ' never carries into this write.
@@ -122,7 +122,7 @@ Partial Public Class Comcheck
                 If OCK.GetOK = Ecst._NonRespon Then
                     If sKmk = Com_Kmk(140) Then
                         ret = True
-                        ComStat = ComStat And Not 64 '##############################
+                        ComStat = ComStat And Not CST_ERRB6 '##############################
                     Else
                         writting_comerror = True '##############################
                     End If
@@ -221,18 +221,18 @@ Partial Public Class Comcheck
                                     End If
                             End Select
                         Else
-                            ' A failed read-back leaves bit &H40 set and the write unconfirmed.
-                            ComStat = ComStat Or &H40
+                            ' A failed read-back leaves CST_ERRB6 set and the write unconfirmed.
+                            ComStat = ComStat Or CST_ERRB6
                             Return ret
                         End If
                     End If
 
                     ret = True
-                    ComStat = ComStat And Not 64 '##############################
+                    ComStat = ComStat And Not CST_ERRB6 '##############################
                 ElseIf OCK.GetOK >= 1 Then
                     ' Device error. errorno is incremented before the store, so each record goes
                     ' into the next slot and every error array needs room for it.
-                    ComStat = ComStat Or &H40 Or &H200
+                    ComStat = ComStat Or CST_ERRB6 Or E_statCOM.Comerror_ware
                     errorno += 1
                     errorcode(errorno) = OCK.GetOK
                     errorkmkstt(errorno) = sttKmk
