@@ -53,11 +53,11 @@ Partial Public Class Comcheck
                         ' read function 03. Protocol 1 or any other value leaves strCommand.Read
                         ' as it was.
                         Select Case BCSPort.SelectProtocol
-                            Case Is = 0
+                            Case Is = DorreZo.ProtStat._Proly1
                                 OCK.Sdt.strCommand.Read = "$"
-                            Case Is = 2
+                            Case Is = DorreZo.ProtStat._DTComOLD
                                 OCK.Sdt.strCommand.Read = "03"
-                            Case Is = 3
+                            Case Is = DorreZo.ProtStat._DTCom
                                 OCK.Sdt.strCommand.Read = "03"   'MODBUS
                             Case Is = 1
                         End Select
@@ -65,11 +65,11 @@ Partial Public Class Comcheck
                     Case 5 To 13
                         ' As above, except protocol 0 sends " " for single-word reads.
                         Select Case BCSPort.SelectProtocol
-                            Case Is = 0
+                            Case Is = DorreZo.ProtStat._Proly1
                                 OCK.Sdt.strCommand.Read = " "
-                            Case Is = 2
+                            Case Is = DorreZo.ProtStat._DTComOLD
                                 OCK.Sdt.strCommand.Read = "03"
-                            Case Is = 3
+                            Case Is = DorreZo.ProtStat._DTCom
                                 OCK.Sdt.strCommand.Read = "03"   'MODBUS
                             Case Is = 4
                         End Select

@@ -75,7 +75,7 @@ Partial Public Class Comcheck
                     End If
 
                     Select Case BCSPort.SelectProtocol
-                        Case 0
+                        Case DorreZo.ProtStat._Proly1
                             ' Right("0000" & Hex(18), 4) gives "0012" (18 words) and Right("00" &
                             ' Hex(36), 2) gives "24" (36 bytes, two per word), matching the 18
                             ' fields parsed below.
@@ -83,11 +83,11 @@ Partial Public Class Comcheck
                                                       , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
                         Case 1
 
-                        Case 2
+                        Case DorreZo.ProtStat._DTComOLD
                             OCK.strRecv = SendDTComRD(OCK.Sdt.strAdr, OCK.Sdt.strSub, "03", Header.Com_Koumoku, "", OCK.Sdt.Retry _
                                                       , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
 
-                        Case 3
+                        Case DorreZo.ProtStat._DTCom
                             OCK.strRecv = SendDTComRD(OCK.Sdt.strAdr, OCK.Sdt.strSub, "03", Header.Com_Koumoku, "", OCK.Sdt.Retry _
                                                       , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
 
@@ -115,13 +115,13 @@ Partial Public Class Comcheck
                             Select Case BCSPort.SelectProtocol
                                 'TEMP,SV2,SV3,SV4
 
-                                Case 0  'Protocolコマンド
+                                Case DorreZo.ProtStat._Proly1  'Protocolコマンド
 
                                     OCK.strRecv = SendDTComRD(OCK.Sdt.strAdr, OCK.Sdt.strSub, "$", Header.Com_Koumoku, "", OCK.Sdt.Retry _
                                                               , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
                                 Case 1  'Default
 
-                                Case 2, 3
+                                Case DorreZo.ProtStat._DTComOLD, DorreZo.ProtStat._DTCom
                                     OCK.strRecv = SendDTComRD(OCK.Sdt.strAdr, OCK.Sdt.strSub, "03", Header.Com_Koumoku, "", OCK.Sdt.Retry _
                                                               , Right("0000" & Hex(18), 4), Right("00" & Hex(36), 2))
                             End Select

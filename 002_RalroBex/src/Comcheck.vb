@@ -67,7 +67,7 @@ Partial Public Class Comcheck
 
         ComErrMk = E_statErr.Comdat_OK
         Select Case BCSPort.SelectProtocol
-            Case 0 'SHINKOプロトコル
+            Case DorreZo.ProtStat._Proly1 'SHINKOプロトコル
                 RE_DT = Left(RecDT, 1)
                 Select Case RE_DT
                     ' An empty reply or ESC counts as no answer and returns _NonRespon, the same
@@ -85,7 +85,7 @@ Partial Public Class Comcheck
                         Return E_statErr.Protcol_error
                 End Select
 
-            Case 2 'MODBUS-RTU
+            Case DorreZo.ProtStat._DTComOLD 'MODBUS-RTU
 
                 ' Mid is 1-based, so this reads characters 4-5 of the reply. The error code below
                 ' is read from 0-based index 5, the two characters right after these.
@@ -109,7 +109,7 @@ Partial Public Class Comcheck
                         Return E_statErr.Protcol_error
                 End Select
 
-            Case 3 ' ModbusNx232M
+            Case DorreZo.ProtStat._DTCom ' ModbusNx232M
                 Dim strhex As String = Nothing
                 If IsNothing(RecDT) Or RecDT = "" Then              'タイムアウトチェック&受信データ長チェック
                     Return Ecst._NonRespon
