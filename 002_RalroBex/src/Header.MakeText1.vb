@@ -6,47 +6,47 @@ Partial Module Header
     Public Function MakeText1(ByVal nCom As Short, ByVal Data As Short, Optional ByVal GrpBit As Boolean = False) As String
 
         Dim strData As String
-        Dim nLoop As Integer, nGrp, nPoint As Short
-        Dim PointTbl(31) As Short
+        Dim nLoop As Integer, nGrp, SelMsgBase As Short
+        Dim BaseIndex(31) As Short
         Dim sKey() As String = {"selmsg"}
         Dim fn As String
         Dim fn_Ten As String
         Dim Decorder As Short
         'DecorderTable
-        PointTbl(0) = 0 '1,0
-        PointTbl(1) = 179 '1,1
-        PointTbl(2) = 185 '1,2
-        PointTbl(3) = 9 '1,3(H)
-        PointTbl(4) = 45 '1,31(H)
-        PointTbl(5) = 0
-        PointTbl(6) = 0
-        PointTbl(7) = 64 '2,3
-        PointTbl(8) = 93 '2,31(H)
-        PointTbl(9) = 0
-        PointTbl(10) = 0
-        PointTbl(11) = 80
-        PointTbl(12) = 197 '3,3
-        PointTbl(13) = 97 '4,3(H)
-        PointTbl(14) = 167 '5,3
-        PointTbl(15) = 195 '5,30
-        PointTbl(16) = 173
-        PointTbl(17) = 175
-        PointTbl(18) = 177
-        PointTbl(19) = 116
-        PointTbl(20) = 118
-        PointTbl(21) = 122
-        PointTbl(22) = 125
-        PointTbl(23) = 90
-        PointTbl(24) = 95
-        PointTbl(25) = 100
-        PointTbl(26) = 128
-        PointTbl(27) = 130
-        PointTbl(28) = 135
-        PointTbl(29) = 147
-        PointTbl(30) = 102
-        PointTbl(31) = 169
+        BaseIndex(0) = 0 '1,0
+        BaseIndex(1) = 179 '1,1
+        BaseIndex(2) = 185 '1,2
+        BaseIndex(3) = 9 '1,3(H)
+        BaseIndex(4) = 45 '1,31(H)
+        BaseIndex(5) = 0
+        BaseIndex(6) = 0
+        BaseIndex(7) = 64 '2,3
+        BaseIndex(8) = 93 '2,31(H)
+        BaseIndex(9) = 0
+        BaseIndex(10) = 0
+        BaseIndex(11) = 80
+        BaseIndex(12) = 197 '3,3
+        BaseIndex(13) = 97 '4,3(H)
+        BaseIndex(14) = 167 '5,3
+        BaseIndex(15) = 195 '5,30
+        BaseIndex(16) = 173
+        BaseIndex(17) = 175
+        BaseIndex(18) = 177
+        BaseIndex(19) = 116
+        BaseIndex(20) = 118
+        BaseIndex(21) = 122
+        BaseIndex(22) = 125
+        BaseIndex(23) = 90
+        BaseIndex(24) = 95
+        BaseIndex(25) = 100
+        BaseIndex(26) = 128
+        BaseIndex(27) = 130
+        BaseIndex(28) = 135
+        BaseIndex(29) = 147
+        BaseIndex(30) = 102
+        BaseIndex(31) = 169
 
-        ' The mask keeps five bits (8 to 12), which gives one group per PointTbl slot, 0 to 31.
+        ' The mask keeps five bits (8 to 12), which gives one group per BaseIndex slot, 0 to 31.
         nGrp = RollRight(Com_Sbt(nCom) And &H1F00, 8)
         strData = vbNullString
 
@@ -266,35 +266,35 @@ Partial Module Header
         ' This is the base message number for the group. The key is "Selmsg" followed by base +
         ' Data in three digits. For example, group 1 with Data 2 gives 179 + 2, which is
         ' "Selmsg181".
-        nPoint = PointTbl(nGrp)
+        SelMsgBase = BaseIndex(nGrp)
         Select Case nCom
 
             ' nCom 33 uses base &HB6 unless OCK.PID equals Ecst._ATStat.
             Case 33
                 If OCK.PID <> Ecst._ATStat Then
-                    nPoint = &HB6
+                    SelMsgBase = &HB6
                 End If
 
             Case 107
                 '2016.4.6
                 If Val(DataRD(ReadNo1, 83)) = 18 AndAlso Val(DataRD(ReadNo1, 84)) <> 18 Then
-                    nPoint = 191
+                    SelMsgBase = 191
                 ElseIf (OPUSENew(ReadNo1) And &H2) = 0 AndAlso Val(DataRD(ReadNo1, 83)) = 18 AndAlso Val(DataRD(ReadNo1, 84)) = 18 Then
-                    nPoint = 191
+                    SelMsgBase = 191
 
                 ElseIf (OPUSENew(ReadNo1) And &H2) <> 0 AndAlso Val(DataRD(ReadNo1, 83)) <> 18 AndAlso Val(DataRD(ReadNo1, 84)) = 18 Then
-                    nPoint = 193
+                    SelMsgBase = 193
 
                 Else
-                    nPoint = 169
+                    SelMsgBase = 169
                 End If
 
 
         End Select
-        ' For nCom 107, these branch conditions repeat the ones above that chose nPoint, and the
-        ' two must stay in step. In the first three branches Data is ignored: DataRD(ReadNo1, 106)
-        ' alone picks message nPoint or nPoint + 1. The third branch tests for 0 or 1, the first
-        ' two for 0 or 2.
+        ' For nCom 107, these branch conditions repeat the ones above that chose SelMsgBase, and
+        ' the two must stay in step. In the first three branches Data is ignored: DataRD(ReadNo1,
+        ' 106) alone picks message SelMsgBase or SelMsgBase + 1. The third branch tests for 0 or 1,
+        ' the first two for 0 or 2.
         Select Case nCom
             Case 107
                 '2016.4.6
@@ -303,14 +303,14 @@ Partial Module Header
                     If (Val(DataRD(ReadNo1, 106)) = 0 Or Val(DataRD(ReadNo1, 106)) = 2) Then
                         ' GetString returns Nothing for a key missing from the resources, so the
                         ' text falls back to empty instead of failing.
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000"))
                         Else
                             strData = ""
                         End If
                     Else
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000"))
                         Else
                             strData = ""
                         End If
@@ -319,14 +319,14 @@ Partial Module Header
                     '2017.12.5
                 ElseIf (OPUSENew(ReadNo1) And &H2) = 0 AndAlso Val(DataRD(ReadNo1, 83)) = 18 AndAlso Val(DataRD(ReadNo1, 84)) = 18 Then
                     If (Val(DataRD(ReadNo1, 106)) = 0 Or Val(DataRD(ReadNo1, 106)) = 2) Then
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000"))
                         Else
                             strData = ""
                         End If
                     Else
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000"))
                         Else
                             strData = ""
                         End If
@@ -334,22 +334,22 @@ Partial Module Header
 
                 ElseIf (OPUSENew(ReadNo1) And &H2) <> 0 AndAlso Val(DataRD(ReadNo1, 83)) <> 18 AndAlso Val(DataRD(ReadNo1, 84)) = 18 Then
                     If (Val(DataRD(ReadNo1, 106)) = 0 Or Val(DataRD(ReadNo1, 106)) = 1) Then
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase, "000"))
                         Else
                             strData = ""
                         End If
                     Else
-                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000")) Is Nothing Then
-                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + 1, "000"))
+                        If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000")) Is Nothing Then
+                            strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + 1, "000"))
                         Else
                             strData = ""
                         End If
                     End If
 
                 Else
-                    If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + Data, "000")) Is Nothing Then
-                        strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + Data, "000"))
+                    If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + Data, "000")) Is Nothing Then
+                        strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + Data, "000"))
                     Else
                         strData = ""
                     End If
@@ -360,8 +360,8 @@ Partial Module Header
 
             Case Else
 
-                If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + Data, "000")) Is Nothing Then
-                    strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(nPoint + Data, "000"))
+                If Not My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + Data, "000")) Is Nothing Then
+                    strData = My.Resources.ResourceManager.GetString("Selmsg" & VB.Format$(SelMsgBase + Data, "000"))
                 Else
                     strData = ""
                 End If
