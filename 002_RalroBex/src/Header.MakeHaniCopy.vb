@@ -92,13 +92,11 @@ Partial Module Header
                             If nCom = 39 Or nCom = 51 Then
                                 OCK.SHI.LowSet = MakeText(nCom, Com_Min(nCom), False)
                                 OCK.SHI.HightSet = MakeText(nCom, Com_Max(nCom), False)
-                                Second1 = "0.5" & My.Resources.msg062 & "1 " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                                MakeHani = Second1
+                                MakeHani = "0.5" & My.Resources.msg062 & "1 " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             Else
                                 OCK.SHI.LowSet = MakeText(nCom, Com_Min(nCom), False)
                                 OCK.SHI.HightSet = MakeText(nCom, Com_Max(nCom), False)
-                                Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                                MakeHani = Second1
+                                MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End If
                         Case Else
                             ' Here work is the nonzero field under mask &H1F00 and indexes the
@@ -150,8 +148,7 @@ Partial Module Header
                         OCK.SHI.HightSet = RangeLow
                         OCK.SHI.LowSet = RangeHigh
                     End If
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                     If nCom = 123 Then
                         ' Six labels, index 0 to 5, step from HightSet down to LowSet in fifths:
                         ' 100 and 0 give 100, 80, 60, 40, 20, 0. ziku_lbl must have at least six
@@ -167,23 +164,19 @@ Partial Module Header
                     ' same test for a top of 105, and kinds 5 and 6 use &H60 equal to &H40.
                     OCK.SHI.LowSet = IIf((SETTYPE(SetNo) And &H18) = &H10, -5, 0)
                     OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 39), False)
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 4 '2bH 1a
                     OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 40), False)
                     OCK.SHI.HightSet = IIf((SETTYPE(SetNo) And &H18) = &H10, 105, 100)
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 5 '2cH 1a
                     OCK.SHI.LowSet = IIf((SETTYPE(SetNo) And &H60) = &H40, -5, 0)
                     OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, &H33), False)
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 6   '2dH 1a
                     OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 52), False)
                     OCK.SHI.HightSet = IIf((SETTYPE(SetNo) And &H60) = &H40, 105, 100)
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 7 '41H 1a
                     ' OPUSE bit &H100 selects the form that shows the negative and positive spans
                     ' together. Without it only the span from fields 39 and 40 is shown.
@@ -306,8 +299,7 @@ Partial Module Header
                         OCK.SHI.LowSet = 0
                     End If
                     OCK.SHI.DigitSet = 1
-                    Second1 = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                 Case 9  'SPAN出力 00     [2].b4-b6  3bit 30
                     Select Case OCK.UDS.sensor
                         Case 0, 2, 3, 4, 5, 6, 8, 9, 10, 13, 14 '.tc,cday,mday,tday,fday,iday,cmon,mmon,year,cyear,myear
@@ -324,8 +316,7 @@ Partial Module Header
                             OCK.SHI.DigitSet = 1
                     End Select
                     OCK.SHI.LowSet = 0
-                    Second1 = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
-                    MakeHani = Second1
+                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 10 'ベースライン単位
                     ' Sensor codes above 29 get a fixed 0.0 to 1000.0. The rest run from 0 up to
                     ' OCK.UDS.InputSpan with the stored decimals. Kind 29 repeats this rule.
