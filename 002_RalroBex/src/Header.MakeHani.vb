@@ -24,7 +24,6 @@ Partial Module Header
         Dim zikansechm As String
         Dim msgstr() As String
         Dim mscnt As Short
-        Dim res As Resources.ResourceManager
         Dim TMPecst, TMPecst10, TMPecst1_3, TMPecstRO As Var_declare.Ecst
         Dim DisFmt() As String
 
@@ -176,7 +175,6 @@ Partial Module Header
                             th = String.Concat(msgstr)
                         End If
                     Case Else
-                        res = My.Resources.ResourceManager
                         mscnt = KeihouHani1(cntData)
                         ' These overrides run after the table lookup and replace its value for the
                         ' listed commands.
@@ -203,8 +201,7 @@ Partial Module Header
                         ' The key is "btn" plus mscnt padded to three digits: mscnt 81 gives
                         ' "btn081" and &H80 gives "btn128". ResourceManager.GetString returns
                         ' Nothing for a key it cannot find, and th then stays Nothing.
-                        th = res.GetString("btn" & Format(mscnt, "000"))
-                        res = Nothing
+                        th = My.Resources.ResourceManager.GetString("btn" & Format(mscnt, "000"))
 
                 End Select
                 Case 1S

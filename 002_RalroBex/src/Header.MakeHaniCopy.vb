@@ -122,12 +122,10 @@ Partial Module Header
                                 Case 64 'SetVALUE
                                     BtnNo = &H40
                             End Select
-                            Dim resources As System.Resources.ResourceManager = My.Resources.ResourceManager
                             ' The key is "btn" plus the three-digit code, so 33 gives "btn033".
                             ' GetString returns Nothing when no such key exists, and that Nothing
                             ' becomes the result.
-                            MakeHani = resources.GetString("btn" & Format(BtnNo, "000"))
-                            resources = Nothing
+                            MakeHani = My.Resources.ResourceManager.GetString("btn" & Format(BtnNo, "000"))
                     End Select
                 Case 1 '29H 1a
                     ' Kinds 1 and 22 both use KeihouHaniChk, with 84 and 85 respectively, and set
