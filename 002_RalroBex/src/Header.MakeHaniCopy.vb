@@ -20,7 +20,7 @@ Partial Module Header
 
         Dim MakeHani As String = Nothing
 
-        Dim Second1, Second2 As String
+        Dim Min, Sec As String
         Dim DigitFMT As String
         Dim work As Short
 
@@ -33,13 +33,13 @@ Partial Module Header
                 ' Com_Max is split by 60 into two zero-padded parts, so 125 gives "02:05". The
                 ' lower end is always the fixed "00:00", not Com_Min. Values of 6000 and above
                 ' give three digits before the colon.
-                Second1 = Format(Com_Max(nCom) \ 60, "00")
-                Second2 = Format(Com_Max(nCom) Mod 60, "00")
-                MakeHani = "----" & My.Resources.msg062 & "00:00 " & My.Resources.msg038 & " " & Second1 & ":" & Second2 '00:00 ~ の変更に対応
+                Min = Format(Com_Max(nCom) \ 60, "00")
+                Sec = Format(Com_Max(nCom) Mod 60, "00")
+                MakeHani = "----" & My.Resources.msg062 & "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
             Else
-                Second1 = Format(Com_Max(nCom) \ 60, "00")
-                Second2 = Format(Com_Max(nCom) Mod 60, "00")
-                MakeHani = "00:00 " & My.Resources.msg038 & " " & Second1 & ":" & Second2 '00:00 ~ の変更に対応
+                Min = Format(Com_Max(nCom) \ 60, "00")
+                Sec = Format(Com_Max(nCom) Mod 60, "00")
+                MakeHani = "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
             End If
         Else
 
