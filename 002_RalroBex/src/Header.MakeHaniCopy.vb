@@ -18,7 +18,7 @@ Partial Module Header
         ' read, because field 0 builds a numeric range instead.
         Dim hani06() As Short = {0, 33, 81, 72, 75, 0, 0, 61, 45, 0, 0, 99, 127, 102, 0, 0, 58, 90, 101, 88, 91, 95, 97, 49, 100, 108, 94, 0, 82, 84, 118, 107}		'05H 06H 18kei
 
-        Dim MakeHani As String = Nothing
+        Dim HaniText As String = Nothing
 
         Dim Min, Sec As String
         Dim DigitFMT As String
@@ -35,11 +35,11 @@ Partial Module Header
                 ' give three digits before the colon.
                 Min = Format(Com_Max(nCom) \ 60, "00")
                 Sec = Format(Com_Max(nCom) Mod 60, "00")
-                MakeHani = "----" & My.Resources.msg062 & "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
+                HaniText = "----" & My.Resources.msg062 & "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
             Else
                 Min = Format(Com_Max(nCom) \ 60, "00")
                 Sec = Format(Com_Max(nCom) Mod 60, "00")
-                MakeHani = "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
+                HaniText = "00:00 " & My.Resources.msg038 & " " & Min & ":" & Sec '00:00 ~ の変更に対応
             End If
         Else
 
@@ -92,11 +92,11 @@ Partial Module Header
                             If nCom = 39 Or nCom = 51 Then
                                 OCK.SHI.LowSet = MakeText(nCom, Com_Min(nCom), False)
                                 OCK.SHI.HightSet = MakeText(nCom, Com_Max(nCom), False)
-                                MakeHani = "0.5" & My.Resources.msg062 & "1 " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                HaniText = "0.5" & My.Resources.msg062 & "1 " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             Else
                                 OCK.SHI.LowSet = MakeText(nCom, Com_Min(nCom), False)
                                 OCK.SHI.HightSet = MakeText(nCom, Com_Max(nCom), False)
-                                MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End If
                         Case Else
                             ' Here work is the nonzero field under mask &H1F00 and indexes the
@@ -125,12 +125,12 @@ Partial Module Header
                             ' The key is "btn" plus the three-digit code, so 33 gives "btn033".
                             ' GetString returns Nothing when no such key exists, and that Nothing
                             ' becomes the result.
-                            MakeHani = My.Resources.ResourceManager.GetString("btn" & Format(BtnNo, "000"))
+                            HaniText = My.Resources.ResourceManager.GetString("btn" & Format(BtnNo, "000"))
                     End Select
                 Case 1 '29H 1a
                     ' Kinds 1 and 22 both use KeihouHaniChk, with 84 and 85 respectively, and set
                     ' nothing else here.
-                    MakeHani = KeihouHaniChk(84, nDigatSet, DigitFMT)
+                    HaniText = KeihouHaniChk(84, nDigatSet, DigitFMT)
                 Case 2 '28H 1a
                     Dim RangeHigh, RangeLow As Single
                     ' Stored limits are scaled by the decimal count, so 1234 with one decimal
@@ -146,7 +146,7 @@ Partial Module Header
                         OCK.SHI.HightSet = RangeLow
                         OCK.SHI.LowSet = RangeHigh
                     End If
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                     If nCom = 123 Then
                         ' Six labels, index 0 to 5, step from HightSet down to LowSet in fifths:
                         ' 100 and 0 give 100, 80, 60, 40, 20, 0. ziku_lbl must have at least six
@@ -162,19 +162,19 @@ Partial Module Header
                     ' same test for a top of 105, and kinds 5 and 6 use &H60 equal to &H40.
                     OCK.SHI.LowSet = IIf((SETTYPE(SetNo) And &H18) = &H10, -5, 0)
                     OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 39), False)
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 4 '2bH 1a
                     OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 40), False)
                     OCK.SHI.HightSet = IIf((SETTYPE(SetNo) And &H18) = &H10, 105, 100)
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 5 '2cH 1a
                     OCK.SHI.LowSet = IIf((SETTYPE(SetNo) And &H60) = &H40, -5, 0)
                     OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, &H33), False)
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 6   '2dH 1a
                     OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 52), False)
                     OCK.SHI.HightSet = IIf((SETTYPE(SetNo) And &H60) = &H40, 105, 100)
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 7 '41H 1a
                     ' OPUSE bit &H100 selects the form that shows the negative and positive spans
                     ' together. Without it only the span from fields 39 and 40 is shown.
@@ -202,18 +202,18 @@ Partial Module Header
                                 '正のみ
                                 '負のみ
                                 If OCK.SHI.LowSet = OCK.SHI.LowSet_mul Then 'lowの値が "0" のみ
-                                    MakeHani = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 Else
                                     ' The four limits are listed in ascending order, so where
                                     ' LowSet falls against the negative pair decides the order.
                                     ' Equal lows are shown only once.
                                     If OCK.SHI.LowSet >= OCK.SHI.LowSet_mul Then 'lowの値が "0" より大
-                                        MakeHani = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                        HaniText = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                     Else
                                         If OCK.SHI.LowSet < OCK.SHI.LowSet_mul AndAlso OCK.SHI.LowSet >= OCK.SHI.HightSet_mul Then
-                                            MakeHani = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                            HaniText = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                         Else
-                                            MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                            HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                         End If
                                     End If
                                 End If
@@ -234,12 +234,12 @@ Partial Module Header
                                         OCK.SHI.LowSet_mul = "0.0"
                                     End If
                                     If OCK.SHI.LowSet >= OCK.SHI.LowSet_mul Then
-                                        MakeHani = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                        HaniText = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                                     Else
                                         If OCK.SHI.LowSet < OCK.SHI.LowSet_mul AndAlso OCK.SHI.LowSet >= OCK.SHI.HightSet_mul Then
-                                            MakeHani = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                            HaniText = Format(OCK.SHI.HightSet_mul, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                                         Else
-                                            MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                            HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                                         End If
                                     End If
                                 Else
@@ -256,7 +256,7 @@ Partial Module Header
                                     Else
                                         OCK.SHI.LowSet = MakeText(41, DataRD_copy(SetNo, 40), False)
                                     End If
-                                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 End If
                         End Select
                     Else
@@ -267,20 +267,20 @@ Partial Module Header
                                     OCK.SHI.LowSet = MakeText(41, DataRD_copy(SetNo, 40), False)
                                     OCK.SHI.DigitSet = 1
                                     DigitFMT = wFMT(1)
-                                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 Else
                                     OCK.SHI.HightSet = "100.0"
                                     OCK.SHI.LowSet = "0.0"
                                     OCK.SHI.DigitSet = 1
                                     DigitFMT = wFMT(1)
-                                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 End If
                             Case Else
                                 OCK.SHI.HightSet = MakeText(40, DataRD_copy(SetNo, 39), False)
                                 OCK.SHI.LowSet = MakeText(41, DataRD_copy(SetNo, 40), False)
                                 OCK.SHI.DigitSet = 1
                                 DigitFMT = wFMT(1)
-                                MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                         End Select
                     End If
                     ' Kind 7 always ends with one decimal in DigitSet, whichever branch ran, and
@@ -297,7 +297,7 @@ Partial Module Header
                         OCK.SHI.LowSet = 0
                     End If
                     OCK.SHI.DigitSet = 1
-                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                 Case 9  'SPAN出力 00     [2].b4-b6  3bit 30
                     Select Case OCK.UDS.sensor
                         Case 0, 2, 3, 4, 5, 6, 8, 9, 10, 13, 14 '.tc,cday,mday,tday,fday,iday,cmon,mmon,year,cyear,myear
@@ -314,7 +314,7 @@ Partial Module Header
                             OCK.SHI.DigitSet = 1
                     End Select
                     OCK.SHI.LowSet = 0
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 10 'ベースライン単位
                     ' Sensor codes above 29 get a fixed 0.0 to 1000.0. The rest run from 0 up to
                     ' OCK.UDS.InputSpan with the stored decimals. Kind 29 repeats this rule.
@@ -326,7 +326,7 @@ Partial Module Header
                         OCK.SHI.HightSet = OCK.UDS.InputSpan
                     End If
                     OCK.SHI.LowSet = 0
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 11 'フルスケール単位
                     Select Case OCK.UDS.sensor
                         ' Codes 30 to 35 take both ends from the rated range. Other codes keep the
@@ -338,7 +338,7 @@ Partial Module Header
                             OCK.SHI.LowSet = OCK.UDS.RatedLow
                             OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 72), False)
                     End Select
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 12 '単位変更
                     Select Case OCK.UDS.sensor
                         Case 30 To 35
@@ -349,7 +349,7 @@ Partial Module Header
                             OCK.SHI.HightSet = OCK.UDS.RatedHeight
                             OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 73), False)
                     End Select
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 13 'AMM
                     Dim SpanHigh As Short
                     Dim SpanLow As Short
@@ -372,7 +372,7 @@ Partial Module Header
                         OCK.SHI.HightSet = Fix(FullspH)
                     End If
                     OCK.SHI.LowSet = 0
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 14 'UDS_LowCut
                     Select Case OCK.UDS.sensor
                         Case 30 To 35 'FieldVue
@@ -385,28 +385,28 @@ Partial Module Header
                                     OCK.SHI.HightSet = 10000
                                     OCK.SHI.LowSet = -10000
                                     OCK.SHI.DigitSet = 0
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 1
                                     OCK.SHI.HightSet = 1000
                                     OCK.SHI.LowSet = -1000
                                     OCK.SHI.DigitSet = 1
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 2
                                     OCK.SHI.HightSet = 100
                                     OCK.SHI.LowSet = -100
                                     OCK.SHI.DigitSet = 2
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case Else
                                     OCK.SHI.HightSet = 10
                                     OCK.SHI.LowSet = -10
                                     OCK.SHI.DigitSet = 3
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End Select
                         Case Else
                             OCK.SHI.HightSet = 1000
                             OCK.SHI.LowSet = -1000
                             OCK.SHI.DigitSet = 1
-                            MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                            HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                     End Select
                 Case 15 'UDS_HiCut
                     Select Case (OCK.UDS.sensor)
@@ -418,28 +418,28 @@ Partial Module Header
                                     ' is excluded at every decimal setting.
                                     OCK.SHI.LowSet = 1
                                     OCK.SHI.DigitSet = 0
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 1
                                     OCK.SHI.HightSet = 1000
                                     OCK.SHI.LowSet = 0.1
                                     OCK.SHI.DigitSet = 1
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 2
                                     OCK.SHI.HightSet = 100
                                     OCK.SHI.LowSet = 0.01
                                     OCK.SHI.DigitSet = 2
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case Else
                                     OCK.SHI.HightSet = 10
                                     OCK.SHI.LowSet = 0.001
                                     OCK.SHI.DigitSet = 3
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End Select
                         Case Else
                             OCK.SHI.HightSet = 1000
                             OCK.SHI.LowSet = 0.1
                             OCK.SHI.DigitSet = 1
-                            MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                            HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                     End Select
 
                 Case 16 'K_Factor UDS_KFactor
@@ -452,28 +452,28 @@ Partial Module Header
                                     OCK.SHI.HightSet = 2000
                                     OCK.SHI.LowSet = -2000
                                     OCK.SHI.DigitSet = 0
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 1
                                     OCK.SHI.HightSet = 200
                                     OCK.SHI.LowSet = -200
                                     OCK.SHI.DigitSet = 1
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 2
                                     OCK.SHI.HightSet = 20
                                     OCK.SHI.LowSet = -20
                                     OCK.SHI.DigitSet = 2
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case Else
                                     OCK.SHI.HightSet = 2
                                     OCK.SHI.LowSet = -2
                                     OCK.SHI.DigitSet = 3
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End Select
                         Case Else
                             OCK.SHI.HightSet = 200
                             OCK.SHI.LowSet = -200
                             OCK.SHI.DigitSet = 1
-                            MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
+                            HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.0")
                     End Select
 
                 Case 17 'UDS_DAMP (Actuation Valueのみ)
@@ -484,35 +484,35 @@ Partial Module Header
                                 Case 0
                                     OCK.SHI.HightSet = 10000
                                     OCK.SHI.DigitSet = 0
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 1
                                     OCK.SHI.HightSet = 1000
                                     OCK.SHI.DigitSet = 1
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case 2
                                     OCK.SHI.HightSet = 100
                                     OCK.SHI.DigitSet = 2
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                                 Case Else
                                     OCK.SHI.HightSet = 10
                                     OCK.SHI.DigitSet = 3
-                                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             End Select
                         Case 1, 7, 11, 12, 16, 22, 26, 27
                             OCK.SHI.HightSet = 1000
                             OCK.SHI.LowSet = 0
                             OCK.SHI.DigitSet = 1
-                            MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                            HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                         Case 2, 4, 5, 6, 8, 10, 13, 15, 17, 19, 20, 21, 23, 25, 28, 29
                             OCK.SHI.HightSet = 10000
                             OCK.SHI.LowSet = 0
                             OCK.SHI.DigitSet = 0
-                            MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                            HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                         Case Else
                             OCK.SHI.HightSet = 10000
                             OCK.SHI.LowSet = 0
                             OCK.SHI.DigitSet = 0
-                            MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                            HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                     End Select
 
                 Case 19 'UDS_TotalCut
@@ -545,7 +545,7 @@ Partial Module Header
                             OCK.SHI.HightSet = 150
                             OCK.SHI.LowSet = 0
                     End Select
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
 
                 Case 20 'UDS_LOWCUT
                     '単位変更.
@@ -575,7 +575,7 @@ Partial Module Header
                         End If
                     End If
 
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
 
                 Case 21 'UDS_HiCut
                     '単位変更.
@@ -607,10 +607,10 @@ Partial Module Header
                         End If
                     End If
 
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
 
                 Case 22 'KeihouCheck
-                    MakeHani = KeihouHaniChk(85, nDigatSet, DigitFMT)
+                    HaniText = KeihouHaniChk(85, nDigatSet, DigitFMT)
 
                 Case 23 'UDS_HiCut
                     Select Case OCK.PID
@@ -622,16 +622,16 @@ Partial Module Header
                                 ' through MakeText.
                                 OCK.SHI.HightSet = DataRD_copy(SetNo, 39)
                                 OCK.SHI.LowSet = DataRD_copy(SetNo, 40)
-                                MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                             Else
                                 OCK.SHI.HightSet = "100.0"
                                 OCK.SHI.LowSet = "0.0"
-                                MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                             End If
                         Case Else
                             OCK.SHI.HightSet = DataRD_copy(SetNo, 39)
                             OCK.SHI.LowSet = DataRD_copy(SetNo, 40)
-                            MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                            HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                     End Select
 
                 Case 24 'UDS_LOWCUT
@@ -642,11 +642,11 @@ Partial Module Header
                             If (SETTYPENew(SetNo) And &H60) / 2 ^ 5 = 2 Then
                                 OCK.SHI.HightSet = DataRD_copy(SetNo, 51)
                                 OCK.SHI.LowSet = DataRD_copy(SetNo, 52)
-                                MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                             Else
                                 OCK.SHI.HightSet = "100.0"
                                 OCK.SHI.LowSet = "0.0"
-                                MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                             End If
 
                         Case Else
@@ -655,16 +655,16 @@ Partial Module Header
                             If DataRD_copy(SetNo, 49) <> 0 Then
                                 OCK.SHI.HightSet = DataRD_copy(SetNo, 51)
                                 OCK.SHI.LowSet = DataRD_copy(SetNo, 52)
-                                MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                                HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                             Else
                                 If (SETTYPENew(SetNo) And &H60) / 2 ^ 5 = 2 Then
                                     OCK.SHI.HightSet = DataRD_copy(SetNo, 51)
                                     OCK.SHI.LowSet = DataRD_copy(SetNo, 52)
-                                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 Else
                                     OCK.SHI.HightSet = "100.0"
                                     OCK.SHI.LowSet = "0.0"
-                                    MakeHani = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
+                                    HaniText = Format(OCK.SHI.LowSet, "0.0") & " " & My.Resources.msg062 & " " & Format(OCK.SHI.HightSet, "0.0")
                                 End If
                             End If
                     End Select
@@ -674,12 +674,12 @@ Partial Module Header
                     ' The low end comes from field 79, up to the rated high. Kind 26 instead takes
                     ' field 78 as the top, above the rated low.
                     OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 79), False) 'Same BaseLine Parameter for Non FieldVue
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
 
                 Case 26
                     OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 78), False) 'Same BaseLine Parameter for Non FieldVue
                     OCK.SHI.LowSet = OCK.UDS.RatedLow
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                 Case 27 'AMM2
                     If (29 < OCK.UDS.sensor) Then
                         ' Field 33 is always divided by 10 and shown with two decimals, whatever
@@ -690,14 +690,14 @@ Partial Module Header
                         OCK.SHI.DigitSet = 2 '20210901小数点第二位設定
                         If OCK.SHI.HightSet > 100 Then OCK.SHI.HightSet = 100
                         If OCK.SHI.LowSet < -100 Then OCK.SHI.LowSet = -100
-                        MakeHani = Format(OCK.SHI.LowSet, "0.00") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.00")
+                        HaniText = Format(OCK.SHI.LowSet, "0.00") & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, "0.00")
                     Else
                         ' Codes up to 29 pass field 33 and its negation through MakeText, giving a
                         ' symmetric range with the stored decimals.
                         OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 33), False)
                         OCK.SHI.LowSet = MakeText(nCom, -DataRD_copy(SetNo, 33), False)
                         OCK.SHI.DigitSet = nDigatSet '20210826
-                        MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                        HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
                     End If
 
                 Case 29 'UDS_TotalCut
@@ -709,7 +709,7 @@ Partial Module Header
                         OCK.SHI.HightSet = OCK.UDS.InputSpan
                     End If
                     OCK.SHI.LowSet = 0
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
 
                 Case 30 'AMM
                     Dim SpanHigh As Short
@@ -732,11 +732,11 @@ Partial Module Header
                         OCK.SHI.LowSet = -Fix(FullspH)
                     End If
 
-                    MakeHani = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
+                    HaniText = Format(OCK.SHI.LowSet, DigitFMT) & " " & My.Resources.msg038 & " " & Format(OCK.SHI.HightSet, DigitFMT)
             End Select
         End If
         ' Returns Nothing when the kind has no Case above or when the button resource is missing.
-        Return MakeHani
+        Return HaniText
     End Function
 
 End Module
