@@ -37,12 +37,12 @@ Partial Module Header
             OCK.PID = Ecst._NonCmd
         End If
 
-        Dim odkR As Short
-        odkR = DataRD(i, 71)
-        OCK.UDS.sensor = odkR
+        Dim nSensor As Short
+        nSensor = DataRD(i, 71)
+        OCK.UDS.sensor = nSensor
         ' Sensors 30-35 take their decimal places from word 74; the listed codes are fixed at one
         ' place. DP_Point keeps the value per unit i.
-        Select Case odkR
+        Select Case nSensor
             Case 30, 31, 32, 33, 34, 35
                 OCK.UDS.Point = DataRD(i, 74)
                 DP_Point(i) = DataRD(i, 74)
@@ -56,10 +56,10 @@ Partial Module Header
         ' InpSens holds four entries per sensor code: rated low, rated high, display low, display
         ' high. They are scaled by the decimal point chosen above, e.g. 2000 with Point 1 gives
         ' 200.0.
-        OCK.UDS.RatedLow = InpSens(odkR * 4) / 10 ^ OCK.UDS.Point
-        OCK.UDS.RatedHeight = InpSens(odkR * 4 + 1) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispLow = InpSens(odkR * 4 + 2) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispHeight = InpSens(odkR * 4 + 3) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedLow = InpSens(nSensor * 4) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedHeight = InpSens(nSensor * 4 + 1) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispLow = InpSens(nSensor * 4 + 2) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispHeight = InpSens(nSensor * 4 + 3) / 10 ^ OCK.UDS.Point
         OCK.UDS.InputSpan = OCK.UDS.RatedHeight - OCK.UDS.RatedLow
     End Sub
 
@@ -78,10 +78,10 @@ Partial Module Header
             OCK.PID = Ecst._NonCmd
         End If
 
-        Dim odkR As Short
-        odkR = DataRD_copy(i, 71)
-        OCK.UDS.sensor = odkR
-        Select Case odkR
+        Dim nSensor As Short
+        nSensor = DataRD_copy(i, 71)
+        OCK.UDS.sensor = nSensor
+        Select Case nSensor
             Case 30, 31, 32, 33, 34, 35
                 OCK.UDS.Point = DataRD_copy(i, 74)
                 DP_Point(i) = DataRD_copy(i, 74)
@@ -92,10 +92,10 @@ Partial Module Header
                 OCK.UDS.Point = 0
                 DP_Point(i) = 0
         End Select
-        OCK.UDS.RatedLow = InpSens(odkR * 4) / 10 ^ OCK.UDS.Point
-        OCK.UDS.RatedHeight = InpSens(odkR * 4 + 1) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispLow = InpSens(odkR * 4 + 2) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispHeight = InpSens(odkR * 4 + 3) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedLow = InpSens(nSensor * 4) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedHeight = InpSens(nSensor * 4 + 1) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispLow = InpSens(nSensor * 4 + 2) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispHeight = InpSens(nSensor * 4 + 3) / 10 ^ OCK.UDS.Point
         OCK.UDS.InputSpan = OCK.UDS.RatedHeight - OCK.UDS.RatedLow
     End Sub
 
@@ -104,10 +104,10 @@ Partial Module Header
     ''' </summary>
     Public Sub ParaChk2(ByVal i As Short)
 
-        Dim odkR As Short
-        odkR = DataRD(i, 71)
-        OCK.UDS.sensor = odkR
-        Select Case odkR
+        Dim nSensor As Short
+        nSensor = DataRD(i, 71)
+        OCK.UDS.sensor = nSensor
+        Select Case nSensor
             Case 30, 31, 32, 33, 34, 35
                 OCK.UDS.Point = DataRD(i, 74)
                 DP_Point(i) = DataRD(i, 74)
@@ -118,10 +118,10 @@ Partial Module Header
                 OCK.UDS.Point = 0
                 DP_Point(i) = 0
         End Select
-        OCK.UDS.RatedLow = InpSens(odkR * 4) / 10 ^ OCK.UDS.Point
-        OCK.UDS.RatedHeight = InpSens(odkR * 4 + 1) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispLow = InpSens(odkR * 4 + 2) / 10 ^ OCK.UDS.Point
-        OCK.UDS.DispHeight = InpSens(odkR * 4 + 3) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedLow = InpSens(nSensor * 4) / 10 ^ OCK.UDS.Point
+        OCK.UDS.RatedHeight = InpSens(nSensor * 4 + 1) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispLow = InpSens(nSensor * 4 + 2) / 10 ^ OCK.UDS.Point
+        OCK.UDS.DispHeight = InpSens(nSensor * 4 + 3) / 10 ^ OCK.UDS.Point
         OCK.UDS.InputSpan = OCK.UDS.RatedHeight - OCK.UDS.RatedLow
     End Sub
 
