@@ -824,17 +824,17 @@ Partial Module Header
                 TabVisible(13) = False
 
             End If
-            Dim vizio As Int32
-            ' vizio is 1 for values above 6 and below 1000.
+            Dim ModelOver6Under1000 As Int32
+            ' ModelOver6Under1000 is 1 for values above 6 and below 1000.
             If 6 < DataRD_copy(ii, 134) And DataRD_copy(ii, 134) < 1000 Then
-                vizio = 1
+                ModelOver6Under1000 = 1
             Else
-                vizio = 0
+                ModelOver6Under1000 = 0
             End If
             ' Or with a Boolean turns True into -1, so either term being nonzero makes the If
             ' true. For example, 5 hides BCSBut(117), 8 shows it, 1002 hides it, and 1004 shows
             ' it.
-            If vizio Or (1003 < DataRD_copy(ii, 134)) Or DataRD_copy(ii, 134) = "" Then
+            If ModelOver6Under1000 Or (1003 < DataRD_copy(ii, 134)) Or DataRD_copy(ii, 134) = "" Then
                 MainDisp.BCSBut(117).Visible = True
                 MainDisp.BCSText(117).Visible = True
                 MainDisp.BCSLbl(117).Visible = True
