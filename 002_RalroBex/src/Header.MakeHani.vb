@@ -13,12 +13,10 @@ Partial Module Header
         Dim top_disp As Single ' 上位数値
         Dim cntData As Short
         Dim Degset As Short
-        Dim Min90_1 As Short
-        Dim Min90Set As Short
         Dim Max90_1 As Single
         Dim Max90Set As Single
-        Dim Min135_1 As Short
-        Dim Min135Set As Short
+        Dim SpanHigh As Short
+        Dim SpanLow As Short
         Dim Degdgt As String
         Dim zikanminhm As String
         Dim zikansechm As String
@@ -606,14 +604,14 @@ Partial Module Header
                     msgstr(4) = Format(OCK.SHI.HightSet, Degdgt)
                     th = String.Concat(msgstr)
                 Case 13S '不感帯
-                    Min135_1 = DataRD(SetNo, &H48S)
-                    Min135Set = DataRD(SetNo, &H49S)
+                    SpanHigh = DataRD(SetNo, &H48S)
+                    SpanLow = DataRD(SetNo, &H49S)
                     If OCK.UDS.sensor > &H1DS Then
                         ' The upper limit is 20 % of the gap between the two stored values,
                         ' truncated, then scaled by the decimal places. Stored 1000 and 0 with
                         ' Degset 1 give 200, shown as 20.0. Both values are Short, so their
                         ' difference is computed in Short and must stay between -32768 and 32767.
-                        Max90_1 = (Math.Abs(Min135_1 - Min135Set) * 20) / 100
+                        Max90_1 = (Math.Abs(SpanHigh - SpanLow) * 20) / 100
                         OCK.SHI.HightSet = Fix(Max90_1) / (10 ^ Degset)
                     Else
                         ' InputSpan is not divided by 10^Degset here, so it is taken as already in
@@ -1194,12 +1192,12 @@ Partial Module Header
                     msgstr(4) = Format(OCK.SHI.HightSet, Degdgt)
                     th = String.Concat(msgstr)
                 Case 30S '差圧
-                    Min90_1 = DataRD(SetNo, &H48S)
-                    Min90Set = DataRD(SetNo, &H49S)
+                    SpanHigh = DataRD(SetNo, &H48S)
+                    SpanLow = DataRD(SetNo, &H49S)
                     If OCK.UDS.sensor > &H1DS Then
                         ' Same 20 % rule as Case 13, but the range is symmetric. Stored 1000 and 0
                         ' with Degset 1 give -20.0 to 20.0.
-                        Max90_1 = (Math.Abs(Min90_1 - Min90Set) * 20) / 100
+                        Max90_1 = (Math.Abs(SpanHigh - SpanLow) * 20) / 100
                         OCK.SHI.HightSet = Fix(Max90_1) / (10 ^ Degset)
                         OCK.SHI.LowSet = -Fix(Max90_1) / (10 ^ Degset)
                     Else
