@@ -381,7 +381,7 @@ Partial Module Header
         ' 18 or not) and bit &H2 of OPUSENew choose 191, 193 or 169.
         Select Case nCom
             Case 33 'coolent
-                If OCK.PID <> Ecst._ATStat Then
+                If OCK.PID <> Ecst._PID Then
                     tmp_Add_seg = 182
                 End If
             Case 107 'RPMPT

@@ -178,9 +178,9 @@ Partial Module Header
                         ' listed commands.
                         Select Case nCom
                             Case &H21S '運転モード
-                                ' Command &H21 keeps the table text only while OCK.PID is _ATStat;
-                                ' in any other state it uses &H73.
-                                If OCK.PID <> Var_declare.Ecst._ATStat Then
+                                ' Command &H21 keeps the table text only while OCK.PID is _PID;
+                                ' for any other control type it uses &H73.
+                                If OCK.PID <> Var_declare.Ecst._PID Then
                                     mscnt = &H73S
                                 End If
                             Case &H43S 'VSPなら、ｺｰﾄﾞ番号に対する文字を設定
@@ -282,7 +282,7 @@ Partial Module Header
                         ' shown; without it, only one range is shown.
                         TMPecst = OCK.PID
                         Select Case TMPecst
-                            Case Var_declare.Ecst._OK
+                            Case Var_declare.Ecst._OnOff
                                 If (SETTYPE(SetNo) And &H18) = &H10 Then
                                     OCK.SHI.HightSet = MakeText(&H28S, DataRD(SetNo, &H27S), False)
                                     OCK.SHI.LowSet = MakeText(&H29S, DataRD(SetNo, &H28S), False)
@@ -454,9 +454,9 @@ Partial Module Header
                         TMPecst10 = OCK.PID
 
                         Select Case TMPecst10
-                            Case Var_declare.Ecst._OK 'OK制御
-                                ' Under OK control the two limits are joined by msg062; other
-                                ' states join them by msg038.
+                            Case Var_declare.Ecst._OnOff 'OK制御
+                                ' Under on/off control the two limits are joined by msg062;
+                                ' other control types join them by msg038.
                                 If (SETTYPE(SetNo) And &H18) = &H10 Then
                                     OCK.SHI.HightSet = MakeText(&H28S, DataRD(SetNo, &H27S), False)
                                     OCK.SHI.LowSet = MakeText(&H29S, DataRD(SetNo, &H28S), False)
@@ -1019,7 +1019,7 @@ Partial Module Header
                 Case 23S '開度上限
                     TMPecst1_3 = OCK.PID
                     Select Case TMPecst1_3
-                        Case Var_declare.Ecst._OK 'OK制御
+                        Case Var_declare.Ecst._OnOff 'OK制御
                             ' "/" is floating division. The masked value is 0, 8, 16 or 24, so the
                             ' quotient is exactly 0–3, and "= 2" matches the same bit pattern as
                             ' (And &H18) = &H10.
@@ -1060,7 +1060,7 @@ Partial Module Header
                 Case 24S '開度下限
                     TMPecstRO = OCK.PID
                     Select Case TMPecstRO
-                        Case Var_declare.Ecst._OK 'OK制御
+                        Case Var_declare.Ecst._OnOff 'OK制御
                             ' Same test for bits 5–6: 0, 32, 64 or 96 divided by 32 gives 0–3, and
                             ' 2 is the &H40 pattern.
                             If (SETTYPENew(SetNo) And &H60) / 32 = 2 Then
@@ -1086,7 +1086,7 @@ Partial Module Header
                             End If
                         Case Else
                             ' A non-zero stored &H31 shows the stored range joined by msg038. Zero
-                            ' falls back to the same rule as OK control.
+                            ' falls back to the same rule as on/off control.
                             If DataRD(SetNo, &H31S) <> 0S Then
                                 OCK.SHI.HightSet = DataRD(SetNo, &H33S)
                                 OCK.SHI.LowSet = DataRD(SetNo, &H34S)

@@ -105,9 +105,9 @@ Partial Module Header
                             Dim BtnNo As Short = hani06(work)
                             Select Case nCom
                                 Case 33 '①伝送機能
-                                    ' Every state other than Ecst._ATStat shows caption 115
-                                    ' (&H73), so hani06 decides the caption only in that state.
-                                    If OCK.PID <> Ecst._ATStat Then BtnNo = &H73 '19/12/21 データセット時のCONFIRMと同一のコードをAUTOに選択時、誤表示となる現象に対応
+                                    ' Every control type other than Ecst._PID shows caption 115
+                                    ' (&H73), so hani06 decides the caption only for that type.
+                                    If OCK.PID <> Ecst._PID Then BtnNo = &H73 '19/12/21 データセット時のCONFIRMと同一のコードをAUTOに選択時、誤表示となる現象に対応
                                 Case 67 'Ch фPV
                                     ' Each of these codes maps to a caption with its own number,
                                     ' whatever the hani06 field holds: 67 to btn067, 69 to btn069,
@@ -180,7 +180,7 @@ Partial Module Header
                     ' together. Without it only the span from fields 39 and 40 is shown.
                     If OPUSE(SetNo) And &H100 Then
                         Select Case OCK.PID
-                            Case Ecst._OK
+                            Case Ecst._OnOff
 
                                 ' 24 and 16 are &H18 and &H10, the same bit test as kinds 3 and 4.
                                 If (SETTYPE(SetNo) And 24) = 16 Then
@@ -261,7 +261,7 @@ Partial Module Header
                         End Select
                     Else
                         Select Case OCK.PID
-                            Case Ecst._OK
+                            Case Ecst._OnOff
                                 If (SETTYPE(SetNo) And &H18) = &H10 Then
                                     OCK.SHI.HightSet = MakeText(40, DataRD_copy(SetNo, 39), False)
                                     OCK.SHI.LowSet = MakeText(41, DataRD_copy(SetNo, 40), False)
@@ -614,7 +614,7 @@ Partial Module Header
 
                 Case 23 'UDS_HiCut
                     Select Case OCK.PID
-                        Case Ecst._OK
+                        Case Ecst._OnOff
                             ' After the mask, dividing by 2 ^ 3 gives exactly 2 when bits &H18
                             ' equal &H10, the same test as kind 3.
                             If (SETTYPENew(SetNo) And &H18) / 2 ^ 3 = 2 Then
@@ -636,7 +636,7 @@ Partial Module Header
 
                 Case 24 'UDS_LOWCUT
                     Select Case OCK.PID
-                        Case Ecst._OK
+                        Case Ecst._OnOff
                             ' After the mask, dividing by 2 ^ 5 gives exactly 2 when bits &H60
                             ' equal &H40.
                             If (SETTYPENew(SetNo) And &H60) / 2 ^ 5 = 2 Then
@@ -651,7 +651,7 @@ Partial Module Header
 
                         Case Else
                             ' A nonzero field 49 uses fields 51 and 52 with the stored decimals.
-                            ' Zero falls back to the same bit test as state Ecst._OK.
+                            ' Zero falls back to the same bit test as control type Ecst._OnOff.
                             If DataRD_copy(SetNo, 49) <> 0 Then
                                 OCK.SHI.HightSet = DataRD_copy(SetNo, 51)
                                 OCK.SHI.LowSet = DataRD_copy(SetNo, 52)

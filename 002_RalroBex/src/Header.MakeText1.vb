@@ -269,9 +269,9 @@ Partial Module Header
         SelMsgBase = BaseIndex(nGrp)
         Select Case nCom
 
-            ' nCom 33 uses base &HB6 unless OCK.PID equals Ecst._ATStat.
+            ' nCom 33 uses base &HB6 unless OCK.PID equals Ecst._PID.
             Case 33
-                If OCK.PID <> Ecst._ATStat Then
+                If OCK.PID <> Ecst._PID Then
                     SelMsgBase = &HB6
                 End If
 

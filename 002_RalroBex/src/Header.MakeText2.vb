@@ -202,9 +202,9 @@ Partial Module Header
 
                 Select Case nCom
                     Case 33
-                        ' For nCom 33, when OCK.PID differs from Ecst._ATStat, the messages come
+                        ' For nCom 33, when OCK.PID differs from Ecst._PID, the messages come
                         ' from base 182 instead.
-                        If (OCK.PID <> Ecst._ATStat) Then
+                        If (OCK.PID <> Ecst._PID) Then
                             SelMsgBase = 182
 
 

@@ -162,7 +162,7 @@ Partial Module Header
                 ' Under option bit 256, the 49 to 55 items depend on OCK.PID. Item 54 is shown in
                 ' every case.
                 Select Case OCK.PID
-                    Case Is = Ecst._OK
+                    Case Is = Ecst._OnOff
                         Disp3Item(49, False)
                         Disp3Item(50, False)
                         Disp3Item(51, False)
@@ -365,9 +365,9 @@ Partial Module Header
             End If
 
             Select Case OCK.PID
-                Case Is = Ecst._ATStat
-                    ' STATUS2 bit &H400 hides atbut in both the _ATStat case and the
-                    ' _NonCmd/_OutRange case.
+                Case Is = Ecst._PID
+                    ' STATUS2 bit &H400 hides atbut in both the _PID case and the _P/_PD
+                    ' case.
                     If (STATUS2(ii) And &H400) Then MainDisp.atbut.Visible = False Else MainDisp.atbut.Visible = True
                     If DataRD(ii, 32) = 2 Then
                         MainDisp.atbut.Text = ("AT_S")
@@ -375,7 +375,7 @@ Partial Module Header
                         MainDisp.atbut.Text = ("AT")
                     End If
                     MainDisp.BCSBut(32).Text = My.Resources.btn033
-                Case Is = Ecst._NonCmd, Ecst._OutRange
+                Case Is = Ecst._P, Ecst._PD
                     If (STATUS2(ii) And &H400) Then MainDisp.atbut.Visible = False Else MainDisp.atbut.Visible = True
                     MainDisp.atbut.Text = "AR"
                     MainDisp.BCSBut(32).Text = My.Resources.btn115
@@ -417,7 +417,7 @@ LoopOut:
             End If
             '#################################################################################
             Select Case OCK.PID
-                Case Is = Ecst._OK
+                Case Is = Ecst._OnOff
                     Disp3Item(33, False)
                     DispnItem(35, 37, False)
                     Disp3Item(47, False)
@@ -435,7 +435,7 @@ LoopOut:
                     End If
 
 
-                Case Is = Ecst._NonCmd, Ecst._OutRange
+                Case Is = Ecst._P, Ecst._PD
                     Disp3Item(33, True)
                     Disp3Item(35, True)
                     Disp3Item(36, True)
@@ -452,7 +452,7 @@ LoopOut:
                     Disp3Item(46, False)
                     Disp3Item(42, False)
                     Disp3Item(38, True)
-                Case Is = Ecst._NonItem
+                Case Is = Ecst._PI
                     Disp3Item(33, False)
                     Disp3Item(35, True)
                     Disp3Item(36, True)
@@ -470,7 +470,7 @@ LoopOut:
                     Disp3Item(42, False)
                     Disp3Item(38, False)
 
-                Case Is = Ecst._ATStat
+                Case Is = Ecst._PID
                     Disp3Item(33, True)
                     DispnItem(35, 37, True)
                     Disp3Item(47, True)

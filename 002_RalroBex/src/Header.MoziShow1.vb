@@ -238,7 +238,7 @@ Partial Module Header
                 MainDisp.tabgrb(4).Visible = True
                 TabVisible(4) = True
                 Select Case OCK.PID
-                    Case Ecst._OK
+                    Case Ecst._OnOff
                         Disp3Item(49, False)
                         Disp3Item(50, False)
                         Disp3Item(51, False)
@@ -473,17 +473,17 @@ Partial Module Header
                 MainDisp.ct2tani.Visible = False
 
             End If
-            ' STATUS2 bit &H400 hides atbut in both states that can show it. BCSBut(32) gets its
-            ' caption only for _ATStat and for the _NonCmd/_OutRange pair; in any other state it
-            ' keeps its last caption.
-            If (OCK.PID = Ecst._ATStat) Then
+            ' STATUS2 bit &H400 hides atbut in both control types that can show it. BCSBut(32)
+            ' gets its caption only for _PID and for the _P/_PD pair; for any other type it keeps
+            ' its last caption.
+            If (OCK.PID = Ecst._PID) Then
                 If STATUS2(ii) And &H400 Then
                     MainDisp.atbut.Visible = False
                 Else
                     MainDisp.atbut.Visible = True
                 End If
                 MainDisp.BCSBut(32).Text = My.Resources.btn033
-            ElseIf OCK.PID = Ecst._NonCmd Or OCK.PID = Ecst._OutRange Then
+            ElseIf OCK.PID = Ecst._P Or OCK.PID = Ecst._PD Then
                 If STATUS2(ii) And &H400 Then
                     MainDisp.atbut.Visible = False
                 Else
@@ -532,11 +532,11 @@ Partial Module Header
                 Next
 
             End If
-            ' Items are grouped by PID state. Item 39 is hidden whenever the bits 3–4 field is 2.
-            ' Items 40–41 show in every listed state except _OK with a field value other than 2.
-            ' States not listed leave items 33–48 unchanged.
+            ' Items are grouped by control type. Item 39 is hidden whenever the bits 3–4 field is
+            ' 2. Items 40–41 show in every listed type except _OnOff with a field value other
+            ' than 2. Types not listed leave items 33–48 unchanged.
             Select Case OCK.PID
-                Case Ecst._OK
+                Case Ecst._OnOff
                     Disp3Item(33, False)
                     DispnItem(35, 37, False)
                     Disp3Item(47, False)
@@ -554,7 +554,7 @@ Partial Module Header
                             DispnItem(40, 41, False)
                     End Select
 
-                Case Ecst._NonCmd, Ecst._OutRange
+                Case Ecst._P, Ecst._PD
                     Disp3Item(33, True)
                     Disp3Item(35, True)
                     Disp3Item(36, True)
@@ -571,7 +571,7 @@ Partial Module Header
                     Disp3Item(46, False)
                     Disp3Item(42, False)
                     Disp3Item(38, True)
-                Case Ecst._NonItem
+                Case Ecst._PI
                     Disp3Item(33, False)
                     Disp3Item(35, True)
                     Disp3Item(36, True)
@@ -588,7 +588,7 @@ Partial Module Header
                     Disp3Item(46, False)
                     Disp3Item(42, False)
                     Disp3Item(38, False)
-                Case Ecst._ATStat
+                Case Ecst._PID
                     Disp3Item(33, True)
                     DispnItem(35, 37, True)
                     Disp3Item(47, True)

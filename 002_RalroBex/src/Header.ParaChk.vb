@@ -24,17 +24,17 @@ Partial Module Header
     End Sub
     Public Sub ParaChk(ByVal i As Short)
 
-        ' The PID/AT state comes from words 33-35, and word 33 = 0 wins over 34 and 35.
+        ' The control type comes from words 33-35, and word 33 = 0 wins over 34 and 35.
         If DataRD(i, 33) = 0 Then
-            OCK.PID = Ecst._OK
+            OCK.PID = Ecst._OnOff
         ElseIf DataRD(i, 34) = 0 And DataRD(i, 35) > 0 Then
-            OCK.PID = Ecst._OutRange
+            OCK.PID = Ecst._PD
         ElseIf DataRD(i, 34) > 0 And DataRD(i, 35) = 0 Then
-            OCK.PID = Ecst._NonItem
+            OCK.PID = Ecst._PI
         ElseIf DataRD(i, 34) > 0 And DataRD(i, 35) > 0 Then
-            OCK.PID = Ecst._ATStat
+            OCK.PID = Ecst._PID
         Else
-            OCK.PID = Ecst._NonCmd
+            OCK.PID = Ecst._P
         End If
 
         Dim nSensor As Short
@@ -67,15 +67,15 @@ Partial Module Header
 
         ' Same as ParaChk, but reads DataRD_copy instead of DataRD.
         If DataRD_copy(i, 33) = 0 Then
-            OCK.PID = Ecst._OK
+            OCK.PID = Ecst._OnOff
         ElseIf DataRD_copy(i, 34) = 0 And DataRD_copy(i, 35) > 0 Then
-            OCK.PID = Ecst._OutRange
+            OCK.PID = Ecst._PD
         ElseIf DataRD_copy(i, 34) > 0 And DataRD_copy(i, 35) = 0 Then
-            OCK.PID = Ecst._NonItem
+            OCK.PID = Ecst._PI
         ElseIf DataRD_copy(i, 34) > 0 And DataRD_copy(i, 35) > 0 Then
-            OCK.PID = Ecst._ATStat
+            OCK.PID = Ecst._PID
         Else
-            OCK.PID = Ecst._NonCmd
+            OCK.PID = Ecst._P
         End If
 
         Dim nSensor As Short

@@ -571,7 +571,7 @@ Partial Module Header
         Select Case sttkmk1
             Case 33
                 ' Bit 0x200 of STATUS must be clear for either message. The "0001" message also
-                ' needs bit 0x400 clear and OCK.PID other than Ecst._ATStat.
+                ' needs bit 0x400 clear and OCK.PID other than Ecst._PID.
                 If (STATUS(ReadNo1) And &H200) = 0 Then
                     ' The comparison is exact, so "2" or "02" does not match.
                     If writedata = "0002" Then
@@ -582,7 +582,7 @@ Partial Module Header
                 If (STATUS(ReadNo1) And &H400) = 0 Then
                     If (STATUS(ReadNo1) And &H200) = 0 Then
                         If writedata = "0001" Then
-                            If OCK.PID <> Ecst._ATStat Then
+                            If OCK.PID <> Ecst._PID Then
                                 string1 = My.Resources.msgbox106 & vbCrLf & My.Resources.msgbox105
                             End If
                         End If
