@@ -22,7 +22,6 @@ Partial Module Header
         Dim zikansechm As String
         Dim msgstr() As String
         Dim mscnt As Short
-        Dim TMPecst, TMPecst10, TMPecst1_3, TMPecstRO As Var_declare.Ecst
         Dim DisFmt() As String
 
         ' The index is the number of decimal places, 0 to 3.
@@ -280,8 +279,7 @@ Partial Module Header
                     If (OPUSE(SetNo) And &H100) <> 0 Then
                         ' With OPUSE bit &H100 set, a positive and a negative range are both
                         ' shown; without it, only one range is shown.
-                        TMPecst = OCK.PID
-                        Select Case TMPecst
+                        Select Case OCK.PID
                             Case Var_declare.Ecst._OnOff
                                 If (SETTYPE(SetNo) And &H18) = &H10 Then
                                     OCK.SHI.HightSet = MakeText(&H28S, DataRD(SetNo, &H27S), False)
@@ -451,9 +449,7 @@ Partial Module Header
                                 End If
                         End Select
                     Else
-                        TMPecst10 = OCK.PID
-
-                        Select Case TMPecst10
+                        Select Case OCK.PID
                             Case Var_declare.Ecst._OnOff 'OK制御
                                 ' Under on/off control the two limits are joined by msg062;
                                 ' other control types join them by msg038.
@@ -1017,8 +1013,7 @@ Partial Module Header
                 Case 22S 'EX-10ユニット圧力
                     th = KeihouHaniChk(&H55S, Degset, Degdgt)
                 Case 23S '開度上限
-                    TMPecst1_3 = OCK.PID
-                    Select Case TMPecst1_3
+                    Select Case OCK.PID
                         Case Var_declare.Ecst._OnOff 'OK制御
                             ' "/" is floating division. The masked value is 0, 8, 16 or 24, so the
                             ' quotient is exactly 0–3, and "= 2" matches the same bit pattern as
@@ -1058,8 +1053,7 @@ Partial Module Header
                             th = String.Concat(msgstr)
                     End Select
                 Case 24S '開度下限
-                    TMPecstRO = OCK.PID
-                    Select Case TMPecstRO
+                    Select Case OCK.PID
                         Case Var_declare.Ecst._OnOff 'OK制御
                             ' Same test for bits 5–6: 0, 32, 64 or 96 divided by 32 gives 0–3, and
                             ' 2 is the &H40 pattern.
