@@ -214,11 +214,11 @@ Partial Module Header
                         ' The unit in ReadNo2 picks the base from whether values 83 and 84 equal
                         ' 18 and from bit 1 of OPUSENew. When none of these cases match, the base
                         ' is 169.
-                        If CDbl(Val(DataRD(ReadNo2, 83))) = 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) <> 18 Then
+                        If Val(DataRD(ReadNo2, 83)) = 18 AndAlso Val(DataRD(ReadNo2, 84)) <> 18 Then
                             SelMsgBase = 191
-                        ElseIf (OPUSENew(ReadNo2) And &H2) = 0 AndAlso CDbl(Val(DataRD(ReadNo2, 83))) = 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) = 18 Then
+                        ElseIf (OPUSENew(ReadNo2) And &H2) = 0 AndAlso Val(DataRD(ReadNo2, 83)) = 18 AndAlso Val(DataRD(ReadNo2, 84)) = 18 Then
                             SelMsgBase = 191
-                        ElseIf (OPUSENew(ReadNo2) And &H2) <> 0 AndAlso CDbl(Val(DataRD(ReadNo2, 83))) <> 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) = 18 Then
+                        ElseIf (OPUSENew(ReadNo2) And &H2) <> 0 AndAlso Val(DataRD(ReadNo2, 83)) <> 18 AndAlso Val(DataRD(ReadNo2, 84)) = 18 Then
                             SelMsgBase = 193
                         Else
                             SelMsgBase = 169
@@ -230,8 +230,8 @@ Partial Module Header
                     ' because each branch assumes the base that block chose. In these three cases
                     ' DataRD(ReadNo2, 106) picks the base or base + 1, and Data is ignored.
                     Case 107
-                        If CDbl(Val(DataRD(ReadNo2, 83))) = 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) <> 18 Then
-                            If (CDbl(Val(DataRD(ReadNo2, 106))) = 0) Or (CDbl(Val(DataRD(ReadNo2, 106))) = 2) Then
+                        If Val(DataRD(ReadNo2, 83)) = 18 AndAlso Val(DataRD(ReadNo2, 84)) <> 18 Then
+                            If (Val(DataRD(ReadNo2, 106)) = 0) Or (Val(DataRD(ReadNo2, 106)) = 2) Then
                                 ' The key is "Selmsg" plus three digits, for example base 191
                                 ' gives "Selmsg191" and base + 1 gives "Selmsg192". A key missing
                                 ' from the resources yields empty text.
@@ -249,8 +249,8 @@ Partial Module Header
                                 End If
 
                             End If
-                        ElseIf (OPUSENew(ReadNo2) And &H2) = 0 AndAlso CDbl(Val(DataRD(ReadNo2, 83))) = 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) = 18 Then
-                            If (CDbl(Val(DataRD(ReadNo2, 106))) = 0) Or (CDbl(Val(DataRD(ReadNo2, 106))) = 2) Then
+                        ElseIf (OPUSENew(ReadNo2) And &H2) = 0 AndAlso Val(DataRD(ReadNo2, 83)) = 18 AndAlso Val(DataRD(ReadNo2, 84)) = 18 Then
+                            If (Val(DataRD(ReadNo2, 106)) = 0) Or (Val(DataRD(ReadNo2, 106)) = 2) Then
                                 If (My.Resources.ResourceManager.GetString("Selmsg" & Format(CInt(SelMsgBase), "000"))) Is Nothing Then
                                     strSelmsg = ""
                                 Else
@@ -265,8 +265,8 @@ Partial Module Header
                                 End If
 
                             End If
-                        ElseIf (OPUSENew(ReadNo2) And &H2) <> 0 AndAlso CDbl(Val(DataRD(ReadNo2, 83))) <> 18 AndAlso CDbl(Val(DataRD(ReadNo2, 84))) = 18 Then
-                            If (CDbl(Val(DataRD(ReadNo2, 106))) = 0) Or (CDbl(Val(DataRD(ReadNo2, 106))) = 1) Then
+                        ElseIf (OPUSENew(ReadNo2) And &H2) <> 0 AndAlso Val(DataRD(ReadNo2, 83)) <> 18 AndAlso Val(DataRD(ReadNo2, 84)) = 18 Then
+                            If (Val(DataRD(ReadNo2, 106)) = 0) Or (Val(DataRD(ReadNo2, 106)) = 1) Then
                                 If (My.Resources.ResourceManager.GetString("Selmsg" & Format(CInt(SelMsgBase), "000"))) Is Nothing Then
                                     strSelmsg = ""
                                 Else
