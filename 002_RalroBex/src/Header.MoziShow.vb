@@ -170,8 +170,7 @@ Partial Module Header
                         ' example, 69 And 96 = 64, and 64 / 32 = 2. The masked value is always a
                         ' multiple of 32, so the Double result is a whole number and the = 2 test
                         ' is exact.
-                        Dim waiHt As Double = (SETTYPENew(ii) And 96) / 32
-                        If waiHt = 2 Then
+                        If ((SETTYPENew(ii) And 96) / 32) = 2 Then
                             DispnItem(52, 53, True)
                         Else
                             DispnItem(52, 53, False)
@@ -181,8 +180,7 @@ Partial Module Header
                         Disp3Item(50, True)
                         If DataRD(ii, 49) <> 0 Then
                             Disp3Item(49, True)
-                            Dim waiHt2 As Double = (SETTYPENew(ii) And 96) / 32
-                            If waiHt2 = 2 Then
+                            If ((SETTYPENew(ii) And 96) / 32) = 2 Then
                                 Disp3Item(51, False)
                             Else
                                 Disp3Item(51, True)
@@ -192,8 +190,7 @@ Partial Module Header
                         Else
                             Disp3Item(49, False)
                             Disp3Item(51, False)
-                            Dim waiHt3 As Double = (SETTYPENew(ii) And 96) / 32
-                            If waiHt3 = 2 Then
+                            If ((SETTYPENew(ii) And 96) / 32) = 2 Then
                                 DispnItem(52, 53, True)
                             Else
                                 DispnItem(52, 53, False)
@@ -425,8 +422,7 @@ LoopOut:
                     Disp3Item(38, False)
                     Disp3Item(46, False)
                     Disp3Item(42, True)
-                    Dim waiHt As Double = (SETTYPENew(ii) And 24) / 8
-                    If waiHt = 2 Then
+                    If ((SETTYPENew(ii) And 24) / 8) = 2 Then
                         Disp3Item(39, False)
                         DispnItem(40, 41, True)
                     Else
@@ -442,8 +438,7 @@ LoopOut:
                     Disp3Item(37, False)
                     Disp3Item(47, False)
                     Disp3Item(48, True)
-                    Dim waiHt As Double = (SETTYPENew(ii) And 24) / 8
-                    If waiHt = 2 Then
+                    If ((SETTYPENew(ii) And 24) / 8) = 2 Then
                         Disp3Item(39, False)
                     Else
                         Disp3Item(39, True)
@@ -459,8 +454,7 @@ LoopOut:
                     Disp3Item(37, False)
                     Disp3Item(47, False)
                     Disp3Item(48, True)
-                    Dim waiHt As Double = (SETTYPENew(ii) And 24) / 8
-                    If waiHt = 2 Then
+                    If ((SETTYPENew(ii) And 24) / 8) = 2 Then
                         Disp3Item(39, False)
                     Else
                         Disp3Item(39, True)
@@ -475,8 +469,7 @@ LoopOut:
                     DispnItem(35, 37, True)
                     Disp3Item(47, True)
                     Disp3Item(48, True)
-                    Dim waiHt As Double = (SETTYPENew(ii) And 24) / 8
-                    If waiHt = 2 Then
+                    If ((SETTYPENew(ii) And 24) / 8) = 2 Then
                         Disp3Item(39, False)
                     Else
                         Disp3Item(39, True)
