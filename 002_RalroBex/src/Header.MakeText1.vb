@@ -9,7 +9,6 @@ Partial Module Header
         Dim nLoop As Integer, nGrp, SelMsgBase As Short
         Dim BaseIndex(31) As Short
         Dim sKey() As String = {"selmsg"}
-        Dim fn As String
         Dim fn_Ten As String
         Dim Decorder As Short
         'DecorderTable
@@ -104,8 +103,7 @@ Partial Module Header
                                 ' come from that channel's stored data instead of the live OCK.UDS
                                 ' settings. The sensor code is at 71 and the point at 74.
                                 If (Copytflg(ReadNo1) = True) Or (LoadflgCH(ReadNo1)) = True Then
-                                    fn = DataRD(ReadNo1, 71)
-                                    Select Case fn
+                                    Select Case DataRD(ReadNo1, 71)
 
                                         Case 30 To 35
                                             iPoint = DataRD(ReadNo1, 74)
@@ -141,8 +139,7 @@ Partial Module Header
                             Case 9, 17, 19
                                 Dim iPoint As Short
                                 If (Copytflg(ReadNo1) = True) Or (LoadflgCH(ReadNo1)) = True Then
-                                    fn = DataRD(ReadNo1, 71)
-                                    Select Case fn
+                                    Select Case DataRD(ReadNo1, 71)
 
                                         Case 30 To 35
                                             iPoint = DataRD(ReadNo1, 74)
@@ -178,8 +175,7 @@ Partial Module Header
                                     strData = VB.Format$(Data / 10, "0.0")
                                 Else
                                     If (Copytflg(ReadNo1) = True) Or (LoadflgCH(ReadNo1)) = True Then
-                                        fn = DataRD(ReadNo1, 71)
-                                        Select Case fn
+                                        Select Case DataRD(ReadNo1, 71)
 
                                             Case 30 To 35
                                                 iPoint = DataRD(ReadNo1, 74)
@@ -220,8 +216,7 @@ Partial Module Header
                                 Dim iPoint As Short
                                 If (Copytflg(ReadNo1) = True) Or (LoadflgCH(ReadNo1)) = True Then
                                     If (downloaded_flag(ReadNo1) = False) Then
-                                        fn = DataRD(ReadNo1, 71)
-                                        Select Case fn
+                                        Select Case DataRD(ReadNo1, 71)
 
                                             Case 30 To 35
                                                 iPoint = DataRD(ReadNo1, 74)
