@@ -9,7 +9,6 @@ Partial Module Header
 	''' <returns>計量範囲文字列</returns>
 	Public Function KeihouHaniChk(ByVal nCom As Short, ByVal iTen As Short, ByVal strTen As String) As String
 
-		Dim strCap As String
 		Dim nType As Short
 		Dim nSensor As Short
 		Dim rngLow As Single
@@ -61,9 +60,7 @@ Partial Module Header
 		OCK.SHI.LowSet = setLow
 		OCK.SHI.HightSet = setHight
 
-		strCap = Format(setLow, strTen) & " " & My.Resources.msg038 & " " & Format(setHight, strTen)
-
-		Return strCap
+		Return Format(setLow, strTen) & " " & My.Resources.msg038 & " " & Format(setHight, strTen)
 
 
 	End Function
