@@ -200,7 +200,7 @@ Partial Module Header
         Com_Add_byte(1) = 179   '0x0B3
         Com_Add_byte(2) = 185   '0x0B9
         Com_Add_byte(3) = 9     '0x009
-        Com_Add_byte(4) = 45 + 0    '0x02D
+        Com_Add_byte(4) = 45    '0x02D
         Com_Add_byte(5) = 0
         Com_Add_byte(6) = 0
         Com_Add_byte(7) = 64    '0x040
