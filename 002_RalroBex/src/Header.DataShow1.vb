@@ -176,7 +176,6 @@ Partial Module Header
 
         ' Formats Data for the 1-based command nCom by Com_Sbt(nCom): a scaled number in mode 0,
         ' otherwise a resource text.
-        Dim strModel() As String
         Dim hh As String
         Dim mm As String
         Dim nsc As Double
@@ -185,15 +184,10 @@ Partial Module Header
         Dim scmsg As String
         Dim tmp_Com_Sbit As Short
         Dim tmp_Add_seg As Short
-        Dim nPoint As Short
         ' Base resource numbers for selection texts, indexed by the mode in bits 8 to 12 of
         ' Com_Sbt. That mask gives 0 to 31, matching the 32 entries. The text shown is "Selmsg"
         ' plus the three-digit base + Data, e.g. mode 3 with Data 2 reads Selmsg011.
         Dim Com_Add_byte(31) As Short
-
-        ReDim strModel(0)
-
-        strModel(0) = "selmsg"
 
         'セレクトカウント用のAdd値を初期化
         Com_Add_byte(0) = 0
@@ -338,15 +332,12 @@ Partial Module Header
                             Case 27 ' /Scl100
                                 Select Case OCK.UDS.sensor
                                     Case 30, 31, 32, 33, 34, 35
-                                        nPoint = 2
                                         nsc = Data / (10 ^ 2)
                                         Return Format(nsc, "0.00")
                                     Case 1, 7, 11, 12, 16, 22, 26, 27
-                                        nPoint = OCK.UDS.Point
                                         nsc = Data / 10.0
                                         Return Format(nsc, "0.0")
                                     Case Else
-                                        nPoint = 0
                                         nsc = Data
                                         Return Format(nsc, "")
                                 End Select

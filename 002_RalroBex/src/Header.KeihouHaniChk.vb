@@ -80,8 +80,6 @@ Partial Module Header
         If n < Len(strBin) Then
             strBin = Left(strBin, Len(strBin) - n)
             sPlace = BinToDec(strBin)
-        Else
-            RollRight = 0
         End If
         RollRight = sPlace
     End Function

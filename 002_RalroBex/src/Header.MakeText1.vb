@@ -8,9 +8,7 @@ Partial Module Header
         Dim strData As String
         Dim nLoop As Integer, nGrp, SelMsgBase As Short
         Dim BaseIndex(31) As Short
-        Dim sKey() As String = {"selmsg"}
         Dim fn_Ten As String
-        Dim Decorder As Short
         'DecorderTable
         BaseIndex(0) = 0 '1,0
         BaseIndex(1) = 179 '1,1
@@ -201,15 +199,12 @@ Partial Module Header
                                 '2017.10.11
                                 Select Case OCK.UDS.sensor
                                     Case 30 To 35
-                                        Decorder = 2
                                         ' Sensors 30 to 35 always show two decimals here, whatever
                                         ' OCK.UDS.Point holds.
                                         strData = VB.Format$(Data / (10 ^ 2), "0.00")
                                     Case 1, 7, 11, 12, 16, 22, 26, 27
-                                        Decorder = OCK.UDS.Point
                                         strData = VB.Format$(Data / 10, "0.0")
                                     Case Else
-                                        Decorder = 0
                                         strData = VB.Format$(Data, "")
                                 End Select
                             Case Else

@@ -12,7 +12,6 @@ Partial Module Header
         '機能: 表示するテキストの作成
 
         Dim Min, Sec As String
-        Dim SelMsgName(0) As String
         Dim strSelmsg As String
         Dim SelMsgBase As Short
 
@@ -27,8 +26,6 @@ Partial Module Header
         Dim sForm As String
         Dim i As Integer
 
-
-        SelMsgName(0) = "selmsg"
 
         '=========2000/12/22 ELCBの対応===============
         BaseIndex(0) = 0
