@@ -606,7 +606,7 @@ Partial Module Header
         Sleep_Run(1)
 
         If i = 0 Then
-            MonState = 1
+            MonState = DONONE
             ' With i = 0, this waits, handling UI events, until Com_Endflg is False. There is no
             ' timeout, so it returns only once the running exchange clears the flag.
             Do
@@ -618,7 +618,7 @@ Partial Module Header
             ' change.
             If Demo_Flg = False Then MainDisp.comTimer.Stop()
         Else
-            MonState = 0
+            MonState = DOMONITOR
             If Demo_Flg = False Then MainDisp.comTimer.Start()
             MainDisp.comTimerFlag = False
             Com_Endflg = False
