@@ -372,7 +372,7 @@ Partial Module Header
                 MonStat2 = MonStat2 Or &H80
                 LoadflgCH(ch) = True
 
-                RDFsflg(ch) = 1
+                RDFsflg(ch) = RDFs._ReadFile
                 MsgBox(My.Resources.msg115, MsgBoxStyle.Information, My.Resources.msg000)
             End If
             Return True
@@ -492,7 +492,7 @@ Partial Module Header
             Else
                 For ch = 0 To Connect_Max
                     LoadflgCH(ch) = True
-                    RDFsflg(ch) = 1
+                    RDFsflg(ch) = RDFs._ReadFile
 
                     For Adr = 1 To AdrNo_all
                         'かなりの時間がかかがる
