@@ -26,11 +26,11 @@ Partial Module Header
 		If nSensor > 29 AndAlso nSensor < 36 Then 'Lvdt
             ' The larger of the two raw values at positions 72 and 73 is taken as the upper bound.
             If Val(DataRD(SetNo, 72)) >= Val(DataRD(SetNo, 73)) Then
-                rngHight = CSng(MakeText(73, CShort(DataRD(SetNo, 72)), False)) '計量定格+
-                rngLow = CSng(MakeText(74, CShort(DataRD(SetNo, 73)), False)) '計量定格-
+                rngHight = CSng(MakeText(DISNO.DISPLAY73, CShort(DataRD(SetNo, 72)), False)) '計量定格+
+                rngLow = CSng(MakeText(DISNO.DISPLAY74, CShort(DataRD(SetNo, 73)), False)) '計量定格-
             Else
-                rngHight = CSng(MakeText(74, CShort(DataRD(SetNo, 73)), False)) '計量定格-
-                rngLow = CSng(MakeText(73, CShort(DataRD(SetNo, 72)), False)) '計量定格+
+                rngHight = CSng(MakeText(DISNO.DISPLAY74, CShort(DataRD(SetNo, 73)), False)) '計量定格-
+                rngLow = CSng(MakeText(DISNO.DISPLAY73, CShort(DataRD(SetNo, 72)), False)) '計量定格+
             End If
             rngW = rngHight - rngLow
         Else

@@ -949,8 +949,8 @@ Partial Module Header
                         OCK.SHI.DigitSet = 1
                         Degdgt = DisFmt(1)
                     ElseIf DataRD(SetNo, &H5AS) = 3 Then
-                        Max90Set = MakeText(&H49S, DataRD(SetNo, &H48S), False)
-                        Max90_1 = MakeText(&H4AS, DataRD(SetNo, &H49S), False)
+                        Max90Set = MakeText(DISNO.DISPLAY73, DataRD(SetNo, &H48S), False)
+                        Max90_1 = MakeText(DISNO.DISPLAY74, DataRD(SetNo, &H49S), False)
                         OCK.SHI.LowSet = MakeText(nCom, DataRD(SetNo, &H5CS), False)
                         ' Subtracting the smaller from the larger keeps the width positive either
                         ' way: 20.0 and 80.0 give 60.0.
@@ -986,8 +986,8 @@ Partial Module Header
                         OCK.SHI.DigitSet = 1
                         Degdgt = DisFmt(1)
                     ElseIf DataRD(SetNo, &H5AS) = 3 Then
-                        Max90_1 = MakeText(&H49S, DataRD(SetNo, &H48S), False)
-                        Max90Set = MakeText(&H4AS, DataRD(SetNo, &H49S), False)
+                        Max90_1 = MakeText(DISNO.DISPLAY73, DataRD(SetNo, &H48S), False)
+                        Max90Set = MakeText(DISNO.DISPLAY74, DataRD(SetNo, &H49S), False)
                         OCK.SHI.HightSet = MakeText(nCom, DataRD(SetNo, &H5BS), False)
                         If Max90Set < Max90_1 Then
                             OCK.SHI.LowSet = -(Max90_1 - Max90Set)

@@ -556,8 +556,8 @@ Partial Module Header
                         DigitFMT = wFMT(1)
                     ElseIf DataRD_copy(SetNo, 90) = 3 Then
                         Dim RangeA, RangeB As Single
-                        RangeA = MakeText(73, DataRD_copy(SetNo, 72), False)
-                        RangeB = MakeText(74, DataRD_copy(SetNo, 73), False)
+                        RangeA = MakeText(DISNO.DISPLAY73, DataRD_copy(SetNo, 72), False)
+                        RangeB = MakeText(DISNO.DISPLAY74, DataRD_copy(SetNo, 73), False)
                         OCK.SHI.LowSet = MakeText(nCom, DataRD_copy(SetNo, 92), False)
                         ' The width is never negative: 100 and 20 give 80 in either order.
                         If RangeB < RangeA Then
@@ -586,8 +586,8 @@ Partial Module Header
                         DigitFMT = wFMT(1)
                     ElseIf DataRD_copy(SetNo, 90) = 3 Then
                         Dim RangeA, RangeB As Single
-                        RangeA = MakeText(73, DataRD_copy(SetNo, 72), False)
-                        RangeB = MakeText(74, DataRD_copy(SetNo, 73), False)
+                        RangeA = MakeText(DISNO.DISPLAY73, DataRD_copy(SetNo, 72), False)
+                        RangeB = MakeText(DISNO.DISPLAY74, DataRD_copy(SetNo, 73), False)
                         OCK.SHI.HightSet = MakeText(nCom, DataRD_copy(SetNo, 91), False)
                         If RangeB < RangeA Then
                             ' Mirrors kind 20. The width becomes the negative lower limit and
