@@ -627,7 +627,7 @@ LoopOut:
             End If
             ' This tests bit 16 alone, so it is true when the bits 3 and 4 field above equals 2 or
             ' 3.
-            If (SETTYPENew(ii) And 16) Then
+            If (SETTYPENew(ii) And SetSetNoBit._bit4) Then
                 Disp3Item(108, True)
             Else
                 Disp3Item(108, False)

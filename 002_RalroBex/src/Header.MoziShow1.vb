@@ -773,7 +773,7 @@ Partial Module Header
             End If
             ' &H10 is the upper bit of the bits 3–4 field, so item 108 shows for field values 2
             ' and 3.
-            If (SETTYPENew(ii) And &H10) Then
+            If (SETTYPENew(ii) And SetSetNoBit._bit4) Then
                 Disp3Item(108, True)
             Else
                 Disp3Item(108, False)
