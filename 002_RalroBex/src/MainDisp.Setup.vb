@@ -184,10 +184,10 @@ Partial Public Class MainDisp
         ' Sizes are saved only after MainDisp_init has set the form to 1024 x 768, so that size is
         ' what gets recorded.
         SaveSizes(Me)
-        ' junban is reset before j is attached. j is attached last, so the Resize raised by the
-        ' size change during setup never reaches it.
+        ' junban is reset before MainDisp_Resize is attached. MainDisp_Resize is attached last, so
+        ' the Resize raised by the size change during setup never reaches it.
         junban = 0
-        AddHandler Me.Resize, AddressOf j
+        AddHandler Me.Resize, AddressOf MainDisp_Resize
 
     End Sub
 
@@ -245,7 +245,7 @@ Partial Public Class MainDisp
     ''' <summary>
     ''' Records the window's client size and the bounds and font of each control, one array per
     ''' nesting depth (MainFrm for the window's own controls, MainFrm_HasChi1..5 below them).
-    ''' j walks the controls in the same order and rescales them from these records.
+    ''' MainDisp_Resize walks the controls in the same order and rescales them from these records.
     ''' </summary>
     Private Sub SaveSizes(ByVal frm As Form)
         Main_WidSave = frm.ClientSize.Width
@@ -253,7 +253,7 @@ Partial Public Class MainDisp
         SizeWalk(frm, 0, New Integer(5) {}, True)
     End Sub
 
-    Private Sub j(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MainDisp_Resize(ByVal sender As Object, ByVal e As EventArgs)
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
         x_scale = Me.ClientSize.Width / Main_WidSave
         y_scale = Me.ClientSize.Height / Main_HeiSave
