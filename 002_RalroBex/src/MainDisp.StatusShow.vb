@@ -301,7 +301,7 @@ Partial Public Class MainDisp
                     BCSText(32).Text = My.Resources.Selmsg181
                 End If
             Else
-                If OCK.PID = Ecst._ATStat Then
+                If OCK.PID = Ecst._PID Then
                     If atbut.Text <> "AT" Then atbut.Text = "AT"
 
                     If Copytflg(i) Or LoadflgCH(i) Then
@@ -328,7 +328,7 @@ Partial Public Class MainDisp
                 End If
             Else
 
-                If OCK.PID = Ecst._ATStat Then
+                If OCK.PID = Ecst._PID Then
                     If atbut.Text <> "AT" Then atbut.Text = "AT"
 
                     If Copytflg(i) Or LoadflgCH(i) Then
