@@ -409,7 +409,7 @@ Partial Public Class MainDisp
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Public Sub BCSText_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim DigitFlg As Short
+        Dim nGrp As Short
         Dim HTxt As String                                                                              'ラベルの名前の格納
         Dim lbno As UShort
 
@@ -427,12 +427,12 @@ Partial Public Class MainDisp
 
         ' The &H1F00 bits of Com_Sbt pick the dialog. Zero opens the value-entry form Subdisp_set;
         ' any other value opens the selection form SubDisp_Select.
-        DigitFlg = Header.RollRight(Com_Sbt(lbno) And &H1F00, 8)                                   '小数点の取り出し
+        nGrp = Header.RollRight(Com_Sbt(lbno) And &H1F00, 8)                                       '小数点の取り出し
 
 
         ' Show returns without waiting, so the uctParaSet redraw at the end uses DataRD as it is
         ' now, not the value about to be entered.
-        Select Case DigitFlg
+        Select Case nGrp
             Case 0
                 ' The form is closed first so it is shown again with this label's settings.
                 Subdisp_set.Close()                                                                     'バーグラフをクリックした時は、設定変更を行う

@@ -12,12 +12,12 @@ Partial Public Class MainDisp
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         Dim nBlkData As Integer
         Dim nsvtani As String
-        Dim SetNo As String
+        Dim ctrlMode As String
 
-        SetNo = Var_declare.DataRD(Header.ReadNo1, 101)
+        ctrlMode = Var_declare.DataRD(Header.ReadNo1, 101)
         ' This compares strings, not numbers: only values whose text sorts between "0" and "1"
         ' take this branch.
-        If SetNo >= CStr(0) AndAlso SetNo <= CStr(1) Then
+        If ctrlMode >= CStr(0) AndAlso ctrlMode <= CStr(1) Then
             Subdisp_set.txtMin.Visible = False
             Subdisp_set.txtSec.Visible = False
             Subdisp_set.txtSetDisp.Visible = True
@@ -42,7 +42,7 @@ Partial Public Class MainDisp
             Subdisp_set.cmdtimebut.Enabled = False
             Subdisp_set.Show()
             '****'3段式切替の場合***********************************************
-        ElseIf SetNo = CStr(2) Then
+        ElseIf ctrlMode = CStr(2) Then
             ' A zero in item 125 opens nothing; the formula below would otherwise yield table 3.
             If Var_declare.DataRD(Header.ReadNo1, 125) = 0 Then Exit Sub
             Subdisp_set.txtMin.Visible = False
@@ -71,21 +71,21 @@ Partial Public Class MainDisp
 #Region " プログラムセットボタン "
     Private Sub progset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles proglbl.Click
 
-        Dim ZZ As UShort
+        Dim nKmk As UShort
 
 
         If Var_declare.onlining_error(Header.ReadNo1) Then
             MsgBox(My.Resources.msgbox061, , My.Resources.msg000)
             Exit Sub
         End If
-        ZZ = 102
+        nKmk = 102
         ' Closing first means the fields below go into a freshly created default instance when the
         ' dialog was already open.
         SubDisp_Select.Close()
         ' Item 102 is the same value SVset reads at index 101 to choose its layout.
-        SubDisp_Select.TxtValue.Text = Var_declare.DataRD(Header.ReadNo1, ZZ - 1)
-        SubDisp_Select.GrBoxName.Text = Header.MakeHani(ZZ)
-        SubDisp_Select.TxtnCom.Text = ZZ.ToString
+        SubDisp_Select.TxtValue.Text = Var_declare.DataRD(Header.ReadNo1, nKmk - 1)
+        SubDisp_Select.GrBoxName.Text = Header.MakeHani(nKmk)
+        SubDisp_Select.TxtnCom.Text = nKmk.ToString
 
         If Subdisp_set.Visible = True Then
             ' The flag is raised only for the duration of this Close and cleared right after, so
@@ -105,20 +105,20 @@ Partial Public Class MainDisp
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         ' Manual output also requires bit &H400 of STATUS2 for the current unit.
         If (Var_declare.STATUS2(Header.ReadNo1) And &H400) = 0 Then Exit Sub
-        Dim ZZ As Integer
-        ZZ = 103
+        Dim nKmk As Integer
+        nKmk = 103
         '再設定欄初期化
         Subdisp_set.txtMin.Visible = False
         Subdisp_set.txtSec.Visible = False
         Subdisp_set.txtSetDisp.Visible = True
         '追加
         Subdisp_set.lblNiten.Visible = False
-        Subdisp_set.lblValue.Text = Header.MakeText(CShort(ZZ), CShort(Var_declare.DataRD(Header.ReadNo1, ZZ - 1))) & " " & "%"        '出力値表示
-        Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(ZZ))
+        Subdisp_set.lblValue.Text = Header.MakeText(CShort(nKmk), CShort(Var_declare.DataRD(Header.ReadNo1, nKmk - 1))) & " " & "%"        '出力値表示
+        Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nKmk))
         Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)     '数字うちこみボタン
-        Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, ZZ - 1).ToString      '現在値を再設定欄へ
-        Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(ZZ), CShort(Var_declare.DataRD(Header.ReadNo1, ZZ - 1)), 1)
-        Subdisp_set.txtnCom.Text = ZZ.ToString
+        Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nKmk - 1).ToString      '現在値を再設定欄へ
+        Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nKmk), CShort(Var_declare.DataRD(Header.ReadNo1, nKmk - 1)), 1)
+        Subdisp_set.txtnCom.Text = nKmk.ToString
         Subdisp_set.cmdSign.Enabled = IIf(Var_declare.OCK.SHI.LowSet >= 0, False, True) '符号変更ボタン追加
         Subdisp_set.txtSetDisp.Select()
         Subdisp_set.txtSetDisp.Modified = True
@@ -131,7 +131,7 @@ Partial Public Class MainDisp
     Private Sub BCSButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim nTHI As UShort          '補正変数データのテーブルＮｏに１を加えてます
-        Dim nTani As Short              '取得した単位情報
+        Dim nGrp As Short              '取得した単位情報
 
         If Var_declare.onlining_error(Header.ReadNo1) Then
             MsgBox(My.Resources.msgbox061, , My.Resources.msg000)
@@ -154,12 +154,12 @@ Partial Public Class MainDisp
         Header.ParaChk(Header.ReadNo1)
 
         'Targetテーブルに設定されてるパラメータデータの取り出し
-        nTani = CShort(Header.RollRight(Var_declare.Com_Sbt(nTHI) And &H1F00&, 8))
+        nGrp = CShort(Header.RollRight(Var_declare.Com_Sbt(nTHI) And &H1F00&, 8))
 
         '↓番号の大きめのほうから書いてないと選択できなくなるので注意！！
-        Select Case nTani
-            ' The unit code is bits 8 to 12 of Com_Sbt, range 0 to 31; e.g. &H0300 gives 3. Only
-            ' code 0 opens the numeric dialog; every other code opens the selection dialog.
+        Select Case nGrp
+            ' The display-text group is bits 8 to 12 of Com_Sbt, range 0 to 31; e.g. &H0300 gives 3.
+            ' Only group 0 opens the numeric dialog; every other group opens the selection dialog.
             Case 0
                 Subdisp_set.Close()
                 Var_declare.chart_set = 0
