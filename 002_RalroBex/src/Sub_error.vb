@@ -32,7 +32,7 @@ Public Class Sub_error
     Public Sub DataGridView1Make()
         ''-----------------------------------------------------------------
         Dim datestr As String
-        Dim flg As Int32
+        Dim lineNo As Int32
         Dim i As Integer
         Application.DoEvents()
         Dim strActionFolder As String
@@ -40,21 +40,21 @@ Public Class Sub_error
         System.IO.Directory.CreateDirectory(strActionFolder)
 
         Dim objdi As New System.IO.DirectoryInfo(strActionFolder)
-        Dim bb() As System.IO.FileInfo = objdi.GetFiles("*.csv", _
+        Dim csvFiles() As System.IO.FileInfo = objdi.GetFiles("*.csv", _
                                 System.IO.SearchOption.AllDirectories)
 
-        Dim cc As New ArrayList
+        Dim entries As New ArrayList
 
-        For Each aa As System.IO.FileInfo In bb
+        For Each csvFile As System.IO.FileInfo In csvFiles
 
-            If aa IsNot Nothing Then
-                flg = 0
-                For Each datestr In System.IO.File.ReadAllLines(strActionFolder & aa.Name, System.Text.Encoding.GetEncoding("Shift-JIS"))
-                    flg = flg + 1
+            If csvFile IsNot Nothing Then
+                lineNo = 0
+                For Each datestr In System.IO.File.ReadAllLines(strActionFolder & csvFile.Name, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                    lineNo = lineNo + 1
                     ' The first two lines of each file are skipped, because HysSave writes a title
                     ' line and a header row before any entry.
-                    If flg > 2 Then
-                        cc.Add(datestr)
+                    If lineNo > 2 Then
+                        entries.Add(datestr)
                     End If
                 Next
             End If
@@ -63,10 +63,10 @@ Public Class Sub_error
 
         ' Lines are added from last to first, so the most recently appended entry of each file
         ' comes first.
-        For i = cc.Count - 1 To 0 Step -1
+        For i = entries.Count - 1 To 0 Step -1
             ' Each line splits into the four columns in the order HysSave writes them: date, time,
             ' channel name, contents.
-            DataGridView1.Rows.Add(cc(i).ToString.Split(","c))
+            DataGridView1.Rows.Add(entries(i).ToString.Split(","c))
 
         Next
     End Sub
@@ -298,14 +298,14 @@ Public Class Sub_error
 
             objdi = New System.IO.DirectoryInfo(strActionFolder)
 
-            Dim bb() As System.IO.FileInfo = objdi.GetFiles("*.csv", _
+            Dim csvFiles() As System.IO.FileInfo = objdi.GetFiles("*.csv", _
                                 System.IO.SearchOption.AllDirectories)
 
             ' The user is asked only when at least one history file exists.
-            If bb.Length > 0 Then
+            If csvFiles.Length > 0 Then
                 answer = MsgBox(My.Resources.msgbox121, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.msg000)
-                For Each aa As System.IO.FileInfo In bb
-                    If aa IsNot Nothing Then
+                For Each csvFile As System.IO.FileInfo In csvFiles
+                    If csvFile IsNot Nothing Then
 
                         Select Case answer
 
@@ -315,7 +315,7 @@ Public Class Sub_error
                             ' on any file stops the remaining deletions and is shown by the
                             ' Catch.
                             Case MsgBoxResult.Yes
-                                aa.Delete()
+                                csvFile.Delete()
                                 DataGridView1.Rows.Clear()
 
                         End Select
