@@ -139,10 +139,10 @@ Public Class uctPTNGuide
         picBox_Image = picBox.Image
     End Function
 
-    Delegate Sub PicRefressCallBack()
-    Private Sub picBox_Refress()
+    Delegate Sub PicRefreshCallBack()
+    Private Sub picBox_Refresh()
         If picBox.InvokeRequired Then
-            Dim d As New PicRefressCallBack(AddressOf picBox_Refress)
+            Dim d As New PicRefreshCallBack(AddressOf picBox_Refresh)
             picBox.Invoke(d)
         Else
             picBox.Refresh()
@@ -225,7 +225,7 @@ Public Class uctPTNGuide
         Finally
             g.Dispose()
         End Try
-        picBox_Refress()
+        picBox_Refresh()
     End Sub
 
     Public Sub New()
