@@ -333,10 +333,7 @@ Partial Public Class MainDisp
     '   Return  : None
     '----------------------------------------------------------------------------------------------------------------------
     Private Sub CommGroup_Make()
-        Dim S1 As String
         Dim i As Integer
-
-        S1 = "CommTxt"
 
         ' This gives elements 0 to 8. Only 0 to 7 are created below, so element 8 stays Nothing.
         ReDim Label_Comm(8)
@@ -356,7 +353,7 @@ Partial Public Class MainDisp
                     .BorderStyle = BorderStyle.None
                     .TextAlign = ContentAlignment.MiddleLeft
                     ' Captions come from the resources CommTxt000 to CommTxt003.
-                    .Text = My.Resources.ResourceManager.GetString(S1 & Format(i, "000"))
+                    .Text = My.Resources.ResourceManager.GetString("CommTxt" & Format(i, "000"))
                     .Size = New Point(170, 20)
                 Else
                     .BorderStyle = BorderStyle.FixedSingle

@@ -11,7 +11,6 @@ Partial Public Class MainDisp
         ' Does nothing unless bit &H8 of MonStat is set.
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         Dim nBlkData As Integer
-        Dim nsvtani As String
         Dim ctrlMode As String
 
         ctrlMode = Var_declare.DataRD(Header.ReadNo1, 101)
@@ -25,8 +24,7 @@ Partial Public Class MainDisp
             ' Table numbers are one-based and DataRD is indexed from zero, hence the "- 1" on
             ' every read below. Item 123 = 1 gives table 2, item 123 = 3 gives table 4.
             nBlkData = 2 + (Var_declare.DataRD(Header.ReadNo1, 123) - 1)
-            nsvtani = svtanilbl.Text
-            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & nsvtani
+            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & svtanilbl.Text
             Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nBlkData))
             Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
             Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nBlkData - 1).ToString
@@ -51,8 +49,7 @@ Partial Public Class MainDisp
             Subdisp_set.lblNiten.Visible = False
             ' Tables are three apart per step: item 125 = 1 gives 6, 2 gives 9, 3 gives 12.
             nBlkData = 6 + ((Var_declare.DataRD(Header.ReadNo1, 125) - 1) * 3)
-            nsvtani = svtanilbl.Text
-            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & nsvtani
+            Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & svtanilbl.Text
             Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nBlkData))
             Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
             Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nBlkData - 1).ToString
@@ -142,11 +139,9 @@ Partial Public Class MainDisp
             Exit Sub
         End If
         '呼び出されたボタン名の8文字目から3文字を数字にして取得
-        Dim tag As String
-        tag = CType(sender, Button).Name
         ' Mid is one-based: characters 8 to 10 of the button name become the item number, e.g.
         ' "045" gives 45. Button 118 is then handled as item 141.
-        nTHI = CUShort(Val(Mid(tag, 8, 3)))
+        nTHI = CUShort(Val(Mid(CType(sender, Button).Name, 8, 3)))
         If nTHI = 118 Then nTHI = 141
         ' The unit label of button 118 (item 141) is the last one, BCSLbl(117).
         Dim unitLbl As Label = BCSLbl(Math.Min(nTHI, 118) - 1)

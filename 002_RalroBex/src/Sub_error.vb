@@ -80,8 +80,6 @@ Public Class Sub_error
         Application.DoEvents()
         Dim almidx As Integer
         almidx = 0
-        Dim almstr As String
-        almstr = Nothing
         ' Each alarm is logged only on a change: AlmState keeps the last logged state per slot and
         ' channel, so a condition that stays on or off writes nothing more. Status bit 4 is the
         ' upper-upper alarm.
@@ -90,14 +88,12 @@ Public Class Sub_error
                 AlmState(almidx, Ds) = True
                 ' The four limit alarms add suffix msg064 when they start and msg065 when they
                 ' clear. The delta and disconnection alarms use their own full messages.
-                almstr = My.Resources.Subalarm_msg059 & My.Resources.Subalarm_msg064
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg059 & My.Resources.Subalarm_msg064, Ds)
             End If
         Else                                '上上限アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg059 & My.Resources.Subalarm_msg065
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg059 & My.Resources.Subalarm_msg065, Ds)
             End If
         End If
         almidx += 1
@@ -107,14 +103,12 @@ Public Class Sub_error
             If (STATUS(Ds) And 8) = 8 Then    '上限アラームON
                 If AlmState(almidx, Ds) = False Then
                     AlmState(almidx, Ds) = True
-                    almstr = My.Resources.Subalarm_msg060 & My.Resources.Subalarm_msg064
-                    HysWrite(almstr, Ds)
+                    HysWrite(My.Resources.Subalarm_msg060 & My.Resources.Subalarm_msg064, Ds)
                 End If
             Else                                    '上限アラームOFF
                 If AlmState(almidx, Ds) = True Then
                     AlmState(almidx, Ds) = False
-                    almstr = My.Resources.Subalarm_msg060 & My.Resources.Subalarm_msg065
-                    HysWrite(almstr, Ds)
+                    HysWrite(My.Resources.Subalarm_msg060 & My.Resources.Subalarm_msg065, Ds)
                 End If
             End If
         End If
@@ -122,56 +116,48 @@ Public Class Sub_error
         If (STATUS(Ds) And 2048) = 2048 Then    '下限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
-                almstr = My.Resources.Subalarm_msg061 & My.Resources.Subalarm_msg064
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg061 & My.Resources.Subalarm_msg064, Ds)
             End If
         Else                                    '下限アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg061 & My.Resources.Subalarm_msg065
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg061 & My.Resources.Subalarm_msg065, Ds)
             End If
         End If
         almidx += 1
         If (STATUS(Ds) And 4096) = 4096 Then    '下下限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
-                almstr = My.Resources.Subalarm_msg062 & My.Resources.Subalarm_msg064
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg062 & My.Resources.Subalarm_msg064, Ds)
             End If
         Else                                    '下下限アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg062 & My.Resources.Subalarm_msg065
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg062 & My.Resources.Subalarm_msg065, Ds)
             End If
         End If
         almidx += 1
         If (STATUS(Ds) And 8192) = 8192 Then  'DeltaUP上限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
-                almstr = My.Resources.Subalarm_msg066
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg066, Ds)
             End If
         Else                                    'DeltaUP上限アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg067
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg067, Ds)
             End If
         End If
         almidx += 1
         If (STATUS(Ds) And 16384) = 16384 Then  'Delta下限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
-                almstr = My.Resources.Subalarm_msg068
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg068, Ds)
             End If
         Else                                    'Delta下限アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg069
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg069, Ds)
             End If
         End If
         almidx += 1
@@ -180,17 +166,14 @@ Public Class Sub_error
         If Header.Connectflg(Ds) = False Then  '断線アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
-                almstr = My.Resources.Subalarm_msg070
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg070, Ds)
             End If
         Else                                    '断線アラームOFF
             If AlmState(almidx, Ds) = True Then
                 AlmState(almidx, Ds) = False
-                almstr = My.Resources.Subalarm_msg071
-                HysWrite(almstr, Ds)
+                HysWrite(My.Resources.Subalarm_msg071, Ds)
             End If
         End If
-        almidx += 1
     End Sub
     ''********************************************************************************
     ''* [機能]       DataGridView1にアラームデータ書き込み処理
@@ -202,21 +185,15 @@ Public Class Sub_error
         Dim Dat As String
         Dim Tim As String
         Dim Name As String
-        Dim CI As System.Globalization.CultureInfo
-        Dim format As String
         ' The date text follows the UI culture's short date pattern, so its format in the file
         ' varies with the culture. The time is always 24-hour HH:mm:ss.
-        CI = System.Threading.Thread.CurrentThread.CurrentUICulture
-        format = CI.DateTimeFormat.ShortDatePattern
         ''***日付、時刻の取得***
-        Dat = Date.Now.ToString(format)
+        Dat = Date.Now.ToString(System.Threading.Thread.CurrentThread.CurrentUICulture.DateTimeFormat.ShortDatePattern)
         Tim = Date.Now.ToString("HH:mm:ss")
         Name = Ch_Name(No)
         ' The grid is updated only while the form is open, but the entry is always written to the
         ' file.
         If SubAlarmHistoryOpeningFlg = True Then
-            Dim ij As Integer
-            ij = DataGridView1.RowCount()
             ' Inserting at row 0 keeps the newest entry at the top, which matches the order used
             ' when the grid is filled.
             DataGridView1.Rows.Insert(0, 1)
@@ -237,10 +214,7 @@ Public Class Sub_error
     ''********************************************************************************
     Public Sub HysSave(ByVal Dat As String, ByVal Tim As String, ByVal Name As String, ByVal content As String)
         Dim path As String
-        Dim emp As String
         Dim HysDir As String
-        Dim Second As String        'MESSAGE
-        Dim header As String        'ヘッダー部分 
         Static EmpWriteFlg As Boolean = False
         ''***ファイル名***
         HysDir = My.Application.Info.DirectoryPath & "\History\"
@@ -251,18 +225,14 @@ Public Class Sub_error
         If (System.IO.File.Exists(path)) Then
             ' Fields are joined without quoting. A field must not contain a comma if it is to be
             ' read back as four cells.
-            emp = Dat & "," & Tim & "," & Name & "," & content & Environment.NewLine()  'CSVデータ項目に区切り文字を追加
-            System.IO.File.AppendAllText(path, emp, System.Text.Encoding.GetEncoding("Shift-JIS"))
+            System.IO.File.AppendAllText(path, Dat & "," & Tim & "," & Name & "," & content & Environment.NewLine(), System.Text.Encoding.GetEncoding("Shift-JIS"))  'CSVデータ項目に区切り文字を追加
         Else
             'ファイルが存在しない場合には、新規に作成して、ヘッダーを書き込む
-            Second = My.Resources.Subalarm_msg095 & Environment.NewLine()
             ' A new file gets a title line and a header row first. These are the two lines that
             ' DataGridView1Make skips.
-            System.IO.File.AppendAllText(path, Second, System.Text.Encoding.GetEncoding("Shift-JIS"))
-            header = My.Resources.Subalarm_msg096 & "," & My.Resources.Subalarm_msg097 & "," & My.Resources.Subalarm_msg098 & "," & My.Resources.Subalarm_msg099 & Environment.NewLine()
-            System.IO.File.AppendAllText(path, header, System.Text.Encoding.GetEncoding("Shift-JIS"))
-            emp = Dat & "," & Tim & "," & Name & "," & content & Environment.NewLine()  'CSVデータ項目に区切り文字を追加
-            System.IO.File.AppendAllText(path, emp, System.Text.Encoding.GetEncoding("Shift-JIS"))
+            System.IO.File.AppendAllText(path, My.Resources.Subalarm_msg095 & Environment.NewLine(), System.Text.Encoding.GetEncoding("Shift-JIS"))        'MESSAGE
+            System.IO.File.AppendAllText(path, My.Resources.Subalarm_msg096 & "," & My.Resources.Subalarm_msg097 & "," & My.Resources.Subalarm_msg098 & "," & My.Resources.Subalarm_msg099 & Environment.NewLine(), System.Text.Encoding.GetEncoding("Shift-JIS"))        'ヘッダー部分 
+            System.IO.File.AppendAllText(path, Dat & "," & Tim & "," & Name & "," & content & Environment.NewLine(), System.Text.Encoding.GetEncoding("Shift-JIS"))  'CSVデータ項目に区切り文字を追加
         End If
     End Sub
     '************************************************************************************

@@ -267,7 +267,6 @@ Public Class uctPTNGuide
         Dim n As Integer = 0
         Dim wMag As Single
         Dim hMag As Single
-        Dim newFont As Font
         ' Ratios are taken against the original size, not the previous one, so repeated resizes do
         ' not compound. Going from 200 to 300 wide gives 1.5, and a Left of 10 becomes 15.
         wMag = Me.Width / m_uctWid
@@ -286,8 +285,7 @@ Public Class uctPTNGuide
                 FontPt = Fix(.FontSize * wMag)
                 If FontPt > 12 Then FontPt = 12
                 If FontPt < 9 Then FontPt = 9
-                newFont = New Font(.FontName, FontPt)
-                ctl.Font = newFont
+                ctl.Font = New Font(.FontName, FontPt)
             End With
             n = n + 1
         Next
