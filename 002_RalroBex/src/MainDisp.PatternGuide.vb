@@ -508,7 +508,7 @@ Partial Public Class MainDisp
                                 Subdisp_set.lblRange.Text = Header.MakeHani(lbno)
                                 ' The decimal-point button is enabled only when DigitSet is
                                 ' non-zero.
-                                Subdisp_set.cmdTen.Enabled = IIf(OCK.SHI.DigitSet <> 0, True, False)
+                                Subdisp_set.cmdTen.Enabled = OCK.SHI.DigitSet <> 0
                                 Subdisp_set.txtValue.Text = (DataRD(SetNo, lbno - 1)).ToString
                                 Subdisp_set.txtSetDisp.Text = Header.MakeText(lbno, DataRD(SetNo, lbno - 1), True)
                         End Select

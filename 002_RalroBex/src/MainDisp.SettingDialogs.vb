@@ -16,7 +16,7 @@ Partial Public Class MainDisp
         ctrlMode = Var_declare.DataRD(Header.ReadNo1, 101)
         ' This compares strings, not numbers: only values whose text sorts between "0" and "1"
         ' take this branch.
-        If ctrlMode >= CStr(0) AndAlso ctrlMode <= CStr(1) Then
+        If ctrlMode >= "0" AndAlso ctrlMode <= "1" Then
             Subdisp_set.txtMin.Visible = False
             Subdisp_set.txtSec.Visible = False
             Subdisp_set.txtSetDisp.Visible = True
@@ -26,7 +26,7 @@ Partial Public Class MainDisp
             nBlkData = 2 + (Var_declare.DataRD(Header.ReadNo1, 123) - 1)
             Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & svtanilbl.Text
             Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nBlkData))
-            Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
+            Subdisp_set.cmdTen.Enabled = Var_declare.OCK.SHI.DigitSet <> 0
             Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nBlkData - 1).ToString
             Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1)), 1)
             Subdisp_set.txtnCom.Text = nBlkData.ToString
@@ -40,7 +40,7 @@ Partial Public Class MainDisp
             Subdisp_set.cmdtimebut.Enabled = False
             Subdisp_set.Show()
             '****'3段式切替の場合***********************************************
-        ElseIf ctrlMode = CStr(2) Then
+        ElseIf ctrlMode = "2" Then
             ' A zero in item 125 opens nothing; the formula below would otherwise yield table 3.
             If Var_declare.DataRD(Header.ReadNo1, 125) = 0 Then Exit Sub
             Subdisp_set.txtMin.Visible = False
@@ -51,7 +51,7 @@ Partial Public Class MainDisp
             nBlkData = 6 + ((Var_declare.DataRD(Header.ReadNo1, 125) - 1) * 3)
             Subdisp_set.lblValue.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1))) & " " & svtanilbl.Text
             Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nBlkData))
-            Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
+            Subdisp_set.cmdTen.Enabled = Var_declare.OCK.SHI.DigitSet <> 0
             Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nBlkData - 1).ToString
             Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nBlkData), CShort(Var_declare.DataRD(Header.ReadNo1, nBlkData - 1)), 1)
             Subdisp_set.txtnCom.Text = nBlkData.ToString
@@ -112,7 +112,7 @@ Partial Public Class MainDisp
         Subdisp_set.lblNiten.Visible = False
         Subdisp_set.lblValue.Text = Header.MakeText(CShort(nKmk), CShort(Var_declare.DataRD(Header.ReadNo1, nKmk - 1))) & " " & "%"        '出力値表示
         Subdisp_set.lblRange.Text = Header.MakeHani(CUShort(nKmk))
-        Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)     '数字うちこみボタン
+        Subdisp_set.cmdTen.Enabled = Var_declare.OCK.SHI.DigitSet <> 0     '数字うちこみボタン
         Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nKmk - 1).ToString      '現在値を再設定欄へ
         Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nKmk), CShort(Var_declare.DataRD(Header.ReadNo1, nKmk - 1)), 1)
         Subdisp_set.txtnCom.Text = nKmk.ToString
@@ -233,13 +233,13 @@ Partial Public Class MainDisp
                                 ' label and the edit fields.
                                 Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI)) & " " & unitLbl.Text
                                 Subdisp_set.lblRange.Text = Header.MakeHani(nTHI)     '補正範囲取得
-                                Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
+                                Subdisp_set.cmdTen.Enabled = Var_declare.OCK.SHI.DigitSet <> 0
                                 Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI).ToString  'データテーブルからとりだし
                                 Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI), 1)
                             Else
                                 Subdisp_set.lblValue.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1)) & " " & unitLbl.Text
                                 Subdisp_set.lblRange.Text = Header.MakeHani(nTHI)     '補正範囲取得
-                                Subdisp_set.cmdTen.Enabled = IIf(Var_declare.OCK.SHI.DigitSet = 0, False, True)
+                                Subdisp_set.cmdTen.Enabled = Var_declare.OCK.SHI.DigitSet <> 0
                                 Subdisp_set.txtValue.Text = Var_declare.DataRD(Header.ReadNo1, nTHI - 1).ToString  'データテーブルからとりだし
                                 Subdisp_set.txtSetDisp.Text = Header.MakeText(CShort(nTHI), Var_declare.DataRD(Header.ReadNo1, nTHI - 1), 1)
                             End If

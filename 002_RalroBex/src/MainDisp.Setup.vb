@@ -199,9 +199,9 @@ Partial Public Class MainDisp
         ''ファイル名
         With Textbox_File(0)
             ' This produces the name "Textbox_File0" and the tag "0".
-            .Name = "Textbox_File" + 0.ToString()
+            .Name = "Textbox_File0"
             .TabIndex = 0
-            .Tag = 0.ToString()
+            .Tag = "0"
             .AutoSize = False
             .BackColor = Color.White
             .Font = New System.Drawing.Font("MS UI Gothic", 10)
