@@ -234,7 +234,7 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub CtrlBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles atbut.Click, holdbut.Click, advbut.Click, autobut.Click, runbut.Click, outoffbut.Click
         Dim items() As Short = {33, 138, 140, 139, 118, 119}
-        Dim lamps() As Integer = {0, &H4000, 0, &H400, &H1000, &H200}
+        Dim lamps() As Integer = {0, hold_bit, 0, manuauto_bit, run_bit, outoff_bit}
         Dim tg As Integer = CInt(CType(sender, Button).Tag)
         If tg = 0 Then
             BCSButton_Click(BCSBut(32), e)

@@ -27,7 +27,7 @@ Partial Public Class MainDisp
         uct.SetValue = DataRD(ReadNo1, 72)                                'Pic_SV                                                                                              '設定値セット
         uct.DnScale = DataRD(ReadNo1, 73)
         If DataRD(ReadNo1, 126) = 0 Then                                   '再起動
-            If (STATUS2(ReadNo1) And &H8000) <> 0 Then                  'ZPID
+            If (STATUS2(ReadNo1) And Pend_bit) <> 0 Then                'ZPID
                 If Val(DataRD(ReadNo1, 97)) <> 0 Then
                     ' Walk the patterns from the last one back and take the value of the first
                     ' non-zero one as the chart's start point. If none is non-zero, the loop
@@ -99,7 +99,7 @@ Partial Public Class MainDisp
         ' down in step with i, so column 30 maps to S(9) and 27 to S(8). The loop stops at the
         ' first non-zero column from the end.
         If Val(DataRD(ReadNo1, 126)) >= Val(DataRD(ReadNo1, 97)) Then
-            If ((STATUS2(ReadNo1) And &H1000) = 0) AndAlso (Val(DataRD(ReadNo1, 97)) <> 0) Then
+            If ((STATUS2(ReadNo1) And run_bit) = 0) AndAlso (Val(DataRD(ReadNo1, 97)) <> 0) Then
             Else
                 For i = 30 To 6 Step -3                     ' ~PTN10
                     If DataRD(ReadNo1, i) <> 0 Then
@@ -111,7 +111,7 @@ Partial Public Class MainDisp
                 Next
             End If
         Else
-            If ((MonStat And 8) <> 0) AndAlso ((STATUS2(ReadNo1) And &H1000) = 0) AndAlso ((STATUS2(ReadNo1) And &H8000) <> 0) Then
+            If ((MonStat And 8) <> 0) AndAlso ((STATUS2(ReadNo1) And run_bit) = 0) AndAlso ((STATUS2(ReadNo1) And Pend_bit) <> 0) Then
                 For i = 30 To 6 Step -3                     ' ~PTN10
                     If DataRD(ReadNo1, i) <> 0 Then
                         Exit For
@@ -132,16 +132,16 @@ Partial Public Class MainDisp
         PEN = False
         SvMove = False
         ' STATUS2 bits: &H1000 SV2, &H2000 SVset, &H4000 SvMove, &H8000 PEN.
-        If (STATUS2(ReadNo1) And &H1000) <> 0 Then
+        If (STATUS2(ReadNo1) And run_bit) <> 0 Then
             SV2 = True
         End If
-        If (STATUS2(ReadNo1) And &H2000) <> 0 Then
+        If (STATUS2(ReadNo1) And wait_bit) <> 0 Then
             SVset = True
         End If
-        If (STATUS2(ReadNo1) And &H8000) <> 0 Then
+        If (STATUS2(ReadNo1) And Pend_bit) <> 0 Then
             PEN = True
         End If
-        If (STATUS2(ReadNo1) And &H4000) <> 0 Then
+        If (STATUS2(ReadNo1) And hold_bit) <> 0 Then
             SvMove = True
         End If
         uct.PaintImage(S, pnum - 1, SV2, SVset, SvMove, PEN) 'Falseは定周期の場合のSV移動中
@@ -174,7 +174,7 @@ Partial Public Class MainDisp
         uct.SetValue = DataRD_copy(ReadNo1, 72)         'Pic_SV                   '設定値セット
         uct.DnScale = DataRD_copy(ReadNo1, 73)
         If DataRD_copy(ReadNo1, 126) = 0 Then          '再起動
-            If (STATUS2(ReadNo1) And &H8000) <> 0 Then              'ZPID
+            If (STATUS2(ReadNo1) And Pend_bit) <> 0 Then            'ZPID
                 If Val(DataRD_copy(ReadNo1, 97)) <> 0 Then
                     For i = 30 To 6 Step -3          'PTN2~i
                         If DataRD_copy(ReadNo1, i) <> 0 Then
@@ -236,7 +236,7 @@ Partial Public Class MainDisp
         ' ###########################################################################
         INPTNo = 9
         If Val(DataRD_copy(ReadNo1, 126)) >= Val(DataRD_copy(ReadNo1, 97)) Then
-            If ((STATUS2(ReadNo1) And &H1000) = 0) AndAlso (Val(DataRD_copy(ReadNo1, 97)) <> 0) Then
+            If ((STATUS2(ReadNo1) And run_bit) = 0) AndAlso (Val(DataRD_copy(ReadNo1, 97)) <> 0) Then
             Else
                 For i = 30 To 6 Step -3
                     If DataRD_copy(ReadNo1, i) <> 0 Then
@@ -249,7 +249,7 @@ Partial Public Class MainDisp
             End If
 
         Else
-            If ((MonStat And 8) <> 0) AndAlso ((STATUS2(ReadNo1) And &H1000) = 0) AndAlso ((STATUS2(ReadNo1) And &H8000) <> 0) Then
+            If ((MonStat And 8) <> 0) AndAlso ((STATUS2(ReadNo1) And run_bit) = 0) AndAlso ((STATUS2(ReadNo1) And Pend_bit) <> 0) Then
                 For i = 30 To 6 Step -3
                     If DataRD_copy(ReadNo1, i) <> 0 Then
                         Exit For
@@ -269,7 +269,7 @@ Partial Public Class MainDisp
         SvMove = False
         ' While the channel shows copied or loaded data (Copytflg or LoadflgCH), the four status
         ' marks are forced off so that live status is not drawn over that data.
-        If (STATUS2(ReadNo1) And &H1000) <> 0 Then
+        If (STATUS2(ReadNo1) And run_bit) <> 0 Then
             If Copytflg(ReadNo1) Or LoadflgCH(ReadNo1) Then
                 SV2 = False
             Else
@@ -277,7 +277,7 @@ Partial Public Class MainDisp
             End If
         End If
 
-        If (STATUS2(ReadNo1) And &H2000) <> 0 Then
+        If (STATUS2(ReadNo1) And wait_bit) <> 0 Then
             If Copytflg(ReadNo1) Or LoadflgCH(ReadNo1) Then
                 SVset = False
             Else
@@ -285,7 +285,7 @@ Partial Public Class MainDisp
             End If
         End If
 
-        If (STATUS2(ReadNo1) And &H8000) <> 0 Then
+        If (STATUS2(ReadNo1) And Pend_bit) <> 0 Then
             If Copytflg(ReadNo1) Or LoadflgCH(ReadNo1) Then
                 PEN = False
             Else
@@ -293,7 +293,7 @@ Partial Public Class MainDisp
             End If
         End If
 
-        If (STATUS2(ReadNo1) And &H4000) <> 0 Then
+        If (STATUS2(ReadNo1) And hold_bit) <> 0 Then
             If Copytflg(ReadNo1) Or LoadflgCH(ReadNo1) Then
                 SvMove = False
             Else
@@ -311,7 +311,7 @@ Partial Public Class MainDisp
         ' 0 and 1 convert to False and True. This is the same &H4000 bit that uctParaSet passes as
         ' SvMove.
         SVHoldChk = 0
-        If (STATUS2(ReadNo1) And &H4000) <> 0 Then
+        If (STATUS2(ReadNo1) And hold_bit) <> 0 Then
             SVHoldChk = 1
         End If
     End Function
@@ -322,7 +322,7 @@ Partial Public Class MainDisp
 
         PENDChk = 0
 
-        If (STATUS2(ReadNo1) And &H8000) <> 0 Then
+        If (STATUS2(ReadNo1) And Pend_bit) <> 0 Then
             PENDChk = 1
         End If
     End Function

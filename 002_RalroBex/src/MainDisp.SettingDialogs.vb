@@ -101,7 +101,7 @@ Partial Public Class MainDisp
     Private Sub MVset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mv1txb.Click
         If (Var_declare.MonStat And 8) = 0 Then Exit Sub
         ' Manual output also requires bit &H400 of STATUS2 for the current unit.
-        If (Var_declare.STATUS2(Header.ReadNo1) And &H400) = 0 Then Exit Sub
+        If (Var_declare.STATUS2(Header.ReadNo1) And manuauto_bit) = 0 Then Exit Sub
         Dim nKmk As Integer
         nKmk = 103
         '再設定欄初期化

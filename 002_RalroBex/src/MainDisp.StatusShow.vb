@@ -42,7 +42,7 @@ Partial Public Class MainDisp
 
         'main status
         'Down Text
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             ' STATUS2 mask 256 takes precedence over every other PV case. It also blanks SV, MV
             ' and CT.
             pvtxb.Text = "USB"
@@ -79,7 +79,7 @@ Partial Public Class MainDisp
 
             If onlining_error(i) Then
                 pvtxb.Text = ""
-            ElseIf (STATUS2(i) And 512) <> 0 Then
+            ElseIf (STATUS2(i) And outoff_bit) <> 0 Then
                 ' Values of DataRD(i, 98) outside 0 to 3 match no case, so pvtxb keeps its
                 ' previous text.
                 Select Case DataRD(i, 98)
@@ -266,15 +266,15 @@ Partial Public Class MainDisp
         End If
 
         'Up
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             svtxb.Text = ""
         ElseIf DataKB(i, 122) = True Then
             svtxb.Text = ""
         ElseIf onlining_error(i) Then
             svtxb.Text = ""
-        ElseIf (STATUS2(i) And 512) <> 0 Then
+        ElseIf (STATUS2(i) And outoff_bit) <> 0 Then
             svtxb.Text = ""
-        ElseIf DataRD(i, 101) = 2 And (STATUS2(i) And 4096) = 0 Then
+        ElseIf DataRD(i, 101) = 2 And (STATUS2(i) And run_bit) = 0 Then
             svtxb.Text = ""
         ElseIf DataRD(i, 107) = 1 Then
             svtxb.Text = ""
@@ -365,14 +365,14 @@ Partial Public Class MainDisp
         End If
 
         'holdbutton Lamp
-        If (STATUS2(i) And 16384) <> 0 Then
+        If (STATUS2(i) And hold_bit) <> 0 Then
             rectanglebut(holdbut, "Button_BCx_green_large")
         Else
             rectanglebut(holdbut, "Button_BCx_gray_s")
         End If
 
         'Auto button
-        If (STATUS2(i) And 1024) Then
+        If (STATUS2(i) And manuauto_bit) Then
             rectanglebut(autobut, "Button_BCx_green_large")
             autobut.Text = My.Resources.msg042
         Else
@@ -418,7 +418,7 @@ Partial Public Class MainDisp
         End If
 
         'MV1 MV2
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             mv1txb.Text = ""
         ElseIf DataKB(i, 120) = True Then
             mv1txb.Text = ""
@@ -432,7 +432,7 @@ Partial Public Class MainDisp
             End If
         End If
 
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             mv2txb.Text = ""
         ElseIf DataKB(i, 121) = True Then
             mv2txb.Text = ""
@@ -455,7 +455,7 @@ Partial Public Class MainDisp
         End If
 
         'CT1 CT2
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             ct1txb.Text = ""
         ElseIf DataKB(i, 127) = True Then
             ct1txb.Text = ""
@@ -469,7 +469,7 @@ Partial Public Class MainDisp
             End If
         End If
 
-        If (STATUS2(i) And 256) <> 0 Then
+        If (STATUS2(i) And USB_bit) <> 0 Then
             ct2txb.Text = ""
         ElseIf DataKB(i, 128) = True Then
             ct2txb.Text = ""
@@ -495,7 +495,7 @@ Partial Public Class MainDisp
         'repeatno
         If DataKB(i, 126) = True Then
             repeatnotxb.Text = ""
-        ElseIf (STATUS2(i) And 4096) <> 0 Then
+        ElseIf (STATUS2(i) And run_bit) <> 0 Then
             ' Shown as count/total, e.g. 3/10, and only while STATUS2 mask 4096 is set.
             repeatnotxb.Text = Val(DataRD(i, 126)) & "/" & Val(DataRD(i, 97))
         Else
@@ -525,22 +525,22 @@ Partial Public Class MainDisp
         End If
 
         'run
-        If (STATUS2(i) And 4096) <> 0 Then
+        If (STATUS2(i) And run_bit) <> 0 Then
             rectanglebut(runbut, "Button_BCx_green_large")
             runtxb.BackColor = Color.Cyan
             runtxb.Text = My.Resources.msg043
         Else
             rectanglebut(runbut, "Button_BCx_gray1")
             runtxb.BackColor = Color.White
-            ' &H8000S is the Short literal -32768. The same mask also drives the END lamp below.
-            If STATUS2(i) And &H8000S Then
+            ' Pend_bit is the Short -32768 (&H8000S). The same mask also drives the END lamp below.
+            If STATUS2(i) And Pend_bit Then
                 runtxb.Text = My.Resources.msg078
             Else
                 runtxb.Text = My.Resources.msg044
             End If
         End If
         'OutputLamp
-        If (STATUS2(i) And 512) <> 0 Then
+        If (STATUS2(i) And outoff_bit) <> 0 Then
             rectanglebut(outoffbut, "Button_BCx_green_large")
         Else
             rectanglebut(outoffbut, "Button_BCx_gray1")
@@ -548,14 +548,14 @@ Partial Public Class MainDisp
 
         'WAITLamp
 
-        If (STATUS2(i) And 8192) <> 0 Then
+        If (STATUS2(i) And wait_bit) <> 0 Then
             waitlbl.BackColor = ONColor
         Else
             waitlbl.BackColor = Color.White
         End If
 
         'ENDLamp
-        If (STATUS2(i) And &H8000S) <> 0 Then
+        If (STATUS2(i) And Pend_bit) <> 0 Then
             ptendlbl.BackColor = ONColor
         Else
             ptendlbl.BackColor = Color.White

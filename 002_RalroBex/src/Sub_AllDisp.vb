@@ -62,15 +62,15 @@ Public Class Sub_AllDisp
                         .Cells(5).Value = Val(DataRD(i, 125))
                     End If
 
-                    If (STATUS2(i) And 4096) <> 0 Then
+                    If (STATUS2(i) And run_bit) <> 0 Then
                         s = "RUN"
-                    ElseIf (STATUS2(i) And &H8000S) <> 0 Then
+                    ElseIf (STATUS2(i) And Pend_bit) <> 0 Then
                         s = "P.End"
                     Else
                         s = "STOP"
                     End If
-                    If (STATUS2(i) And 16384) <> 0 Then s &= " HOLD"
-                    If (STATUS2(i) And 8192) <> 0 Then s &= " WAIT"
+                    If (STATUS2(i) And hold_bit) <> 0 Then s &= " HOLD"
+                    If (STATUS2(i) And wait_bit) <> 0 Then s &= " WAIT"
                     .Cells(6).Value = s
 
                     s = ""
