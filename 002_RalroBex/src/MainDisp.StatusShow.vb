@@ -103,9 +103,9 @@ Partial Public Class MainDisp
                         End If
                     Case 2 To 3
                         ' In a bitwise And, True converts to -1, so pv > DispHeight And (STATUS(i)
-                        ' And 8192) gives 8192 (true) only when both hold. And does not
+                        ' And UP_bit) gives UP_bit (true) only when both hold. And does not
                         ' short-circuit, so both sides are always evaluated.
-                        If pv > OCK.UDS.DispHeight And (STATUS(i) And 8192) Then
+                        If pv > OCK.UDS.DispHeight And (STATUS(i) And UP_bit) Then
                             ' Error masks in DataRD(i, 132) always win over the range text, in the
                             ' order 512 (Er10), 1 (Er1), 2 (Er2).
                             If (CLng(DataRD(i, 132)) And 512) <> 0 Then
@@ -117,7 +117,7 @@ Partial Public Class MainDisp
                             Else
                                 pvtxb.Text = "----U"
                             End If
-                        ElseIf pv < OCK.UDS.DispLow And (STATUS(i) And 16384) Then
+                        ElseIf pv < OCK.UDS.DispLow And (STATUS(i) And DOWN_bit) Then
                             If (CLng(DataRD(i, 132)) And 512) <> 0 Then
                                 pvtxb.Text = "Er10"
                             ElseIf (CLng(DataRD(i, 132)) And 1) <> 0 Then
@@ -178,7 +178,7 @@ Partial Public Class MainDisp
                 ' evaluated only in the other branch.
                 uplbl.Visible = False
             Else
-                If pv > OCK.UDS.DispHeight And (STATUS(i) And 8192) Then
+                If pv > OCK.UDS.DispHeight And (STATUS(i) And UP_bit) Then
                     If (CLng(DataRD(i, 132)) And 512) <> 0 Then
                         pvtxb.Text = "Er10"
                     ElseIf (CLng(DataRD(i, 132)) And 1) <> 0 Then
@@ -188,7 +188,7 @@ Partial Public Class MainDisp
                     Else
                         pvtxb.Text = "----U"
                     End If
-                ElseIf pv < OCK.UDS.DispLow And (STATUS(i) And 16384) Then
+                ElseIf pv < OCK.UDS.DispLow And (STATUS(i) And DOWN_bit) Then
                     If (CLng(DataRD(i, 132)) And 512) <> 0 Then
                         pvtxb.Text = "Er10"
                     ElseIf (CLng(DataRD(i, 132)) And 1) <> 0 Then
@@ -286,13 +286,13 @@ Partial Public Class MainDisp
             End If
         End If
         'ATAR
-        If (STATUS(i) And 512) Then
+        If (STATUS(i) And AT_bit) Then
             rectanglebut(atbut, "Button_BCx_yellow_large")
         Else
             rectanglebut(atbut, "Button_BCx_gray_s")
         End If
-        If (STATUS(i) And 512) Then
-            If (STATUS(i) And 1024) Then
+        If (STATUS(i) And AT_bit) Then
+            If (STATUS(i) And ATS_bit) Then
                 If atbut.Text <> "AT_S" Then atbut.Text = "AT_S"
                 ' The empty Then leaves BCSText(32) untouched while a copy or load flag is set.
                 ' Otherwise the text is assigned only when it differs.
@@ -339,9 +339,9 @@ Partial Public Class MainDisp
 
                         ' This writes into DataRD, not only the screen. It runs only when neither
                         ' the copy flag nor the load flag is set.
-                        If DataRD(i, 32) = 0 And (STATUS(i) And 512) Then
+                        If DataRD(i, 32) = 0 And (STATUS(i) And AT_bit) Then
                             DataRD(i, 32) = 1
-                        ElseIf DataRD(i, 32) = 1 And (STATUS(i) And 512) = 0 Then
+                        ElseIf DataRD(i, 32) = 1 And (STATUS(i) And AT_bit) = 0 Then
                             DataRD(i, 32) = 0
                         End If
                     End If
@@ -354,9 +354,9 @@ Partial Public Class MainDisp
                             BCSText(32).Text = My.Resources.Selmsg182
                         End If
 
-                        If DataRD(i, 32) = 0 And (STATUS(i) And 512) Then
+                        If DataRD(i, 32) = 0 And (STATUS(i) And AT_bit) Then
                             DataRD(i, 32) = 1
-                        ElseIf DataRD(i, 32) = 1 And (STATUS(i) And 512) = 0 Then
+                        ElseIf DataRD(i, 32) = 1 And (STATUS(i) And AT_bit) = 0 Then
                             DataRD(i, 32) = 0
                         End If
                     End If

@@ -137,7 +137,7 @@ Public Class Sub_error
             End If
         End If
         almidx += 1
-        If (STATUS(Ds) And 8192) = 8192 Then  'DeltaUP上限アラームON
+        If (STATUS(Ds) And UP_bit) = UP_bit Then  'DeltaUP上限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
                 HysWrite(My.Resources.Subalarm_msg066, Ds)
@@ -149,7 +149,7 @@ Public Class Sub_error
             End If
         End If
         almidx += 1
-        If (STATUS(Ds) And 16384) = 16384 Then  'Delta下限アラームON
+        If (STATUS(Ds) And DOWN_bit) = DOWN_bit Then  'Delta下限アラームON
             If AlmState(almidx, Ds) = False Then
                 AlmState(almidx, Ds) = True
                 HysWrite(My.Resources.Subalarm_msg068, Ds)
