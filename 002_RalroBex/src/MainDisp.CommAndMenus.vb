@@ -32,7 +32,7 @@ Partial Public Class MainDisp
             ToolStripStateMsg.Text = ""
             ToolStripStateMsg.BackColor = Color.Transparent
         End If
-        If MonState = 0 AndAlso CommState <> CState.DOREAD1CH Then comTimer.Start()
+        If MonState = DOMONITOR AndAlso CommState <> CState.DOREAD1CH Then comTimer.Start()
     End Sub
 
     ' True while tmMain_Tick runs (it stops tmMain meanwhile).
@@ -153,7 +153,7 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub WriteUnit(ByVal i As Short)
         Timer_SS(0)
-        ComStat = ComStat And Not &H240S
+        ComStat = ComStat And Not (E_statCOM.Comerror_ware Or CST_ERRB6)
         Comchk.Protocol_Update1(i)
         Comchk.CH_AllKmkSet()
         If errorno > 0 Then
@@ -191,9 +191,9 @@ Partial Public Class MainDisp
         Dim k As Short = OCK.Sdt.shtKmk
         MonStat = MonStat And Not &H1E00S
         Timer_SS(0)
-        ComStat = ComStat And Not &H240S
+        ComStat = ComStat And Not (E_statCOM.Comerror_ware Or CST_ERRB6)
         Comchk.Protocol_Update1(SetNo)
-        If Comchk.OneKmkSet(SetNo, k, Com_Kmk(k), OCK.Sdt.strData) AndAlso (ComStat And &H40) = 0 Then
+        If Comchk.OneKmkSet(SetNo, k, Com_Kmk(k), OCK.Sdt.strData) AndAlso (ComStat And CST_ERRB6) = 0 Then
             MakeDataRD(k, OCK.Sdt.shtData)
         End If
         If errorno > 0 Then
