@@ -139,7 +139,7 @@ Partial Public Class MainDisp
                 Comchk.copyblocktodataRD(i)
                 Copytflg(i) = False
                 LoadflgCH(i) = False
-                RDFsflg(i) = 2
+                RDFsflg(i) = RDFs._BCxFile
                 downloaded_flag(i) = True
             End If
         End If

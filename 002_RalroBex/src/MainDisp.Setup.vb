@@ -27,7 +27,7 @@ Partial Public Class MainDisp
         ' disables them. A value outside 0 to 3 leaves the label empty, keeps its old colour and
         ' does not touch the groups.
         Select Case Header.RDFsflg(_nEqNo)
-            Case 0
+            Case RDFs._NoneFile
                 Me.lblReadStatus.Text = My.Resources.msg112
                 lblReadStatus.BackColor = Color.LightGreen
                 ' tabgrb must already hold at least 14 group boxes (indexes 0 to 13), or this loop
@@ -35,13 +35,13 @@ Partial Public Class MainDisp
                 For i = 0 To 13
                     tabgrb(i).Enabled = False
                 Next
-            Case 1
+            Case RDFs._ReadFile
                 Me.lblReadStatus.Text = My.Resources.msg110
                 lblReadStatus.BackColor = Color.White
                 For i = 0 To 13
                     tabgrb(i).Enabled = False
                 Next
-            Case 2
+            Case RDFs._BCxFile
                 ' A finished read without a live connection shows the same text and colour as a
                 ' connected one, but the groups stay locked.
                 If Header.Connectflg(_nEqNo) Then
@@ -57,7 +57,7 @@ Partial Public Class MainDisp
                         tabgrb(i).Enabled = False
                     Next
                 End If
-            Case 3
+            Case RDFs._CopyData
                 ' msg113 is a format string, and the copy source for this unit fills its first
                 ' placeholder.
                 Me.lblReadStatus.Text = String.Format(My.Resources.msg113, Header.CopyFrom(_nEqNo))
