@@ -2,7 +2,7 @@ Imports RalroBex.Var_declare
 
 Public Class formSubDisp_File
 
-    Private Sub formSubDisp_Copy_init()
+    Private Sub formSubDisp_File_init()
         Dim data1 As Integer
 
         Me.Text = My.Resources.SubDisp_File_000_formSubDisp_File
@@ -44,7 +44,7 @@ Public Class formSubDisp_File
     End Sub
 
     Private Sub formSubDisp_File_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
-        formSubDisp_Copy_init()
+        formSubDisp_File_init()
     End Sub
 
     Private Sub cmbChCopy_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbChCopy.SelectedIndexChanged

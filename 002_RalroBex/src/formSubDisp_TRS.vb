@@ -4,7 +4,7 @@ Public Class formSubDisp_TRS
     ''' Runs on every load, so the list holds only channels connected at that moment, indexes 0
     ''' through Connect_Max inclusive.
     ''' </summary>
-    Private Sub formSubDisp_Copy_init()
+    Private Sub formSubDisp_TRS_init()
         Me.Text = My.Resources.SubDisp_TRS_000_formSubDisp_TRS
         Label1.Text = My.Resources.SubDisp_TRS_005_Label1
         btnSend.Text = My.Resources.SubDisp_TRS_003_btnSend
@@ -112,7 +112,7 @@ Public Class formSubDisp_TRS
     End Sub
 
     Private Sub formSubDisp_TRS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Call formSubDisp_Copy_init()
+        Call formSubDisp_TRS_init()
         tmRefresh.Start()
     End Sub
 
