@@ -91,13 +91,13 @@ Public Class SubDisp_Select
 
         ' 32 entries, one for each value CntSt can take from bits 8-12 of Com_Sbt. Each entry is
         ' the first Selmsg number for that kind of item, e.g. CntSt 3 starts at Selmsg009.
-        Dim strNam() As Short = {0, 179, 185, 9, 45, 0, 0, 64, 93, 0, 0, 80, 197, 97, 167, 195, 173, 175, 177, 116, _
+        Dim selmsgStarts() As Short = {0, 179, 185, 9, 45, 0, 0, 64, 93, 0, 0, 80, 197, 97, 167, 195, 173, 175, 177, 116, _
                         118, 122, 125, 90, 95, 100, 128, 130, 135, 147, 102, 169}
         Dim TopPos As Short
         Dim lWk1 As UShort
         Dim lWk2 As Short
         Dim CntSt As Short
-        Dim strLab As Short
+        Dim selmsgStart As Short
         Dim MtsukaFlg As Integer
         Dim cgyousu As Short
 
@@ -110,7 +110,7 @@ Public Class SubDisp_Select
         'selmsgXXXの開始番号
         CntSt = CShort(RollRight(Com_Sbt(nCom) And &H1F00, 8))
         'ダイアログの行数によりselmsgXXXの開始番号を制御
-        strLab = strNam(CntSt)
+        selmsgStart = selmsgStarts(CntSt)
 
 
         lWk1 = 250
@@ -120,18 +120,18 @@ Public Class SubDisp_Select
         Select Case nCom
             Case 33
                 If OCK.PID <> Ecst._ATStat Then
-                    strLab = 182
+                    selmsgStart = 182
                     TopPos = 1
                 End If
             Case 107
                 If Val(DataRD(ReadNo1, 83)) = &H12 AndAlso Val(DataRD(ReadNo1, 84)) <> &H12 Then
-                    strLab = 191
+                    selmsgStart = 191
                     TopPos = 1
                 ElseIf (OPUSENew(ReadNo1) And &H2) = 0 AndAlso Val(DataRD(ReadNo1, 83)) = &H12 AndAlso Val(DataRD(ReadNo1, 84)) = &H12 Then
-                    strLab = 191
+                    selmsgStart = 191
                     TopPos = 1
                 ElseIf (OPUSENew(ReadNo1) And &H2) > 0 AndAlso Val(DataRD(ReadNo1, 83)) <> &H12 AndAlso Val(DataRD(ReadNo1, 84)) = &H12 Then
-                    strLab = 193
+                    selmsgStart = 193
                     TopPos = 1
                 End If
 
@@ -182,9 +182,9 @@ Public Class SubDisp_Select
                 With MyOpt(lWk2)
 
                     Dim nNAME As Short = nCom
-                    ' The key is Selmsg plus a three-digit index, e.g. strLab 9 and option 2 give
+                    ' The key is Selmsg plus a three-digit index, e.g. selmsgStart 9 and option 2 give
                     ' "Selmsg011". A missing key returns Nothing, leaving the option without text.
-                    .Text = rm.GetString("Selmsg" & Format(CShort(strLab + lWk2), "000"))
+                    .Text = rm.GetString("Selmsg" & Format(CShort(selmsgStart + lWk2), "000"))
 
                 End With
             End With
