@@ -616,19 +616,19 @@ Public Class Subdisp_set
                     cmd2.Enter, cmd3.Enter, cmd7.Enter, cmd8.Enter, cmd9.Enter, cmd0.Enter, cmdSign.Enter, cmdDel.Enter, _
                     cmdCe.Enter, cmdTen.Enter, txtMin.Enter, txtSec.Enter, txtSetDisp.Enter
 
-        Dim str As Double
-        str = Val(CType(sender, System.Object).tag)
+        Dim tagNo As Double
+        tagNo = Val(CType(sender, System.Object).tag)
 
-        If str = 16 Then
+        If tagNo = 16 Then
             blnMs = False
             txtSetDisp.SelectAll()
-        ElseIf str = 15 Then
+        ElseIf tagNo = 15 Then
             blnMs = False
             txtSec.SelectAll()
-        ElseIf str = 14 Then
+        ElseIf tagNo = 14 Then
             blnMs = True
             txtMin.SelectAll()
-        ElseIf str >= 0 AndAlso str <= 13 Then
+        ElseIf tagNo >= 0 AndAlso tagNo <= 13 Then
             ' cmd0.tag - cmdTen.tag
         End If
     End Sub
