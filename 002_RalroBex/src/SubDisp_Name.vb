@@ -102,7 +102,7 @@ Public Class SubDisp_Name
         Dim i As Integer
         Dim My_Hdl As Integer
         Dim StName(100) As String
-        Dim A, B, C, D, E2, F, G, H As Short
+        Dim mainChIdx, aboutChIdx, copySourceIdx, copyTargetIdx, fileSourceIdx, fileTargetIdx, unit1Idx, trsIdx As Short
 
         If sender Is OK Then
 
@@ -149,28 +149,28 @@ Public Class SubDisp_Name
             With MainDisp.Cmb_CH
                 ' Clearing the items drops the selection, so the index is saved first and put back
                 ' after the list is rebuilt.
-                A = .SelectedIndex			' コンボボックスインデックス記録
+                mainChIdx = .SelectedIndex			' コンボボックスインデックス記録
                 .Items.Clear()			' コンボボックスアイテムクリア
 
                 For i = 0 To Header.Connect_Max
                     .Items.Add(Header.Ch_Name(i))
                 Next i
                 If .SelectedIndex = -1 Then
-                    .SelectedIndex = A
+                    .SelectedIndex = mainChIdx
 
                 End If
             End With
 
 
             With Sub_about.Cmb_CH
-                B = .SelectedIndex			' コンボボックスインデックス記録
+                aboutChIdx = .SelectedIndex			' コンボボックスインデックス記録
                 .Items.Clear()			' コンボボックスアイテムクリア
 
                 For i = 0 To Header.Connect_Max
                     .Items.Add(Header.Ch_Name(i))
                 Next i
                 If .SelectedIndex = -1 Then
-                    .SelectedIndex = B
+                    .SelectedIndex = aboutChIdx
 
                 End If
             End With
@@ -178,8 +178,8 @@ Public Class SubDisp_Name
 
             'フォーム２（コピー元チャンネル選択、コピー先チャンネル選択）コンボボックスのメニュー名修正
             With formSubDisp_Copy
-                C = .cmbOgirin.SelectedIndex			' コンボボックスインデックス記録
-                D = .cmbEnd.SelectedIndex
+                copySourceIdx = .cmbOgirin.SelectedIndex			' コンボボックスインデックス記録
+                copyTargetIdx = .cmbEnd.SelectedIndex
                 .cmbOgirin.Items.Clear()			' コンボボックスアイテムクリア
                 .cmbEnd.Items.Clear()
                 For i = 0 To Header.Connect_Max
@@ -191,16 +191,16 @@ Public Class SubDisp_Name
                     End If
                 Next i
                 If .cmbOgirin.SelectedIndex = -1 Or .cmbEnd.SelectedIndex = -1 Then
-                    .cmbOgirin.SelectedIndex = C '選択した値のインデックスに更新する
-                    .cmbEnd.SelectedIndex = D
+                    .cmbOgirin.SelectedIndex = copySourceIdx '選択した値のインデックスに更新する
+                    .cmbEnd.SelectedIndex = copyTargetIdx
                 End If
 
             End With
 
             'チャンネル指定コピーのコンボボックスの文字列変更
             With formSubDisp_File
-                E2 = .cmbChCopy.SelectedIndex
-                F = .cmbChEnd.SelectedIndex
+                fileSourceIdx = .cmbChCopy.SelectedIndex
+                fileTargetIdx = .cmbChEnd.SelectedIndex
                 .cmbChCopy.Items.Clear()
                 .cmbChEnd.Items.Clear()
                 ' Unlike the copy-source list, these lists hold every channel, so index equals
@@ -210,14 +210,14 @@ Public Class SubDisp_Name
                     .cmbChEnd.Items.Add(Header.Ch_Name(i))
                 Next i
                 If .cmbChCopy.SelectedIndex = -1 Or .cmbChEnd.SelectedIndex = -1 Then
-                    .cmbChCopy.SelectedIndex = E2
-                    .cmbChEnd.SelectedIndex = F
+                    .cmbChCopy.SelectedIndex = fileSourceIdx
+                    .cmbChEnd.SelectedIndex = fileTargetIdx
                 End If
             End With
 
             '1ユニットのみ保存読出書込コンボボックスのの文字列変更
             With formSubDisp_LoadSave1Unit
-                G = .TRS_cmbName.SelectedIndex
+                unit1Idx = .TRS_cmbName.SelectedIndex
                 .TRS_cmbName.Items.Clear()
                 For i = 0 To Header.Connect_Max
                     If (Header.Connectflg(i) = True) Then
@@ -225,13 +225,13 @@ Public Class SubDisp_Name
                     End If
                 Next i
                 If .TRS_cmbName.SelectedIndex = -1 Then
-                    .TRS_cmbName.SelectedIndex = G
+                    .TRS_cmbName.SelectedIndex = unit1Idx
                 End If
             End With
 
             'コピー、２信号一致、ファイル操作、チャンネル指定コンボボックスの文字列変更
             With formSubDisp_TRS
-                H = .TRS_cmbName.SelectedIndex
+                trsIdx = .TRS_cmbName.SelectedIndex
                 .TRS_cmbName.Items.Clear()
                 For i = 0 To Header.Connect_Max
                     If (Header.Connectflg(i) = True) Then
@@ -239,7 +239,7 @@ Public Class SubDisp_Name
                     End If
                 Next i
                 If .TRS_cmbName.SelectedIndex = -1 Then
-                    .TRS_cmbName.SelectedIndex = H
+                    .TRS_cmbName.SelectedIndex = trsIdx
                 End If
 
             End With
