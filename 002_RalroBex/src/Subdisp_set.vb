@@ -87,8 +87,8 @@ Public Class Subdisp_set
 
             ' Modified is cleared on every programmatic Text set. The edit paths set it back to
             ' True, so only edited boxes are checked.
-            If CType(sender, System.Object).modified Then
-                Dim w As System.Object = CType(sender, System.Object).name  'アクティブなコントロール名を取得
+            If sender.modified Then
+                Dim w As System.Object = sender.name  'アクティブなコントロール名を取得
 
                 If w = "txtSetDisp" Then
 
@@ -396,8 +396,8 @@ Public Class Subdisp_set
         If (Me.CausesValidation = True) Then
 
 
-            If CType(sender, System.Object).modified Then
-                Dim w As System.Object = CType(sender, System.Object).name  'アクティブなコントロール名を取得
+            If sender.modified Then
+                Dim w As System.Object = sender.name  'アクティブなコントロール名を取得
 
             If w = "txtSetDisp" Then
 
@@ -466,7 +466,7 @@ Public Class Subdisp_set
 
         ' Lets pending window messages be processed before txtValue and txtKekka are read.
         Application.DoEvents()
-        Select Case CType(sender, System.Object).name
+        Select Case sender.name
             Case "cmdOk"
                 If Val(txtnCom.Text) = 39 Or Val(txtnCom.Text) = 51 Then
                     ' 0.5 is sent as data 0 with "0000". A value of 0 for these items is refused
@@ -569,7 +569,7 @@ Public Class Subdisp_set
     ''' </summary>
     Private Sub txtSetDisp_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMin.LostFocus, txtSec.LostFocus, txtSetDisp.LostFocus
 
-        intTabNo = CType(sender, System.Object).tabIndex
+        intTabNo = sender.tabIndex
         TextIchi()
 
     End Sub
@@ -617,7 +617,7 @@ Public Class Subdisp_set
                     cmdCe.Enter, cmdTen.Enter, txtMin.Enter, txtSec.Enter, txtSetDisp.Enter
 
         Dim tagNo As Double
-        tagNo = Val(CType(sender, System.Object).tag)
+        tagNo = Val(sender.tag)
 
         If tagNo = 16 Then
             blnMs = False
@@ -651,7 +651,7 @@ Public Class Subdisp_set
         Else
             stBuff = ""
         End If
-        Select Case CType(sender, System.Object).tag
+        Select Case sender.tag
             Case 0 To 9
                 ' The box is full with no selection. intStart-1 cancels the +1 applied when the
                 ' cursor is set, so the text and cursor stay as they were.
@@ -661,7 +661,7 @@ Public Class Subdisp_set
                 Else
                     ' Tags 0-9 index TextKey directly; tag 10 is "." and 11 is "-". Typing into
                     ' "12" with the cursor after "1" gives "152", cursor 2.
-                    stBuff = stBuff.Insert(intStart, CStr(TextKey(CType(sender, System.Object).tag)))
+                    stBuff = stBuff.Insert(intStart, CStr(TextKey(sender.tag)))
                 End If
             Case 10
                 If txtArr(intTabNo).Text.Length >= txtArr(intTabNo).MaxLength AndAlso intSel = 0 Then
@@ -669,7 +669,7 @@ Public Class Subdisp_set
                 ElseIf InStr(stBuff, ".", CompareMethod.Text) AndAlso intSel = 0 Then
                     intStart = intStart - 1
                 Else
-                    stBuff = stBuff.Insert(intStart, CStr(TextKey(CType(sender, System.Object).tag)))
+                    stBuff = stBuff.Insert(intStart, CStr(TextKey(sender.tag)))
                 End If
             Case 11
 
@@ -681,7 +681,7 @@ Public Class Subdisp_set
                     stBuff = stBuff.Substring(1)
                     intStart = Math.Max(-1, intStart - 2)
                 Else
-                    stBuff = stBuff.Insert(0, CStr(TextKey(CType(sender, System.Object).tag)))
+                    stBuff = stBuff.Insert(0, CStr(TextKey(sender.tag)))
                 End If
             Case 12
 
@@ -737,7 +737,7 @@ Public Class Subdisp_set
     ''' </summary>
     Private Sub txtSec_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSetDisp.KeyPress, txtMin.KeyPress, txtSec.KeyPress
         If e.Handled Then Exit Sub  'フラグがtrueであれば処理しない
-        intTabNo = CType(sender, System.Object).tabIndex
+        intTabNo = sender.tabIndex
         TextIchi()        'カーソーの位置確認
 
         Dim stBuff As String
