@@ -59,7 +59,7 @@ Public Class SubDisp_Select
         '表示上の設定値
         TxtValue.Text = CStr(lPCData)
         'HEX表示の設定値
-        TxtKekka.Text = CStr(str16)
+        TxtKekka.Text = str16
 
     End Sub
     Public Sub New()
@@ -158,7 +158,7 @@ Public Class SubDisp_Select
 
             With MyOpt(lWk2)
 
-                .Name = "MyOpt" & Format(CShort(lWk2), "00")
+                .Name = "MyOpt" & Format(lWk2, "00")
 
 
                 .Top = 20 + (25 * cgyousu)
@@ -167,16 +167,16 @@ Public Class SubDisp_Select
                 If TopPos = 18 Or TopPos = 19 Then
                     ' CInt(True) is -1, so Math.Abs turns each test into 0 or 1. For example,
                     ' option 13 in the 12-row layout lands in row 1, with Top 45 and Left 260.
-                    .Left = CInt(20 + (240 * Math.Abs(CInt(lWk2 > 9))) + _
-                                     (240 * Math.Abs(CInt(lWk2 > 19))))
+                    .Left = 20 + (240 * Math.Abs(CInt(lWk2 > 9))) + _
+                                     (240 * Math.Abs(CInt(lWk2 > 19)))
                 Else
-                    .Left = CInt(20 + (240 * Math.Abs(CInt(lWk2 > 11))) + _
-                                     (240 * Math.Abs(CInt(lWk2 > 23))))
+                    .Left = 20 + (240 * Math.Abs(CInt(lWk2 > 11))) + _
+                                     (240 * Math.Abs(CInt(lWk2 > 23)))
                 End If
 
                 .Font = New Font("MS UI Gothic", 10)
 
-                .TabIndex = CShort(lWk2)
+                .TabIndex = lWk2
 
                 Dim rm As System.Resources.ResourceManager = My.Resources.ResourceManager
                 With MyOpt(lWk2)
@@ -184,7 +184,7 @@ Public Class SubDisp_Select
                     Dim nNAME As Short = nCom
                     ' The key is Selmsg plus a three-digit index, e.g. selmsgStart 9 and option 2 give
                     ' "Selmsg011". A missing key returns Nothing, leaving the option without text.
-                    .Text = rm.GetString("Selmsg" & Format(CShort(selmsgStart + lWk2), "000"))
+                    .Text = rm.GetString("Selmsg" & Format(selmsgStart + lWk2, "000"))
 
                 End With
             End With
@@ -306,11 +306,11 @@ Public Class SubDisp_Select
 
         If TopPos = 18 Or TopPos = 19 Then
             ' In the 10-row layout, option 9 is the lowest row, so it sets the box height.
-            GrBoxName.Height = CInt((MyOpt(9).Top + 35))
+            GrBoxName.Height = MyOpt(9).Top + 35
 
         Else
             ' Past 12 options, option 11 is the lowest row.
-            GrBoxName.Height = CInt((MyOpt(Math.Min(TopPos, 11)).Top + 35))
+            GrBoxName.Height = MyOpt(Math.Min(TopPos, 11)).Top + 35
 
         End If
 
