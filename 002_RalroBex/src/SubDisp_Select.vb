@@ -94,7 +94,6 @@ Public Class SubDisp_Select
         Dim selmsgStarts() As Short = {0, 179, 185, 9, 45, 0, 0, 64, 93, 0, 0, 80, 197, 97, 167, 195, 173, 175, 177, 116, _
                         118, 122, 125, 90, 95, 100, 128, 130, 135, 147, 102, 169}
         Dim TopPos As Short
-        Dim lWk1 As UShort
         Dim lWk2 As Short
         Dim CntSt As Short
         Dim selmsgStart As Short
@@ -112,8 +111,6 @@ Public Class SubDisp_Select
         'ダイアログの行数によりselmsgXXXの開始番号を制御
         selmsgStart = selmsgStarts(CntSt)
 
-
-        lWk1 = 250
 
         ' Items 33 and 107 can switch to a fixed two-option text set depending on controller
         ' state.
@@ -181,7 +178,6 @@ Public Class SubDisp_Select
                 Dim rm As System.Resources.ResourceManager = My.Resources.ResourceManager
                 With MyOpt(lWk2)
 
-                    Dim nNAME As Short = nCom
                     ' The key is Selmsg plus a three-digit index, e.g. selmsgStart 9 and option 2 give
                     ' "Selmsg011". A missing key returns Nothing, leaving the option without text.
                     .Text = rm.GetString("Selmsg" & Format(selmsgStart + lWk2, "000"))
