@@ -175,14 +175,9 @@ Public Class SubDisp_Select
 
                 .TabIndex = lWk2
 
-                Dim rm As System.Resources.ResourceManager = My.Resources.ResourceManager
-                With MyOpt(lWk2)
-
-                    ' The key is Selmsg plus a three-digit index, e.g. selmsgStart 9 and option 2 give
-                    ' "Selmsg011". A missing key returns Nothing, leaving the option without text.
-                    .Text = rm.GetString("Selmsg" & Format(selmsgStart + lWk2, "000"))
-
-                End With
+                ' The key is Selmsg plus a three-digit index, e.g. selmsgStart 9 and option 2 give
+                ' "Selmsg011". A missing key returns Nothing, leaving the option without text.
+                .Text = My.Resources.ResourceManager.GetString("Selmsg" & Format(selmsgStart + lWk2, "000"))
             End With
 
             GrBoxName.Controls.Add(MyOpt(lWk2))
