@@ -30,8 +30,6 @@ Public Class SubDisp_Name
             MyLabeles(i).Text = "No." + Format(i, "00")         ' label.text設定　 
 
             '位置
-            Dim strNo As String = Str(i)
-            strNo = strNo.Trim
             ' Five columns of 20 rows, 30 pixels apart. Example: channel 85 goes in the fifth
             ' column at Left 810, Top (85 - 80) * 30 + 14 = 164.
             If i > 79 Then
@@ -52,8 +50,6 @@ Public Class SubDisp_Name
             End If
 
             MyTextes(i).Name = "MyText" + i.ToString			 ' name設定
-            strNo = Str(i)
-            strNo = strNo.Trim
             ' Each text box sits 40 pixels right of its label and 4 pixels higher, so both share
             ' one row.
             If i > 79 Then
