@@ -118,9 +118,7 @@ Public Class SubDisp_Name
                 ' The file is left read-only after each save, so the attribute is cleared first;
                 ' opening it for output would fail otherwise.
                 If System.IO.File.Exists("Name.csv") = True Then
-                    Dim Fat As FileAttribute
-                    Fat = FileAttribute.Normal
-                    System.IO.File.SetAttributes("Name.csv", CType(Fat, System.IO.FileAttributes))
+                    System.IO.File.SetAttributes("Name.csv", CType(FileAttribute.Normal, System.IO.FileAttributes))
                 End If
 
                 My_Hdl = FreeFile()
