@@ -56,7 +56,7 @@ Public Class formSubDisp_Copy
         Header.copy1 = True
 
         If Header.Connectflg(i) = False Then
-            Dim ans As String = MsgBox(My.Resources.msgbox030, MsgBoxStyle.Exclamation, My.Resources.msg000)
+            MsgBox(My.Resources.msgbox030, MsgBoxStyle.Exclamation, My.Resources.msg000)
             Exit Sub
         End If
 

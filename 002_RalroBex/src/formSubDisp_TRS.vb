@@ -31,7 +31,6 @@ Public Class formSubDisp_TRS
     End Sub
     ' 1ch書込
     Private Sub WriteToCHx()
-        Dim rtc As String       ' load/save用応答
         ' Acts on nTargetEqNo, so the caller must sync it from the combo first.
         Dim xi As Short = nTargetEqNo
         Dim flg As Boolean = False
@@ -39,7 +38,7 @@ Public Class formSubDisp_TRS
         '   遠隔モードチェック（制御権表示中はチェックしない）
         '============================================================
         If Connectflg(xi) = False Then
-            rtc = MsgBox(My.Resources.msgbox030, MsgBoxStyle.Exclamation, My.Resources.msg000)
+            MsgBox(My.Resources.msgbox030, MsgBoxStyle.Exclamation, My.Resources.msg000)
             '<msgbox030> 通信が切断されています。　書込を中止しますか？
             Exit Sub
         End If
@@ -147,12 +146,10 @@ Public Class formSubDisp_TRS
     End Sub
 
     Private Sub btnReci_Click(sender As Object, e As EventArgs) Handles btnReci.Click
-        Dim rtc As String       ' load/save用応答
-
         ' The target is taken from the list before it is checked.
         Call cmbBox_SelectedIndexChangedCore()
         If Not Connectflg(nTargetEqNo) Then
-            rtc = MsgBox(My.Resources.msgbox035, MsgBoxStyle.Exclamation, My.Resources.msg000)
+            MsgBox(My.Resources.msgbox035, MsgBoxStyle.Exclamation, My.Resources.msg000)
             '<msgbox035> 通信が切断されています。　読込を中止しますか？
             Exit Sub
         End If
