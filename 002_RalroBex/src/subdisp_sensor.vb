@@ -34,7 +34,6 @@ Public Class Subdisp_sensor
         ten1txb2.Text = ""
         ten2txb2.Text = ""
         sensorkeisuutxb.Text = ""
-        sensorkeisuutxb.Text = ""
 
         pointcbx.SelectedIndex = 0
 
