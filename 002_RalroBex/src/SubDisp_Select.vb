@@ -460,7 +460,7 @@ Public Class SubDisp_Select
                     Else
                         ' An unchanged value of 2 is still resent while communicating if STATUS
                         ' bit &H200 is clear.
-                        If DataSD = 2 AndAlso (MonStat And &H8) <> 0 AndAlso ((STATUS(ReadNo1) And &H200S) = 0) Then
+                        If DataSD = 2 AndAlso (MonStat And &H8) <> 0 AndAlso ((STATUS(ReadNo1) And AT_bit) = 0) Then
                             MonStat = MonStat Or &H400S
                             OCK.Sdt.shtKmk = CStr(Val(Me.TxtnCom.Text))
                             OCK.Sdt.shtData = CStr(Val(Me.TxtValue.Text))

@@ -66,8 +66,8 @@ Public Class formSubDisp_Copy
 
         ' Each busy condition shows its own message. bCheck delays the exit so every message that
         ' applies is shown first.
-        If (STATUS(i) And &H200S) <> 0S Then
-            If (STATUS(i) And &H400S) <> 0S Then
+        If (STATUS(i) And AT_bit) <> 0S Then
+            If (STATUS(i) And ATS_bit) <> 0S Then
                 MsgBox(Header.Ch_Name(i) + " " + My.Resources.msgbox114, MsgBoxStyle.OkOnly, My.Resources.msg000)
             ElseIf OCK.PID = Ecst._ATStat Then
                 MsgBox(Header.Ch_Name(i) + " " + My.Resources.msgbox007, MsgBoxStyle.OkOnly, My.Resources.msg000) 'AT中

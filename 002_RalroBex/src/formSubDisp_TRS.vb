@@ -49,8 +49,8 @@ Public Class formSubDisp_TRS
         '============================================================
         'ステータスチェック
         '============================================================
-        If (STATUS(xi) And 512) <> 0 Then
-            If (STATUS(xi) And 1024) <> 0 Then
+        If (STATUS(xi) And AT_bit) <> 0 Then
+            If (STATUS(xi) And ATS_bit) <> 0 Then
                 MsgBox(Ch_Name(xi) & " " & My.Resources.msgbox114, MsgBoxStyle.OkOnly, My.Resources.msg000)
                 '<msgbox111> が通信中です。
             Else
