@@ -321,7 +321,7 @@ Public Class SubDisp_Select
     ''' </summary>
     Private Sub BtnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click, BtnCancel.Click
         System.Windows.Forms.Application.DoEvents()
-        If (RunStat And &H100) Then RunStat = RunStat And Not &H100
+        If (RunStat And E_statOPR.SetCancel_ware) Then RunStat = RunStat And Not E_statOPR.SetCancel_ware
 
         Select Case sender.name
             Case "BtnOK"

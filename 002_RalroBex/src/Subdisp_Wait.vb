@@ -27,7 +27,7 @@ Public Class Subdisp_Wait
             Header.kidousubwait = False
             If WaitBar.Value < (WaitBar.Maximum - 5) Then
                 If (MonStat And &H30S) <> 0 Then
-                    RunStat = RunStat Or &H100
+                    RunStat = RunStat Or E_statOPR.SetCancel_ware
                 End If
             End If
 
@@ -55,7 +55,7 @@ Public Class Subdisp_Wait
         Else
             If WaitBar.Value < WaitBar.Maximum - 5 Then
                 If (MonStat And &H30S) <> 0 Then
-                    RunStat = RunStat Or &H100
+                    RunStat = RunStat Or E_statOPR.SetCancel_ware
                 End If
             End If
 

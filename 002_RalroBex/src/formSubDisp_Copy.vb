@@ -200,9 +200,9 @@ Public Class formSubDisp_Copy
         ' 6 is MsgBoxResult.Yes. Both answers set the stop bit, but only No also clears the copy
         ' flag and unlocks the controls.
         If ans = 6 Then
-            RunStat = RunStat Or &H100
+            RunStat = RunStat Or E_statOPR.SetCancel_ware
         Else
-            RunStat = RunStat Or &H100
+            RunStat = RunStat Or E_statOPR.SetCancel_ware
             MonStat = MonStat And (Not &H10)	'ver1.003.4
             btnStop.Enabled = False                 '08.10.16
             Header.Copytflg(Header.nTargetEqNo) = False
@@ -221,11 +221,11 @@ Public Class formSubDisp_Copy
             ' Yes leaves Copytflg set. Cancel is never set, so the dialog closes with either
             ' answer.
             If ans = 6 Then
-                RunStat = RunStat Or &H100
+                RunStat = RunStat Or E_statOPR.SetCancel_ware
                 Header._bEndFlag = True
                 Exit Sub
             End If
-            RunStat = RunStat Or &H100
+            RunStat = RunStat Or E_statOPR.SetCancel_ware
             MonStat = MonStat And (Not &H10)
             Header._bEndFlag = True
             Header.Copytflg(Header.nTargetEqNo) = False

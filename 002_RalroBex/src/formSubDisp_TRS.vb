@@ -181,11 +181,11 @@ Public Class formSubDisp_TRS
             rtc = MsgBox(My.Resources.msgbox125, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.msg000)
             '<msgbox125> 停止しても宜しいですか?
             If rtc = vbYes Then
-                RunStat = RunStat Or 256
+                RunStat = RunStat Or E_statOPR.SetCancel_ware
                 MonStat = MonStat Or 16
                 _bEndFlag = True
             Else
-                RunStat = RunStat Or 256
+                RunStat = RunStat Or E_statOPR.SetCancel_ware
                 _bEndFlag = True
                 TRS_cmbName.Enabled = True
                 btnSend.Enabled = True
@@ -201,7 +201,7 @@ Public Class formSubDisp_TRS
         ' Prompts only when both the download flag and RunStat bit 256 are set; the close is never
         ' cancelled, whatever the answer.
         If download_flag(nTargetEqNo) = True Then ' 2016.01.15
-            If (RunStat And 256) <> 0 Then
+            If (RunStat And E_statOPR.SetCancel_ware) <> 0 Then
                 rtc = MsgBox(My.Resources.msgbox125, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Resources.msg000)
                 If rtc = vbYes Then
                     MonStat = MonStat Or 16
