@@ -117,15 +117,15 @@ Public Class SubDisp_Name
             If Header.Demo_Flg = False Then
                 ' The file is left read-only after each save, so the attribute is cleared first;
                 ' opening it for output would fail otherwise.
-                If System.IO.File.Exists("Name.csv") = True Then
-                    System.IO.File.SetAttributes("Name.csv", CType(FileAttribute.Normal, System.IO.FileAttributes))
+                If System.IO.File.Exists(DataFile1) = True Then
+                    System.IO.File.SetAttributes(DataFile1, CType(FileAttribute.Normal, System.IO.FileAttributes))
                 End If
 
                 My_Hdl = FreeFile()
 
                 ' Relative path, resolved against the current working directory. Output mode
                 ' replaces the whole file.
-                FileOpen(My_Hdl, "Name.csv", OpenMode.Output)
+                FileOpen(My_Hdl, DataFile1, OpenMode.Output)
 
                 For i = 0 To 94
                     ' One quoted name per line, 95 lines in channel order.
@@ -134,7 +134,7 @@ Public Class SubDisp_Name
 
                 FileClose(My_Hdl)
 
-                System.IO.File.SetAttributes("Name.csv", System.IO.FileAttributes.ReadOnly)
+                System.IO.File.SetAttributes(DataFile1, System.IO.FileAttributes.ReadOnly)
             End If
 
 
