@@ -543,9 +543,8 @@ Public Class SubDisp_Com
                 Dim Result As String
                 Result = MsgBox(My.Resources.msgbox003, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.msgbox004)
 
-                ' 6 is MsgBoxResult.Yes. End stops the whole program at once, and no later handler
-                ' runs.
-                If Result = 6 Then
+                ' End stops the whole program at once, and no later handler runs.
+                If Result = vbYes Then
                     End
                 Else
                     ' Answering No cancels the close, so the dialog stays open.

@@ -197,9 +197,9 @@ Public Class formSubDisp_Copy
     Private Sub btnStop_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnStop.Click
         Label1.Text = ""
         Dim ans As String = MsgBox(My.Resources.msgbox125, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.msg000)
-        ' 6 is MsgBoxResult.Yes. Both answers set the stop bit, but only No also clears the copy
-        ' flag and unlocks the controls.
-        If ans = 6 Then
+        ' Both answers set the stop bit, but only No also clears the copy flag and unlocks the
+        ' controls.
+        If ans = vbYes Then
             RunStat = RunStat Or E_statOPR.SetCancel_ware
         Else
             RunStat = RunStat Or E_statOPR.SetCancel_ware
@@ -220,7 +220,7 @@ Public Class formSubDisp_Copy
             Dim ans As String = MsgBox(My.Resources.msgbox125, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.msg000)
             ' Yes leaves Copytflg set. Cancel is never set, so the dialog closes with either
             ' answer.
-            If ans = 6 Then
+            If ans = vbYes Then
                 RunStat = RunStat Or E_statOPR.SetCancel_ware
                 Header._bEndFlag = True
                 Exit Sub
