@@ -116,7 +116,7 @@ Public Class SubDisp_Select
         ' state.
         Select Case nCom
             Case 33
-                If OCK.PID <> Ecst._ATStat Then
+                If OCK.PID <> Ecst._PID Then
                     selmsgStart = 182
                     TopPos = 1
                 End If

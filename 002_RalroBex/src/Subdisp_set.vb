@@ -140,7 +140,7 @@ Public Class Subdisp_set
                             Select Case Var_declare.OCK.PID
                                 ' In this PID state only the four limit values themselves are
                                 ' accepted, not the span between them.
-                                Case Ecst._OK
+                                Case Ecst._OnOff
                                     If (sngDt <> Var_declare.OCK.SHI.HightSet_mul AndAlso sngDt <> Var_declare.OCK.SHI.LowSet_mul _
                                         AndAlso sngDt <> Var_declare.OCK.SHI.LowSet AndAlso sngDt <> Var_declare.OCK.SHI.HightSet) _
                                         OrElse (istset > inst) Then
@@ -202,7 +202,7 @@ Public Class Subdisp_set
 
                         Else
                             Select Case Var_declare.OCK.PID
-                                Case Ecst._OK
+                                Case Ecst._OnOff
                                     ' In this PID state only the two limit values are accepted.
                                     If (sngDt <> Var_declare.OCK.SHI.LowSet AndAlso sngDt <> Var_declare.OCK.SHI.HightSet) _
                                         OrElse (istset > inst) Then
@@ -226,7 +226,7 @@ Public Class Subdisp_set
 
                         Select Case Var_declare.OCK.PID
 
-                            Case Ecst._OK
+                            Case Ecst._OnOff
                                 If (sngDt <> Var_declare.OCK.SHI.LowSet AndAlso sngDt <> Var_declare.OCK.SHI.HightSet) _
                                     OrElse (istset > inst) Then
                                     MsgBox(My.Resources.Resources.msgbox006)
@@ -246,7 +246,7 @@ Public Class Subdisp_set
 
                     ElseIf Val(txtnCom.Text) = 106 Then
                         Select Case Var_declare.OCK.PID
-                            Case Ecst._OK
+                            Case Ecst._OnOff
                                 If (sngDt <> Var_declare.OCK.SHI.LowSet AndAlso sngDt <> Var_declare.OCK.SHI.HightSet) _
                                     OrElse (istset > inst) Then
                                     MsgBox(My.Resources.Resources.msgbox006)

@@ -69,7 +69,7 @@ Public Class formSubDisp_Copy
         If (STATUS(i) And AT_bit) <> 0S Then
             If (STATUS(i) And ATS_bit) <> 0S Then
                 MsgBox(Header.Ch_Name(i) + " " + My.Resources.msgbox114, MsgBoxStyle.OkOnly, My.Resources.msg000)
-            ElseIf OCK.PID = Ecst._ATStat Then
+            ElseIf OCK.PID = Ecst._PID Then
                 MsgBox(Header.Ch_Name(i) + " " + My.Resources.msgbox007, MsgBoxStyle.OkOnly, My.Resources.msg000) 'AT中
             Else
                 MsgBox(Header.Ch_Name(i) + " " + My.Resources.msgbox113, MsgBoxStyle.OkOnly, My.Resources.msg000)

@@ -74,7 +74,7 @@ Public Class formSubDisp_File
 
         Header.Copytflg(Header.nTargetEqNo) = True
         downloaded_flag(Header.nTargetEqNo) = False
-        Header.RDFsflg(Header.nTargetEqNo) = 3
+        Header.RDFsflg(Header.nTargetEqNo) = RDFs._CopyData
         Header.CopyFrom(Header.nTargetEqNo) = Header.Ch_Name(Header._nSourceEqNo)
         Header.Comchk.copyblocktodataRD_copy1(Header._nSourceEqNo, Header.nTargetEqNo)
 

@@ -54,7 +54,7 @@ Public Class formSubDisp_TRS
                 MsgBox(Ch_Name(xi) & " " & My.Resources.msgbox114, MsgBoxStyle.OkOnly, My.Resources.msg000)
                 '<msgbox111> が通信中です。
             Else
-                If OCK.PID = Ecst._ATStat Then
+                If OCK.PID = Ecst._PID Then
                     MsgBox(Ch_Name(xi) & " " & My.Resources.msgbox007, MsgBoxStyle.OkOnly, My.Resources.msg000)
                     '<msgbox007> オートチューニングを中止してください。
                 Else
