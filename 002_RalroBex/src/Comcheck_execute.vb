@@ -39,9 +39,10 @@ Partial Public Class Comcheck
         ' When errorno is 0 the loop does not run and no message is shown.
         For No = 0 To errorno - 1
             ' errorkmkname and errorcode are read from index 1, while errorlist is read from 0, so
-            ' error code 1 shows errorlist(0). The box is OK-only and returns 1 (OK), so the
-            ' second message follows every error.
-            msg = MsgBox("[" & errorkmkname(No + 1) & "]: " & errorlist(Val(errorcode(No + 1) - 1)), MsgBoxStyle.Exclamation, My.Resources.msg000)
+            ' error code 1 shows errorlist(0); a code with no text in errorlist shows the
+            ' communication error. The box is OK-only and returns 1 (OK), so the second message
+            ' follows every error.
+            msg = MsgBox("[" & errorkmkname(No + 1) & "]: " & If(Val(errorcode(No + 1)) <= errorlist.Length, errorlist(Val(errorcode(No + 1) - 1)), My.Resources.msgbox024), MsgBoxStyle.Exclamation, My.Resources.msg000)
             Select Case msg
                 Case 1
                     MsgBox(My.Resources.msgbox122, MsgBoxStyle.Information, My.Resources.msg000)

@@ -42,6 +42,17 @@ Public Class MainWindowTests
                End Sub)
         Assert.Equal(RalroBex.My.Resources.msgbox006, Ui.Boxes.Distinct().Single())
         Assert.Equal(260, run.UnitValue(0, "1000"))
+        ' Refusals as OneKmkSet records them (the stand-in refuses no write): code 99 has no text in
+        ' errorlist and shows the communication error, code 3 its own; the write goes on.
+        Ui.Boxes.Clear()
+        Ui.Run(Sub()
+                   errorno = 2
+                   errorcode(1) = "99" : errorcode(2) = "3"
+                   errorkmkname(1) = "SV" : errorkmkname(2) = "SV"
+                   Assert.True(Keypad("456"))
+               End Sub)
+        Assert.Equal({"[SV]: " & RalroBex.My.Resources.msgbox024, RalroBex.My.Resources.msgbox122, "[SV]: " & RalroBex.My.Resources.msg084, RalroBex.My.Resources.msgbox122}, Ui.Boxes)
+        Assert.Equal(456, run.UnitValue(0, "1000"))
     End Sub
 
     <Fact>
