@@ -41,13 +41,14 @@ Partial Public Class Comcheck
             ' errorkmkname and errorcode are read from index 1, while errorlist is read from 0, so
             ' error code 1 shows errorlist(0); a code with no text in errorlist shows the
             ' communication error. The box is OK-only and returns 1 (OK), so the second message
-            ' follows every error.
+            ' follows every error. The error memory is cleared once all are shown.
             msg = MsgBox("[" & errorkmkname(No + 1) & "]: " & If(Val(errorcode(No + 1)) <= errorlist.Length, errorlist(Val(errorcode(No + 1) - 1)), My.Resources.msgbox024), MsgBoxStyle.Exclamation, My.Resources.msg000)
             Select Case msg
                 Case 1
                     MsgBox(My.Resources.msgbox122, MsgBoxStyle.Information, My.Resources.msg000)
             End Select
         Next
+        resetcom_errormemory()
     End Sub
 
     ''' <summary>

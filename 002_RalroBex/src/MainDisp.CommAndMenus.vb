@@ -149,17 +149,13 @@ Partial Public Class MainDisp
 
     ''' <summary>
     ''' Writes the shown settings of unit i (CH_AllKmkSet: DataRD_copy when copied or loaded, else
-    ''' DataRD), shows a unit's refusal, then reads the unit back.
+    ''' DataRD), which shows a unit's refusal itself, then reads the unit back.
     ''' </summary>
     Private Sub WriteUnit(ByVal i As Short)
         Timer_SS(0)
         ComStat = ComStat And Not (E_statCOM.Comerror_ware Or CST_ERRB6)
         Comchk.Protocol_Update1(i)
         Comchk.CH_AllKmkSet()
-        If errorno > 0 Then
-            Comchk.ShowMSGError()
-            resetcom_errormemory()
-        End If
         ReadUnit(i)
     End Sub
 
@@ -198,7 +194,6 @@ Partial Public Class MainDisp
         End If
         If errorno > 0 Then
             Comchk.ShowMSGError()
-            resetcom_errormemory()
         End If
         ChannelShow()
         Timer_SS(1)

@@ -80,9 +80,23 @@ Public Class UserMenuTests
                        Assert.True(Ui.Wait(Function() .btnStart.Enabled))
                        Assert.Equal(.pgrProcess.Maximum, .pgrProcess.Value)
                        Assert.Equal("55", DataRD(1, 77))
+                       ' A refusal as ItemWrite records it, met by CH_AllKmkSet in a second copy (the
+                       ' stand-in refuses no write): its two boxes are shown once, and the copy ends.
+                       Ui.Boxes.Clear()
+                       Ui.OnTick = Sub()
+                                       If errorno = 0 AndAlso Ui.Boxes.Count = 0 AndAlso New StackTrace().ToString().Contains("CH_AllKmkSet") Then
+                                           errorno = 1 : errorcode(1) = "99" : errorkmkname(1) = "SV"
+                                           ComStat = ComStat Or E_statCOM.Comerror_ware
+                                       End If
+                                   End Sub
+                       .btnStart.PerformClick()
+                       Assert.True(Ui.Wait(Function() .btnStart.Enabled AndAlso errorno = 0 AndAlso Ui.Boxes.Count = 2))
+                       Ui.OnTick = Sub()
+                                   End Sub
                        .Close()
                    End With
                End Sub)
+        Assert.Equal({"[SV]: " & RalroBex.My.Resources.msgbox024, RalroBex.My.Resources.msgbox122}, Ui.Boxes)
         Assert.Equal(55, run.UnitValue(1, "0073"))
         SetUnit(0, old0)
         SetUnit(1, old1)
